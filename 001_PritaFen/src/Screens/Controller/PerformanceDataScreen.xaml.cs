@@ -1,0 +1,302 @@
+#region Package(library) references
+using System;
+using System.Windows;
+using System.Windows.Controls;
+using System.Timers;
+using PritaFen.Classes;
+using PritaFen.Windows;
+using PritaFen.Screens.Help;
+using System.Data.SqlClient;
+using System.IO;
+using Microsoft.Win32;
+using System.Windows.Input;
+using PritaFen.ApplicationLog;
+using System.Threading;
+using System.Net.Mail;
+#endregion
+
+namespace PritaFen.Screens.Controller
+{
+    public partial class PerformanceDataScreen : Page
+    {
+        #region Declaration of Variables and Objects
+        /// <summary>
+        /// Resolved when the page is created; used only for the report file name.
+        /// </summary>
+        MainWindow mainWindow = Application.Current.MainWindow as MainWindow;
+        #endregion
+        #region Global methods -> Performance Data Screen
+        /// <summary>
+        /// This constructor is used to Load Diagnostic controller Performance values.
+        /// </summary>
+        public PerformanceDataScreen()
+        {
+            try
+            {
+                InitializeComponent();
+                if (ZoneController.ControllerConnected)
+                {
+                    Mouse.OverrideCursor = Cursors.Wait;
+                    int diagnosticInfo = GetDZCPerformanceDataInfo();
+                    if (diagnosticInfo == 1)
+                    {
+                        MainWindow.TOAST_NOTIFICATION.ShowError("Failed to fetch Performance Data for the selected zone. Please refresh or try again later");
+                    }
+                }
+                else
+                {
+                    AssignValues();
+                    MainWindow.TOAST_NOTIFICATION.ShowWarning("Connect to a dual zone controller to enable this feature");
+                }
+            }
+            catch (Exception ex)
+            {
+                // Failures here are only logged; no toast is shown for them.
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "PerformanceDataScreen", " ", ex.Message, DateTime.Now.ToString());
+            }
+            finally
+            {
+                // The cursor is reset only while EmailSupportScreen.isEmailClicked is false; when
+                // it is set, any override cursor is left as it is.
+                if (!EmailSupportScreen.isEmailClicked)
+                    Mouse.OverrideCursor = Cursors.Arrow;
+            }
+        }
+
+        /// <summary>
+        /// This Method is used to Fetch Diagnostic controller Performance values
+        /// </summary>
+        private int GetDZCPerformanceDataInfo()
+        {
+            try
+            {
+                // Sleep(0) only gives up the rest of this thread's time slice; the query still
+                // runs on the UI thread, so nothing repaints until it returns.
+                Thread.Sleep(0);
+                byte[] diagnosticInfo = MainWindow.dualZoneController.QueryPerformanceData(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, MainWindow.systemMap.ConnectedDZCId);
+                Thread.Sleep(0);
+                // A one-byte reply is the failure marker; any other length, including an empty
+                // array, goes to AssignValues. The length is returned and callers compare it with
+                // 1, so the catch below returns 1 to report the same failure, with no toast of its
+                // own.
+                if (diagnosticInfo.Length != 1)
+                {
+                    AssignValues(diagnosticInfo);
+                }
+                else
+                {
+                    // The constructor and Read / Refresh also report a returned 1, so a one-byte
+                    // reply shows a second error toast.
+                    MainWindow.TOAST_NOTIFICATION.ShowError("Failed to fetch Performance Data for the selected zone");
+                }
+                return diagnosticInfo.Length;
+            }
+            catch (Exception ex)
+            {
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "GetDZCPerformanceDataInfo - PerformanceDataScreen", " ", ex.Message, DateTime.Now.ToString());
+                return 1;
+            }
+        }
+        #endregion
+
+        #region All Button Events
+        /// <summary>
+        /// Read all the controller performance data values from Dual zone controller.
+        /// </summary>
+        private void ReadOrRefresh_Click(object sender, RoutedEventArgs e)
+        {
+            try
+            {
+                Mouse.OverrideCursor = Cursors.Wait;
+                readOrRefresh.IsEnabled = false;
+                if (ZoneController.ControllerConnected)
+                {
+                    if(GetDZCPerformanceDataInfo() != 1)
+                        MainWindow.TOAST_NOTIFICATION.ShowSuccess("Performance data refreshed successfully");
+                    else
+                        MainWindow.TOAST_NOTIFICATION.ShowError("Failed to refresh Performance Data for the selected zone");
+                }
+                else
+                {
+                    MainWindow.TOAST_NOTIFICATION.ShowWarning("Connect to a dual zone controller to enable this feature");
+                }
+            }
+            catch (Exception ex)
+            {
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "ReadOrRefresh_Click - PerformanceDataInformation", " ", ex.Message, DateTime.Now.ToString());
+            }
+            finally
+            {
+                readOrRefresh.IsEnabled = true;
+                Mouse.OverrideCursor = Cursors.Arrow;
+            }
+        }
+
+        /// <summary>
+        /// This method Clears all the controller performance data values from Dual zone controller.
+        /// </summary>
+        private void Clear_Click(object sender, RoutedEventArgs e)
+        {
+            try
+            {
+                if (ZoneController.ControllerConnected)
+                {
+                    Mouse.OverrideCursor = Cursors.Wait;
+                    clear.IsEnabled = false;
+                    // Mouse.OverrideCursor applies to the whole application, so it goes back to
+                    // the arrow while the confirmation waits for input, and to the wait cursor
+                    // only for the clear itself.
+                    Mouse.OverrideCursor = Cursors.Arrow;
+                    bool dialogOk = WindowDialogBox.ShowDialogBox("This will clear all the performance data from the selected zone." + Environment.NewLine + "Do you really want to do this?");
+                    Mouse.OverrideCursor = Cursors.Wait;
+                    if (dialogOk)
+                    {
+                        if (MainWindow.dualZoneController.ClearPerformanceData(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, MainWindow.systemMap.ConnectedDZCId))
+                        {
+                            // Re-read so the labels show the values after clearing. Its result is
+                            // ignored, so the success toast appears even if this read fails.
+                            GetDZCPerformanceDataInfo();
+                            MainWindow.TOAST_NOTIFICATION.ShowSuccess("Clearing Performance Data successful");
+                        }
+                        else
+                        {
+                            MainWindow.TOAST_NOTIFICATION.ShowError("Failed to Clear Performance Data for the selected zone");
+                        }
+                    }
+                }
+                else
+                {
+                    MainWindow.TOAST_NOTIFICATION.ShowWarning("Connect to a dual zone controller to enable this feature");
+                }
+            }
+            catch (Exception ex)
+            {
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "Clear_Click - PerformanceDataInformation", " ", ex.Message, DateTime.Now.ToString());
+            }
+            finally
+            {
+                clear.IsEnabled = true;
+                Mouse.OverrideCursor = Cursors.Arrow;
+            }
+        }
+
+        /// <summary>
+        /// Generate a text file and stores all the controller performance data values from Dual zone controller.
+        /// </summary>
+        private void SaveToTextFile_Click(object sender, RoutedEventArgs e)
+        {
+            try
+            {
+                if (ZoneController.ControllerConnected)
+                {
+                    Mouse.OverrideCursor = Cursors.Wait;
+                    saveToTextFile.IsEnabled = false;
+                    // The report is built from the controller object, not from the labels shown,
+                    // and before the save dialog, so it is produced even when the save is
+                    // cancelled.
+                    string sensorOutput = MainWindow.generateDiagnosticInfo.CreateDiagnosticReportDZC(MainWindow.dualZoneController, "Performance");
+
+                    SaveFileDialog saveFileDialog = new SaveFileDialog()
+                    {
+                        FileName = "PerformanceReport-" + mainWindow.comboBoxItem2Lbl.Content?.ToString(),
+                        DefaultExt = ".text",
+                        Filter = "Text documents (.txt)|*.txt"
+                    };
+                    if (saveFileDialog.ShowDialog() == true)
+                    {
+                        // Save document  
+                        StreamWriter output = new StreamWriter(saveFileDialog.FileName);
+                        // StreamWriter replaces any existing file at the chosen path; WriteLine
+                        // adds a line break after the report.
+                        output.WriteLine(sensorOutput);
+                        output.Close();
+                        MainWindow.TOAST_NOTIFICATION.ShowSuccess("File saved successfully");
+                    }
+                    else
+                    {
+                        MainWindow.TOAST_NOTIFICATION.ShowWarning("File save canceled");
+                    }
+                }
+                else
+                {
+                    MainWindow.TOAST_NOTIFICATION.ShowWarning("Connect to a dual zone controller to enable this feature");
+                }
+            }
+            catch (Exception ex)
+            {
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "SaveToTextFile_Click - PerformanceDataInformation", " ", ex.Message, DateTime.Now.ToString());
+            }
+            finally
+            {
+                saveToTextFile.IsEnabled = true;
+                Mouse.OverrideCursor = Cursors.Arrow;
+            }
+        }
+        #endregion
+
+        #region Assigning Values
+        /// <summary>
+        /// Method is used to assign all the values.
+        /// </summary>
+        private void AssignValues(byte[] diagnosticInfo)
+        {
+            // Fields follow the first three bytes, which are not read here: runtime at 3,
+            // temperature at 7, rails at 9 and 11, external power at 13.
+            runtime.Content = MainWindow.dualZoneController.ConvertSecondsToString(MainWindow.dualZoneController.Get32U(diagnosticInfo, 3));
+            temperature.Content = MainWindow.dualZoneController.Get16I(diagnosticInfo, 7).ToString() + " °C";
+            // Raw count times 0.00080566 divided by 0.090909, rounded to three places; raw 1241
+            // gives 0.99982 / 0.090909 = 10.998, shown as "+ 10.998 VDC". A raw 0 shows "+ 0 VDC",
+            // unlike the "0 VDC" placeholder.
+            vRail.Content = "+ " + Math.Round(MainWindow.dualZoneController.Get16U(diagnosticInfo, 9) * 0.00080566 / 0.090909, 3).ToString() + " VDC";
+            fRail.Content = "+ " + Math.Round(MainWindow.dualZoneController.Get16U(diagnosticInfo, 11) * 0.00080566 / 0.090909, 3).ToString() + " VDC";
+            // External power uses its own scale, tenths of a volt: raw 245 gives 24.5, shown as "+
+            // 24.5 VDC".
+            vExt.Content = "+ " + Math.Round(MainWindow.dualZoneController.Get16U(diagnosticInfo, 13) / 10d, 3).ToString() + " VDC";
+            // Each zone block is 20 bytes with the same layout: detections, actuations, actuator
+            // runtime and overloads as 32-bit values, then current and temperature as 16-bit
+            // values. Zone A starts at 15 and Zone B at 35, so A's current at 31 matches B's at
+            // 51, and the last field ends at byte 54.
+            detectionsA.Content = MainWindow.dualZoneController.Get32U(diagnosticInfo, 15).ToString();
+            actuationsA.Content = MainWindow.dualZoneController.Get32U(diagnosticInfo, 19).ToString();
+            actuatorRuntimeA.Content = MainWindow.dualZoneController.ConvertSecondsToString(MainWindow.dualZoneController.Get32U(diagnosticInfo, 23));
+            actuatorOverloadsA.Content = MainWindow.dualZoneController.Get32U(diagnosticInfo, 27).ToString();
+            // Current is shown as the raw value with no scaling.
+            actuatorCurrentA.Content = MainWindow.dualZoneController.Get16U(diagnosticInfo, 31).ToString() + " mA";
+            // Read as signed, so actuator temperatures below zero show with a minus sign.
+            actuatorTempA.Content = MainWindow.dualZoneController.Get16I(diagnosticInfo, 33).ToString() + " °C";
+            detectionsB.Content = MainWindow.dualZoneController.Get32U(diagnosticInfo, 35).ToString();
+            actuationsB.Content = MainWindow.dualZoneController.Get32U(diagnosticInfo, 39).ToString();
+            actuatorRuntimeB.Content = MainWindow.dualZoneController.ConvertSecondsToString(MainWindow.dualZoneController.Get32U(diagnosticInfo, 43));
+            actuatorOverloadsB.Content = MainWindow.dualZoneController.Get32U(diagnosticInfo, 47).ToString();
+            actuatorCurrentB.Content = MainWindow.dualZoneController.Get16U(diagnosticInfo, 51).ToString() + " mA";
+            actuatorTempB.Content = MainWindow.dualZoneController.Get16I(diagnosticInfo, 53).ToString() + " °C";
+        }
+
+        /// <summary>
+        /// Method is used to assign all the values while close, no diagnostic controller connected.
+        /// </summary>
+        private void AssignValues()
+        {
+            // Placeholders follow the formats of AssignValues(byte[]), except the voltages, which
+            // lack the "+ " prefix.
+            runtime.Content = "0 days 0 hrs 0 mins 0 secs";
+            temperature.Content = "0 °C";
+            vRail.Content = "0 VDC";
+            fRail.Content = "0 VDC";
+            vExt.Content = "0 VDC";
+            detectionsA.Content = "0";
+            actuationsA.Content = "0";
+            actuatorRuntimeA.Content = "0 days 0 hrs 0 mins 0 secs";
+            actuatorOverloadsA.Content = "0";
+            actuatorCurrentA.Content = "0 mA";
+            actuatorTempA.Content = "0 °C";
+            detectionsB.Content = "0";
+            actuationsB.Content = "0";
+            actuatorRuntimeB.Content = "0 days 0 hrs 0 mins 0 secs";
+            actuatorOverloadsB.Content = "0";
+            actuatorCurrentB.Content = "0 mA";
+            actuatorTempB.Content = "0 °C";
+        }
+        #endregion
+    }
+}

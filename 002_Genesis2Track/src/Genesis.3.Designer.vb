@@ -1,0 +1,54 @@
+Partial Class Genesis
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lbl_AccumDelay As Label
+    Friend WithEvents lbl_ZoneStopMode As Label
+    Friend WithEvents lbl_SensorConfig As Label
+    Friend WithEvents lbl_ZoneOperatingMode As Label
+    Friend WithEvents lbl_Diffuse As Label
+    Friend WithEvents lbl_JamProtection As Label
+    Friend WithEvents lbl_ZoneOutMode As Label
+    Friend WithEvents lbl_SingulateSlug As Label
+    Friend WithEvents lbl_SleepTimer As Label
+    Friend WithEvents IOPConfigurationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pnl_Description As System.Windows.Forms.Panel
+    Friend WithEvents lbl_CloneProtection As System.Windows.Forms.Label
+    Friend WithEvents lbl_ControllerType As System.Windows.Forms.Label
+    Friend WithEvents lbl_DOM As System.Windows.Forms.Label
+    Friend WithEvents lbl_HardwareRevision As System.Windows.Forms.Label
+    Friend WithEvents lbl_CloneLabel As System.Windows.Forms.Label
+    Friend WithEvents lbl_ControllerLabel As System.Windows.Forms.Label
+    Friend WithEvents lbl_DOMLabel As System.Windows.Forms.Label
+    Friend WithEvents lbl_HardwareLabel As System.Windows.Forms.Label
+    Friend WithEvents lbl_FirmwareLabel As System.Windows.Forms.Label
+    Friend WithEvents lbl_firmwareRevision As System.Windows.Forms.Label
+    Friend WithEvents btn_Cancel As System.Windows.Forms.Button
+    Friend WithEvents LoadModelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CloneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CloneUpstreamToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CloneDownstreamToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CloneBothDirectionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EnableCloneProtectionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AutoConfigureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DiagnosticInformationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResetDiagnosticsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResetDiagnosticsUpstreamToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResetDiagnosticsDownstreamToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResetDiagnosticsBothDirectionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ZoneStatusMonitorToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConnectToToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InitializeAddressingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MapDeviceChainToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblPreview As System.Windows.Forms.Label
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents btn_AcceptPreview As System.Windows.Forms.Button
+    Friend WithEvents btn_CancelPreview As System.Windows.Forms.Button
+    Friend WithEvents lblIOPPreview As System.Windows.Forms.Label
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents MapIOPToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblZoneLengthLabel As System.Windows.Forms.Label
+    Friend WithEvents lblSpeedLabel As System.Windows.Forms.Label
+End Class

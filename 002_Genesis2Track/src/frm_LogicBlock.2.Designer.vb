@@ -1,0 +1,4 @@
+Partial Class frm_LogicBlock
+    Inherits System.Windows.Forms.Form
+
+End Class
