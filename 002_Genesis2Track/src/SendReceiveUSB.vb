@@ -27,7 +27,7 @@ Public Class SendReceiveUSB
     ''' {&amp;HFF, &amp;HFF} reply marks a bad frame, and the command is sent again. After three
     ''' such replies that reply is returned.
     ''' </summary>
-    Public Function QueryDevice(ByVal CommandToSend() As Byte)
+    Public Function QueryDevice(ByVal CommandToSend() As Byte) As Byte()
         ' Transmit CommandToSend to the Genesis 2 Zone Controller, read the response, and return the resulting data. 
         ' the parameter, "CommandToSend," is the command to be sent to the Zone Controller. "CommandToSend" serves
         ' to indicate the process to be performed. For example:
@@ -55,12 +55,12 @@ Public Class SendReceiveUSB
         ReadTimeOut = False
         Do
             SendData(CommandToSend)
-            Dim TimeTimer As Double = Timer
+            Dim TimeTimer As Double = DateAndTime.Timer
             ' For USB the reply is read inside SendData, so DataReturned is already True here
             ' after a good write. For a serial cable this loop waits for the DataReceived handler.
             Do
                 If DataReturned Then Exit Do
-                If (Timer - TimeTimer > readTimeLimit) Then
+                If (DateAndTime.Timer - TimeTimer > readTimeLimit) Then
                     ReadTimeOut = True
                     Exit Do
                 End If
@@ -139,12 +139,12 @@ Public Class SendReceiveUSB
             ' ReturnBytesNew(1) is used to help determine the status of the remote request.
             Dim CheckRemoteMIDStatus() As Byte = ZoneController.Addressing.CheckRemoteMIDStatus
 
-            TimeTimer = Timer
+            TimeTimer = DateAndTime.Timer
             Do
                 ReturnBytesNew = ZoneController.SendReceive.QueryDevice(CheckRemoteMIDStatus)
                 ' A local read timeout leaves ReturnValue unset, so the caller gets Nothing.
                 If ReadTimeOut Then Exit Do
-                If (Timer - TimeTimer > RemotePauseFactor * delayFactor) Then
+                If (DateAndTime.Timer - TimeTimer > RemotePauseFactor * delayFactor) Then
                     RemoteTimeOut = True
                     ReturnValue = New Byte(1) {}
                     ReturnValue(0) = RootCommand(0)
@@ -313,7 +313,7 @@ Public Class SendReceiveUSB
         DataBuffer = ""
         NumSeconds = 0.5
         Index = 0
-        EndTime = Timer
+        EndTime = DateAndTime.Timer
         RXBuffer(0) = 0
         Do
             Status = SI_CheckRXQueue(hUSBDevice, ByteCount, QueueStatus)
@@ -339,7 +339,7 @@ Public Class SendReceiveUSB
                 End If
             End If
             ' The 0.5 s limit runs from the start of the read, not from the last byte received.
-            If Timer - EndTime > NumSeconds Then
+            If DateAndTime.Timer - EndTime > NumSeconds Then
                 TimeOut = True
                 Exit Do
             End If

@@ -22,7 +22,7 @@ Public Class TestWizard
         OpenFileDialog1.ShowDialog()
         LogicFile = OpenFileDialog1.FileName
         TxtELBFile.Text = LogicFile
-        LogicBytes = LogicWizard.GetResource(LogicFile)
+        LogicBytes = LogicWizard(LogicFile)
         TxtTotalBytes.Text = (LogicBytes.GetUpperBound(0)).ToString
         ' GetUpperBound gives the last valid index, not the count. Capping the spinner there keeps
         ' every choice inside LogicBytes; for example, a 100-byte file gives a range of 0 to 99.

@@ -92,7 +92,7 @@ Public Class TrackLogicWizard
     ''' and InvalidDataException from parsing reach the caller. The previous array is zeroed before
     ''' it is replaced.
     ''' </summary>
-    Public ReadOnly Property LogicBytes(ByVal LogicFile As String) As Byte()
+    Default Public ReadOnly Property LogicBytes(ByVal LogicFile As String) As Byte()
 
         Get
             If Not m_LogicBytes Is Nothing Then

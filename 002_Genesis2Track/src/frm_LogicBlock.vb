@@ -37,7 +37,7 @@ Partial Public Class frm_LogicBlock
     ''' <summary>
     ''' Starts False on every new form, since nothing in the constructor changes it.
     ''' </summary>
-    Private Protect As Boolean = False
+    Public Protect As Boolean = False
 
     Public Sub New()
 
