@@ -9,7 +9,6 @@ using System.Windows.Media;
 using System.IO.Ports;
 using System.Threading;
 using System.Threading.Tasks;
-using PritaFen.Screens.Default;
 using PritaFen.Classes;
 using System.Windows.Input;
 using PritaFen.Screens.BLDCSettings;
@@ -25,7 +24,6 @@ using System.Net;
 using System.Management;
 using System.Windows.Automation.Peers;
 using System.Windows.Automation.Provider;
-using MahApps.Metro.Controls;
 
 namespace PritaFen
 {

@@ -62,6 +62,7 @@ Partial Class AdvancedTracking
         'ImageList1
         '
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.Images.AddRange(New Image() {New Bitmap(16, 16), New Bitmap(16, 16), New Bitmap(16, 16)})
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList1.Images.SetKeyName(0, "block00.bmp")
         Me.ImageList1.Images.SetKeyName(1, "block01.bmp")

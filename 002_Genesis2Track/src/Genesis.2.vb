@@ -371,11 +371,9 @@ Partial Public Class Genesis
             ' Cleared only on this path; after a preview start it stays True.
             GenesisFirstLoad = False
         Else
-            'No Zone Controller was found so set up the form as such.
+            ' GetWhoIsInfo has already set up the form as with no controller; the flag is reset so
+            ' later checks take the preview paths.
             ZoneController.ControllerConnected = False
-            ' A failed WhoIs is treated like no controller, and the flag is reset so later checks
-            ' take the preview paths.
-            NoControllerConnected()
 
         End If
 

@@ -727,7 +727,7 @@ Partial Public Class Genesis
 
     End Sub
 
-    Private Sub TrackingLogicToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TrackingLogicToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackingLogicToolStripMenuItem.Click
         ' Tracking logic opens only in edit mode.
         If (EditMode = False) Then
             Exit Sub
@@ -775,7 +775,7 @@ Partial Public Class Genesis
         End If
 
     End Sub
-    Private Sub lbl_ZoneLength_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lbl_ZoneLength_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_ZoneLength.DoubleClick
 
         ' The wizards open only in edit mode, so library changes never reach live monitor data.
         If (EditMode = False) Then
@@ -792,7 +792,7 @@ Partial Public Class Genesis
 
     End Sub
 
-    Private Sub lbl_Speed_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lbl_Speed_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_Speed.DoubleClick
 
         If (EditMode = False) Then
             Exit Sub
@@ -807,7 +807,7 @@ Partial Public Class Genesis
 
     End Sub
 
-    Private Sub lbl_DivertID_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lbl_DivertID_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_DivertID.DoubleClick
 
         If (EditMode = False) Then
             Exit Sub
@@ -822,7 +822,7 @@ Partial Public Class Genesis
 
     End Sub
 
-    Private Sub lbl_TrackFunction_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lbl_TrackFunction_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_TrackFunction.DoubleClick
 
         If (EditMode = False) Then
             Exit Sub
@@ -832,25 +832,25 @@ Partial Public Class Genesis
 
     End Sub
 
-    Private Sub TrackCloneUpToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TrackCloneUpToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackCloneUpToolStripButton.Click
         TrackCloneUpstream()
     End Sub
 
-    Private Sub TrackCloneDownToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TrackCloneDownToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackCloneDownToolStripButton.Click
         TrackCloneDownstream()
     End Sub
 
-    Private Sub TrackCloneBothToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TrackCloneBothToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackCloneBothToolStripButton.Click
         TrackCloneBothDirections()
     End Sub
 
-    Private Sub AdvancedSettingsMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AdvancedSettingsMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdvancedSettingsMenuItem.Click
         'copy monitor parameters to edit form so they can be compared 
         CopyParametersToEditController()
         AdvancedTracking.ShowDialog()
     End Sub
 
-    Private Sub SaveModelDefaultsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveModelDefaultsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveModelDefaultsToolStripMenuItem.Click
         SaveModelDefaults.ShowDialog()
     End Sub
 

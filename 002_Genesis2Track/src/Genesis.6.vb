@@ -11,7 +11,7 @@ Partial Public Class Genesis
     ''' Opens the shared logic editor unprotected. Every property that the timer view changes is
     ''' reset here, because the same form object keeps whatever the last opener set.
     ''' </summary>
-    Private Sub SpecialLogicToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SpecialLogicToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpecialLogicToolStripMenuItem.Click
         If EditMode = False Then Exit Sub
         frm_LogicBlock.AutoSize = True
         ' With AutoSize on, GrowOnly lets the form grow past 320x538 to fit its controls but never
@@ -32,13 +32,13 @@ Partial Public Class Genesis
 #End Region
 
 #Region "CLONE TRACKING"
-    Private Sub CloneTrackingUpstreamToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CloneTrackingUpstreamToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloneTrackingUpstreamToolStripMenuItem.Click
         TrackCloneUpstream()
     End Sub
-    Private Sub CloneTrackingDownstreamToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CloneTrackingDownstreamToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloneTrackingDownstreamToolStripMenuItem.Click
         TrackCloneDownstream()
     End Sub
-    Private Sub CloneTrackingBothDirectionsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CloneTrackingBothDirectionsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloneTrackingBothDirectionsToolStripMenuItem.Click
         TrackCloneBothDirections()
     End Sub
 #End Region
@@ -53,7 +53,7 @@ Partial Public Class Genesis
     ''' Opens the same form protected as the timer view. AutoSize is turned off so that the 320x200
     ''' size holds.
     ''' </summary>
-    Private Sub TimingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TimingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimingsToolStripMenuItem.Click
         If EditMode = False Then Exit Sub
         frm_LogicBlock.AutoSize = False
         frm_LogicBlock.AutoSizeMode = AutoSizeMode.GrowAndShrink

@@ -738,6 +738,7 @@ Partial Class Genesis
         'ImageList1
         '
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.Images.AddRange(New Image() {New Bitmap(16, 16), New Bitmap(16, 16)})
         Me.ImageList1.TransparentColor = System.Drawing.Color.Magenta
         Me.ImageList1.Images.SetKeyName(0, "ExpandImg.bmp")
         Me.ImageList1.Images.SetKeyName(1, "ContractImg.bmp")

@@ -1107,7 +1107,7 @@ ErrHandler:
     ''' <summary>
     ''' Same as the settings clones, but covering the tracking settings only.
     ''' </summary>
-    Private Sub TrackCloneUpstream()
+    Friend Sub TrackCloneUpstream()
         Dim Response As DialogResult
 
         Response = MessageBox.Show("This will replace the tracking settings in all controllers" + Chr(13) + Chr(10) + _
@@ -1123,7 +1123,7 @@ ErrHandler:
 
 
     End Sub
-    Private Sub TrackCloneDownstream()
+    Friend Sub TrackCloneDownstream()
         Dim Response As DialogResult
 
         Response = MessageBox.Show("This will replace the tracking settings in all controllers" + Chr(13) + Chr(10) + _
@@ -1137,7 +1137,7 @@ ErrHandler:
         End If
     End Sub
 
-    Private Sub TrackCloneBothDirections()
+    Friend Sub TrackCloneBothDirections()
         Dim Response As DialogResult
 
         Response = MessageBox.Show("This will replace the tracking settings in all controllers" + Chr(13) + Chr(10) + _

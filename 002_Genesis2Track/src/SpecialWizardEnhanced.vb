@@ -5,6 +5,10 @@ Public Class SpecialWizardEnhanced
     ''' </summary>
     Dim UsedLocations As Integer
     Dim LoadingZoneLoaded As Boolean = False
+    ''' <summary>
+    ''' Logic index of each entry of lstAvailableFunctions, which skips hidden entries.
+    ''' </summary>
+    Dim FunctionNumber As New List(Of Integer)
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.Dispose()
     End Sub
@@ -19,6 +23,7 @@ Public Class SpecialWizardEnhanced
         For i = 0 To Genesis.LogicMethods.LogicTitle.GetUpperBound(0) - 1 'Populate Available Functions
             If Genesis.LogicMethods.IsInvisible(i) = False And Genesis.LogicMethods.LogicTitle(i) <> "Empty" Then
                 lstAvailableFunctions.Items.Add(Genesis.LogicMethods.LogicTitle(i) & " (" & Genesis.LogicMethods.NumberOfBlocks(i) & ")")
+                FunctionNumber.Add(i)
             End If
         Next
         i = 0
@@ -40,7 +45,7 @@ Public Class SpecialWizardEnhanced
     End Sub
 
     Private Sub lstAvailableFunctions_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstAvailableFunctions.SelectedIndexChanged
-        lblDescription.Text = Genesis.LogicMethods.LogicDescription(lstAvailableFunctions.SelectedIndex + 1)
+        If lstAvailableFunctions.SelectedIndex >= 0 Then lblDescription.Text = Genesis.LogicMethods.LogicDescription(FunctionNumber(lstAvailableFunctions.SelectedIndex))
     End Sub
 
     Private Sub btnAddFunction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddFunction.Click
@@ -82,6 +87,7 @@ Public Class SpecialWizardEnhanced
 
     Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.Click
         lstAvailableFunctions.Items.Clear()
+        FunctionNumber.Clear()
         Dim i As Integer
         For i = 0 To lstUsedFunctions.Items.Count - 1
             ' Dropping the last four characters strips " (N)" and leaves the bare title, e.g.
@@ -89,6 +95,7 @@ Public Class SpecialWizardEnhanced
             ' btnContinue_Click to match.
             If Mid(lstUsedFunctions.Items(i), 1, Len(lstUsedFunctions.Items(i)) - 4) <> "Loading Zone" Then
                 lstAvailableFunctions.Items.Add(Mid(lstUsedFunctions.Items(i), 1, Len(lstUsedFunctions.Items(i)) - 4))
+                FunctionNumber.Add(Math.Max(0, Array.IndexOf(Genesis.LogicMethods.LogicTitle, lstAvailableFunctions.Items(lstAvailableFunctions.Items.Count - 1))))
             End If
         Next
         lstUsedFunctions.Visible = False

@@ -4,6 +4,10 @@ Public Class SpecialWizardTracking
     ''' 0 and 3 and enable or disable their buttons to match.
     ''' </summary>
     Private UsedLocations As Integer
+    ''' <summary>
+    ''' Logic index of each entry of lstAvailableFunctions, which skips hidden entries.
+    ''' </summary>
+    Private FunctionNumber As New List(Of Integer)
 
     'Allows the user to cancel the wizard
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
@@ -30,6 +34,7 @@ Public Class SpecialWizardTracking
                 ' The " (n)" suffix is not only for display. The add, remove and next handlers
                 ' parse it or strip it by position.
                 lstAvailableFunctions.Items.Add(Genesis.TrackLogicMethods.LogicTitle(i) & " (" & Genesis.TrackLogicMethods.NumberOfBlocks(i) & ")")
+                FunctionNumber.Add(i)
             End If
         Next
 
@@ -60,7 +65,7 @@ Public Class SpecialWizardTracking
 
     'Returns the description of the options selected
     Private Sub lstAvailableFunctions_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstAvailableFunctions.SelectedIndexChanged
-        lblDescription.Text = Genesis.TrackLogicMethods.LogicDescription(lstAvailableFunctions.SelectedIndex + 1)
+        If lstAvailableFunctions.SelectedIndex >= 0 Then lblDescription.Text = Genesis.TrackLogicMethods.LogicDescription(FunctionNumber(lstAvailableFunctions.SelectedIndex))
     End Sub
 
     'Adds a function from the Available Tracking functions to the Current Tracking functions
@@ -124,11 +129,13 @@ Public Class SpecialWizardTracking
         'The name without the number of blocks is transferred only
         Dim i As Integer
         lstAvailableFunctions.Items.Clear()
+        FunctionNumber.Clear()
         For i = 0 To lstUsedFunctions.Items.Count - 1
             ' Dropping the last four characters removes " (n)", so "Title (2)" becomes "Title".
             ' The continue step matches this bare name against LogicTitle, and the match fails if
             ' a count ever has two digits.
             lstAvailableFunctions.Items.Add(Mid(lstUsedFunctions.Items.Item(i), 1, Len(lstUsedFunctions.Items.Item(i)) - 4))
+            FunctionNumber.Add(Math.Max(0, Array.IndexOf(Genesis.TrackLogicMethods.LogicTitle, lstAvailableFunctions.Items(i))))
         Next
         'The controls are refilled
         lstUsedFunctions.Visible = False
@@ -172,7 +179,7 @@ Public Class SpecialWizardTracking
             'If text is continue, the tracking wizard is opened
             Dim LineNumber As Integer
             For LineNumber = 0 To lstAvailableFunctions.Items.Count - 1
-                For i = 1 To Genesis.LogicMethods.NumberOfFiles - 1
+                For i = 1 To Genesis.TrackLogicMethods.NumberOfFiles
                     If lstAvailableFunctions.Items(LineNumber) = Genesis.TrackLogicMethods.LogicTitle(i) Then
                         WizardTrack.Add = My.Application.Info.DirectoryPath + "\logic\Tracking\" + Genesis.TrackLogicMethods.LogicFilename(i)
                         ' The search stops at the first matching title, so each selected function

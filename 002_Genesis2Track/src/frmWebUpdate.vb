@@ -252,7 +252,7 @@ done:
     End Function
 
     '[UPDATE]
-    Const base_url As String = "http://updates.example/"
+    ReadOnly base_url As String = My.Settings.UpdateHost
 
     'VAR DECLARES
     Dim data As String
@@ -266,7 +266,7 @@ done:
 
         Dim updateClient As New System.Net.WebClient
 
-        Return updateClient.DownloadString("http://updates.example/update_list2.txt")
+        Return updateClient.DownloadString(sURL)
 
         Exit Function
 Err_Handler:

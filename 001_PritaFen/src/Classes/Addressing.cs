@@ -1,4 +1,3 @@
-using PritaFen.Pages;
 using PritaFen.Windows;
 using System.Windows;
 using System.Windows.Automation;

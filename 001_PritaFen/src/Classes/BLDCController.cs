@@ -1,12 +1,11 @@
 using PritaFen.Classes.BLDCModels;
-using MahApps.Metro.Controls;
 using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.Diagnostics;
 using System.Text;
 using System.Threading;
-using ZoneController;
+using static PritaFen.Classes.ZoneController;
 using System.IO.Ports;
 using System.Runtime.CompilerServices;
 using System.Windows;

@@ -1,7 +1,5 @@
 using PritaFen.Classes;
-using PritaFen.Pages;
 using PritaFen.Windows;
-using MahApps.Metro.Controls;
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -358,7 +356,7 @@ namespace PritaFen.Classes
 
             var zoneInfo = MainWindow.systemMap.DzcZonesInformation.Where(zone => zone.DzcId == dzcId).First();
 
-            var isWhoIs = MainWindow.dualZoneController.GetDZCWhoIs(MainWindow.channel, zoneInfo.ZoneAAddress, MainWindow.systemMap.ConnectedDZCId, readUserPartNumber: false);
+            var isWhoIs = MainWindow.dualZoneController.GetDZCWhoIs(MainWindow.channel, zoneInfo.ZoneAAddress, MainWindow.systemMap.ConnectedDZCId, queryLinkStatus: false);
             // When the WhoIs query fails this buffer stays all zero, the same bytes the backup
             // writes when its own query fails.
             var whoIsResponse = new byte[69];
@@ -544,7 +542,7 @@ namespace PritaFen.Classes
             Report report = new Report();
             report.DzcId = zoneInfo.DzcId;
 
-            var isWhoIs = MainWindow.dualZoneController.GetDZCWhoIs(MainWindow.channel, zoneInfo.ZoneAAddress, MainWindow.systemMap.ConnectedDZCId, readUserPartNumber: false);
+            var isWhoIs = MainWindow.dualZoneController.GetDZCWhoIs(MainWindow.channel, zoneInfo.ZoneAAddress, MainWindow.systemMap.ConnectedDZCId, queryLinkStatus: false);
             // The name DZC_<id>.ezlbak is the pattern RestoreConfigurations searches for.
             var path1 = "\\DZC_" + zoneInfo.DzcId.ToString() + ".ezlbak";
             if (isWhoIs)

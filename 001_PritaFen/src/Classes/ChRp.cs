@@ -1,6 +1,5 @@
 namespace PritaFen.Classes
 {
-    using PritaFen.Views;
     using System;
     using System.Collections.Generic;
     using System.IO.Ports;
@@ -180,7 +179,7 @@ namespace PritaFen.Classes
 
                 // For a DZC the joins are skipped, so the threads may still be finishing when the
                 // port closes.
-                if (!PritaFen.Views.MainWindow.controllerIsDZC)
+                if (!PritaFen.MainWindow.controllerIsDZC)
                 {
                     this.rcvdThrd.Join();    // wait for the receive thread to close
                     this.procprotoThrd.Join();   // wait for the protocol thread to close
@@ -259,7 +258,7 @@ namespace PritaFen.Classes
                 if (ZoneController.SendReceive.AdapterIsUSB)
                 {
                     // Open device driver
-                    ZoneController.SendReceive.OpenUSB();
+                    ZoneController.SendReceive.OpenCom();
                 }
 
                 int Counter = 0;
@@ -297,7 +296,7 @@ namespace PritaFen.Classes
                             Thread.Sleep(0);
 
                             sendResult = true;
-                            if (!PritaFen.Views.MainWindow.controllerIsDZC)
+                            if (!PritaFen.MainWindow.controllerIsDZC)
                             {
                                 Thread.Sleep(0);
                             }
@@ -311,7 +310,7 @@ namespace PritaFen.Classes
                                 sp.Write(TxData, 0, (int)Length);
                                 Thread.Sleep(0);
                                 sendResult = true;
-                                if (!PritaFen.Views.MainWindow.controllerIsDZC)
+                                if (!PritaFen.MainWindow.controllerIsDZC)
                                 {
                                     Thread.Sleep(0);
                                 }
@@ -558,7 +557,7 @@ namespace PritaFen.Classes
             isMsgDone = false;
             isMsgOK = false;
 
-            if (PritaFen.Views.MainWindow.controllerIsDZC)
+            if (PritaFen.MainWindow.controllerIsDZC)
             {
                 buf.Clear();    // Clear byte buffers dirtied from stream reception.
 

@@ -1,6 +1,5 @@
 namespace PritaFen.Classes
 {
-    using PritaFen.Views;
 
     public class CompareControllerInstances
     {

@@ -143,6 +143,14 @@ namespace PritaFen.Classes
         public int[] DivertID { get { return m_DivertID; } set { m_DivertID = value; } }
 
         /// <summary>
+        /// The index of each route's ID in DivertID.
+        /// </summary>
+        public enum IORoute
+        {
+            Down0, Down1, Down2, Up0
+        }
+
+        /// <summary>
         /// Returns the IOP Modes of the controller.
         /// </summary>
         public int IOPOperationMode { get { return m_IOPOperationMode; } set { m_IOPOperationMode = (byte)value; } }

@@ -417,10 +417,10 @@ namespace PritaFen.Classes
             string zoneKillModeString = string.Empty;
             switch (zoneKillMode)
             {
-                case Zone_Kill_Type_e.Zone_Kill_Disabled:
+                case Zone_Kill_Type_e.Standard_Mode:
                     zoneKillModeString = "Disabled";
                     break;
-                case Zone_Kill_Type_e.Zone_Kill_Active:
+                case Zone_Kill_Type_e.Timed_Mode:
                     zoneKillModeString = "Active Kill";
                     break;
                 default:
@@ -437,11 +437,11 @@ namespace PritaFen.Classes
         /// <returns>The string representing the Singulation Mode</returns>
         public string GetSingulationModeString(Singulation_Edge_Type_e singulationMode)
         {
-            // Only Trailing_Edge is matched; any other value reads as "Leading Edge".
+            // Only Trailing_Edge_Singulation is matched; any other value reads as "Leading Edge".
             string singulationModeString = string.Empty;
             switch (singulationMode)
             {
-                case Singulation_Edge_Type_e.Trailing_Edge:
+                case Singulation_Edge_Type_e.Trailing_Edge_Singulation:
                     singulationModeString = "Trailing Edge";
                     break;
                 default:
@@ -486,7 +486,7 @@ namespace PritaFen.Classes
             string swapLogicString = string.Empty;
             switch (swapLogic)
             {
-                case ACE_Swap_Logic_Type_e.ACE_Swap_Logic_Type_Normal:
+                case ACE_Swap_Logic_Type_e.Normal:
                     swapLogicString = "Normal - A/B";
                     break;
                 default:
@@ -503,11 +503,11 @@ namespace PritaFen.Classes
         /// <returns>The string representing the ACE Default Product Flow</returns>
         public string GetDefaultProductFlowString(Inverted_Type_e productFlow)
         {
-            // Only Inverted_Type_Normal is "Normal"; every other value reads as "Inverted".
+            // Only Normal is "Normal"; every other value reads as "Inverted".
             string productFlowString = string.Empty;
             switch (productFlow)
             {
-                case Inverted_Type_e.Inverted_Type_Normal:
+                case Inverted_Type_e.Normal:
                     productFlowString = "Normal";
                     break;
                 default:
@@ -668,7 +668,7 @@ namespace PritaFen.Classes
             if (zoneControlString != "Disabled")
             {
                 //Normal polarity is NO
-                if (polarity == Inverted_Type_e.Inverted_Type_Normal)
+                if (polarity == Inverted_Type_e.Normal)
                     zoneControlString += " (Normal)";
                 //Inverted polarity is NC
                 else
@@ -785,7 +785,7 @@ namespace PritaFen.Classes
         {
             // Only Coast is matched; every other value reads as "Dynamic Mode".
             string brakeModeString = "";
-            if (brake_mode == BLDCModels.Motor_Brake_Mode_e.Coast)
+            if (brake_mode == BLDCModels.Motor_Brake_Mode_e.Brake_Mode_Coast)
                 brakeModeString = "Coast Mode";
             else
                 brakeModeString = "Dynamic Mode";
@@ -801,7 +801,7 @@ namespace PritaFen.Classes
         {
             // Only No_Hold is matched; every other value reads as "Zero Motion".
             string holdModeString = "";
-            if (hold_mode == BLDCModels.Motor_Hold_Mode_e.No_Hold)
+            if (hold_mode == BLDCModels.Motor_Hold_Mode_e.Hold_Mode_No_Hold)
                 holdModeString = "No Hold";
             else
                 holdModeString = "Zero Motion";

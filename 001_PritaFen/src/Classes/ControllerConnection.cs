@@ -1,6 +1,7 @@
 using PritaFen.Screens;
 using System;
 using System.IO.Ports;
+using Genesis2Track;
 
 namespace PritaFen.Classes
 {

@@ -176,12 +176,10 @@ namespace PritaFen.Classes
                 long TransmitOutPol = configurationView.TransOutPolarity;
                 long BlockedStoppedPol = configurationView.BlockedStoppedPolarity;
                 long LogicOutPol = configurationView.LogicOutPolarity;
-                long IOP = configurationView.IOP;
                 double Down0ID = Convert.ToDouble(configurationView.DivertID[(int)Configuration.IORoute.Down0]);
                 double Down1ID = Convert.ToDouble(configurationView.DivertID[(int)Configuration.IORoute.Down1]);
                 double Down2ID = Convert.ToDouble(configurationView.DivertID[(int)Configuration.IORoute.Down2]);
                 double Up0ID = Convert.ToDouble(configurationView.DivertID[(int)Configuration.IORoute.Up0]);
-                long PtpFw5SS = configurationView.AppCodeByte;
 
                 Configuration myzoneControllerconfig = MainWindow.MyZoneController.Configuration;
 
@@ -350,7 +348,7 @@ namespace PritaFen.Classes
                 byte[] outDelay = null;
                 byte[] outState = null;
                 byte[] flags = null;
-                byte[] timer = null;
+                int[] timer = null;
 
                 G3Parameters g3params;
                 

@@ -6,7 +6,7 @@ namespace PritaFen.Classes
     /// Packs the five logic blocks of a logic block object into a fixed 69-byte command packet for
     /// a dual-zone controller module.
     /// </summary>
-    public class DualZoneController
+    public partial class DualZoneController
     {
         /// <summary>
         /// Writes into TxData in place and never replaces the array reference. TxData must hold at

@@ -1,5 +1,4 @@
 using PritaFen.Classes.BLDCModels;
-using PritaFen.RS485Communications;
 using Microsoft.Win32;
 using System;
 using System.IO;

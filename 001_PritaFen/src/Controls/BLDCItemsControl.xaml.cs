@@ -1,7 +1,6 @@
 using PritaFen.Classes;
 using PritaFen.Classes.BLDCModels;
 using PritaFen.Screens.BLDCSettings;
-using PritaFen.Screens.IO_Controller;
 using System;
 using System.Windows;
 using System.Windows.Controls;

@@ -1,7 +1,5 @@
 using CsvHelper;
 using PritaFen.Classes;
-using PritaFen.CustomWindows;
-using PritaFen.Screens.Configuration;
 using System;
 using System.Windows;
 using System.Windows.Controls;
@@ -487,19 +485,19 @@ namespace PritaFen.Controls
                 paramObject = MainWindow.dualZoneController.Offline_Module_Parameter_Object;
             }
 
-            if (paramObject.Standard_Logic_Block_1.Logic_ID != Dual_Zone_Logic_Stations.NONE)
+            if (paramObject.Standard_Logic_Block_1.Logic_ID != Logic_Block_Function_e.No_Function)
             {
                 numberExtended += 1;
             }
-            if (paramObject.Standard_Logic_Block_2.Logic_ID != Dual_Zone_Logic_Stations.NONE)
+            if (paramObject.Standard_Logic_Block_2.Logic_ID != Logic_Block_Function_e.No_Function)
             {
                 numberExtended += 1;
             }
-            if (paramObject.Standard_Logic_Block_3.Logic_ID != Dual_Zone_Logic_Stations.NONE)
+            if (paramObject.Standard_Logic_Block_3.Logic_ID != Logic_Block_Function_e.No_Function)
             {
                 numberExtended += 1;
             }
-            if (paramObject.Standard_Logic_Block_4.Logic_ID != Dual_Zone_Logic_Stations.NONE)
+            if (paramObject.Standard_Logic_Block_4.Logic_ID != Logic_Block_Function_e.No_Function)
             {
                 numberExtended += 1;
             }

@@ -1,4 +1,3 @@
-using PritaFen.Behaviors;
 using PritaFen.Classes;
 using PritaFen.Screens.SWDParameters;
 using System;

@@ -1,5 +1,4 @@
 using PritaFen.Classes;
-using MahApps.Metro.Controls.Dialogs;
 using System;
 using System.Windows;
 using System.Windows.Controls;

@@ -1,5 +1,4 @@
 using System.Windows;
-using MahApps.Metro.Controls.Dialogs;
 
 namespace PritaFen.Classes.BLDCModels
 {

@@ -12,7 +12,6 @@ using System.Threading.Tasks;
 
 //My References
 using PritaFen.Classes;
-using MahApps.Metro.Controls.Dialogs;
 
 namespace PritaFen.Screens.BLDCSettings
 {

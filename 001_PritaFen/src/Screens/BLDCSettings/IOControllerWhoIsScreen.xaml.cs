@@ -1,5 +1,4 @@
 using PritaFen.Classes.BLDCModels;
-using PritaFen.Properties;
 using System;
 using System.Windows;
 using System.Windows.Controls;
@@ -124,7 +123,7 @@ namespace PritaFen.Screens.BLDCSettings
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, nameof(ZoneStatusMonitorDZCScreen), " ", ex.Message, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, nameof(IOControllerWhoIsScreen), " ", ex.Message, DateTime.Now.ToString());
             }
             finally
             {

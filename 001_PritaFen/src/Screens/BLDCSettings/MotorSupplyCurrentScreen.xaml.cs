@@ -1,4 +1,3 @@
-using PritaFen.Properties;
 using System;
 using System.Windows;
 using System.Windows.Controls;

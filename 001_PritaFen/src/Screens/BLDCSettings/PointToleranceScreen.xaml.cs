@@ -1,5 +1,4 @@
 using PritaFen.Classes.BLDCModels;
-using PritaFen.Properties;
 using System;
 using System.Windows;
 using System.Windows.Controls;

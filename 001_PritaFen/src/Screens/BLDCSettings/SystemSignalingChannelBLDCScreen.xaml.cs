@@ -1,5 +1,4 @@
 #pragma warning disable CS0108, CS0105, CS0067
-using MahApps.Metro.Controls;
 using System;
 using System.Windows;
 using System.Windows.Controls;

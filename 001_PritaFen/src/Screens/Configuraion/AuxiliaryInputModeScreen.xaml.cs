@@ -1,6 +1,5 @@
 using System;
 using PritaFen.Classes;
-using PritaFen.Screens.TechOnly;
 using System.Windows;
 using System.Windows.Input;
 using System.Windows.Controls;

@@ -1,5 +1,4 @@
 using PritaFen.Classes;
-using PritaFen.Screens.TechOnly;
 using System;
 using System.Windows;
 using System.Windows.Input;

@@ -1,4 +1,3 @@
-using PritaFen.Classes.LogicClasses;
 using System;
 using System.Windows;
 using System.Windows.Controls;

@@ -161,7 +161,7 @@ namespace PritaFen.Screens.Configuraion
                 {
                     settingsButton.Foreground = new SolidColorBrush(Color.FromArgb(255, 28, 28, 28));
                 }
-                reflexOperation = (int)Smart_PR_Type_e.SMART_PR_TYPE_G3;
+                reflexOperation = (int)Smart_PR_Type_e.PR_Type_G3;
             }
             catch (Exception ex)
             {
@@ -179,7 +179,7 @@ namespace PritaFen.Screens.Configuraion
                 {
                     settingsButton.Foreground = new SolidColorBrush(Color.FromArgb(255, 28, 28, 28));
                 }
-                reflexOperation = (int)Smart_PR_Type_e.SMART_PR_TYPE_G4_SIGNAL;
+                reflexOperation = (int)Smart_PR_Type_e.PR_Type_G4;
             }
             catch (Exception ex)
             {
@@ -196,7 +196,7 @@ namespace PritaFen.Screens.Configuraion
                 {
                     settingsButton.Foreground = new SolidColorBrush(Color.FromArgb(255, 28, 28, 28));
                 }
-                reflexOperation = (int)Smart_PR_Type_e.SMART_PR_TYPE_G4_ALIGNMENT;
+                reflexOperation = (int)Smart_PR_Type_e.PR_Type_Align;
             }
             catch (Exception ex)
             {
@@ -215,11 +215,11 @@ namespace PritaFen.Screens.Configuraion
             // field.
             switch (reflexOperation)
             {
-                case (int)Smart_PR_Type_e.SMART_PR_TYPE_G3:
+                case (int)Smart_PR_Type_e.PR_Type_G3:
                     colorButtons(g3CompatibleBtn); break;
-                case (int)Smart_PR_Type_e.SMART_PR_TYPE_G4_SIGNAL:
+                case (int)Smart_PR_Type_e.PR_Type_G4:
                     colorButtons(g4SignalBtn); break;
-                case (int)Smart_PR_Type_e.SMART_PR_TYPE_G4_ALIGNMENT:
+                case (int)Smart_PR_Type_e.PR_Type_Align:
                     colorButtons(g4AlignmentBtn); break;
                 default:
                     // An unknown mode leaves all three buttons grey and does not clear buttonName.

@@ -252,12 +252,12 @@ namespace PritaFen.Screens.Configuraion
                 {
                     ColorSensor2();
                 }
-                // Check whether the sensorConfiguration have the value of 2
+                // Check whether the sensorConfiguration have the value of 3
                 else if (sensorConfiguration == (int)SensorConfigurationState.Sensor12)
                 {
                     ColorSensor1and2();
                 }
-                // Check whether the sensorConfiguration have the value of 3
+                // Check whether the sensorConfiguration have the value of 2
                 else if (sensorConfiguration == (int)SensorConfigurationState.Sensor1Or2)
                 {
                     ColorSensor1or2();

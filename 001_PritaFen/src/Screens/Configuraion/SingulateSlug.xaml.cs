@@ -6,14 +6,9 @@ using System.Windows.Input;
 using System.Windows.Media;
 using System.Threading;
 using PritaFen.Classes;
-using MahApps.Metro.Controls;
-using static PritaFen.Classes.SAI_Communication;
 using System.Windows.Media.Media3D;
-using static PritaFen.DeviceInfo;
 using static PritaFen.MainWindow;
 using System.Windows.Media.Effects;
-using ToastNotifications.Messages;
-using ToastNotifications.Messages.Information;
 
 namespace PritaFen.Screens.Configuraion
 {

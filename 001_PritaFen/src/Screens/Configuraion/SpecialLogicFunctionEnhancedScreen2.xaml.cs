@@ -1,6 +1,3 @@
-using PritaFen.Localization;
-using PritaFen.Messages.Messages;
-using FileHandling.LogFile;
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -13,9 +10,7 @@ using System.Windows.Navigation;
 using System.Windows.Shapes;
 using System.Xml.Linq;
 using System.Text.RegularExpressions;
-using ToastNotifications.Lifetime;
 using PritaFen.Classes;
-using PritaFen.Themes;
 using System.Windows.Threading;
 
 namespace PritaFen.Screens.Configuraion

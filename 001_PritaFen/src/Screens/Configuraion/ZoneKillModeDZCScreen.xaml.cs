@@ -170,7 +170,7 @@ namespace PritaFen.Screens.Configuraion
                             // source to eCSS_SCS_ZONE_KILL with Normal polarity unless it is
                             // already that source. Choosing Active Kill or Active Run leaves the
                             // source as it is.
-                            if (MainWindow.dualZoneController.Module_Parameter_Object.Zone_Kill_Mode == Zone_Kill_Type_e.Disabled
+                            if (MainWindow.dualZoneController.Module_Parameter_Object.Zone_Kill_Mode == Zone_Kill_Type_e.Standard_Mode
                             && MainWindow.dualZoneController.Module_Configuration_Object.ZCS_Zone_Kill_Source != Control_Signal_Source_e.eCSS_SCS_ZONE_KILL)
                             {
                                 MainWindow.dualZoneController.Module_Configuration_Object.ZCS_Zone_Kill_Source = Control_Signal_Source_e.eCSS_SCS_ZONE_KILL;
@@ -203,7 +203,7 @@ namespace PritaFen.Screens.Configuraion
                     MainWindow.dualZoneController.Offline_Module_Parameter_Object.Zone_Kill_Mode = (Zone_Kill_Type_e)dzcZoneKillMode;
                     // The offline copy follows the same rule as the connected path: Disabled
                     // forces the offline kill source to eCSS_SCS_ZONE_KILL with Normal polarity.
-                    if (MainWindow.dualZoneController.Offline_Module_Parameter_Object.Zone_Kill_Mode == Zone_Kill_Type_e.Disabled
+                    if (MainWindow.dualZoneController.Offline_Module_Parameter_Object.Zone_Kill_Mode == Zone_Kill_Type_e.Standard_Mode
                         && MainWindow.dualZoneController.Offline_Module_Configuration_Object.ZCS_Zone_Kill_Source != Control_Signal_Source_e.eCSS_SCS_ZONE_KILL)
                     {
                         MainWindow.dualZoneController.Offline_Module_Configuration_Object.ZCS_Zone_Kill_Source = Control_Signal_Source_e.eCSS_SCS_ZONE_KILL;

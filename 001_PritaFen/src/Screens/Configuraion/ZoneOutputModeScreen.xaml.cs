@@ -1,9 +1,6 @@
-using MahApps.Metro.Controls;
 using System;
 using System.Windows.Controls;
 using System.Windows.Input;
-using ToastNotifications.Position;
-using ToastNotifications.Messages;
 using PritaFen.Classes;
 using System.Windows.Media;
 using System.Windows;

@@ -10,7 +10,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
 using System.Windows.Media.Imaging;
-using ToastNotifications.Messages;
 
 namespace PritaFen.Screens.Controller
 {
@@ -1251,7 +1250,7 @@ namespace PritaFen.Screens.Controller
                     Mouse.OverrideCursor = Cursors.Arrow;
                     if(WindowDialogBox.ShowDialogBox("File saved successfully. Do you want to open it?"))
                     {
-                        if (File.Exists(saveFileDialog.FileName))
+                        if (System.IO.File.Exists(saveFileDialog.FileName))
                             System.Diagnostics.Process.Start(saveFileDialog.FileName);
                     }
                 }

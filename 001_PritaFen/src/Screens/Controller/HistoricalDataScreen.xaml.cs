@@ -10,7 +10,6 @@ using System.Data.SqlClient;
 using System.IO;
 using Microsoft.Win32;
 using System.Windows.Input;
-using PritaFen.ApplicationLog;
 using System.Threading;
 using System.Net.Mail;
 #endregion

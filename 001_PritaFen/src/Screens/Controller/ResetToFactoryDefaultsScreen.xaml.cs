@@ -1,5 +1,4 @@
 using PritaFen.Screens.Help;
-using PritaFen.Screens.Logging;
 using PritaFen.Classes;
 using System;
 using System.Threading;

@@ -554,7 +554,7 @@ namespace PritaFen.Screens.Controller
                         PngBitmapEncoder png = new PngBitmapEncoder();
                         png.Frames.Add(BitmapFrame.Create(rtb));
                         // File.Create replaces any existing file at the chosen path.
-                        using (Stream stm = File.Create(saveFileName))
+                        using (Stream stm = System.IO.File.Create(saveFileName))
                         {
                             png.Save(stm);
                         }
@@ -569,7 +569,7 @@ namespace PritaFen.Screens.Controller
                     bool sttus = (bool)WindowDialogBox.ShowDialogBox("File saved successfully. Do you want to open it?");
                     // Process.Start opens the file with its associated application, and only if it
                     // still exists.
-                    if (sttus == true && File.Exists(dlg.FileName))
+                    if (sttus == true && System.IO.File.Exists(dlg.FileName))
                     {
                         Process.Start(dlg.FileName);
                     }

@@ -9,7 +9,6 @@ using System.ComponentModel;
 using System.Threading;
 using PritaFen.Classes;
 using ToastNotifications;
-using ToastNotifications.Messages;
 using System.Windows.Threading;
 using PritaFen.Controls;
 using PritaFen.Screens.BLDCSettings;

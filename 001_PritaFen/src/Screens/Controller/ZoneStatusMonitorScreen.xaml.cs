@@ -1,7 +1,6 @@
 using PritaFen.Classes;
 using PritaFen.Controls;
 using PritaFen.Screens.Enhanced;
-using MahApps.Metro.Controls;
 using System;
 using System.ComponentModel;
 using System.Threading.Tasks;

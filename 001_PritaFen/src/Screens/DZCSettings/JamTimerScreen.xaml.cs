@@ -1,4 +1,3 @@
-using PritaFen.Screens.OverlayForms;
 using System;
 using System.Windows;
 using System.Windows.Controls;
@@ -9,9 +8,7 @@ using System.Windows.Automation.Peers;
 using System.Windows.Automation.Provider;
 using System.Text.RegularExpressions;
 using System.Security.AccessControl;
-using ToastNotifications.Messages;
 using static System.Windows.Forms.DataFormats;
-using PritaFen.Classes.DAO;
 using System.Threading;
 using Microsoft.Win32;
 using System.Windows.Threading;

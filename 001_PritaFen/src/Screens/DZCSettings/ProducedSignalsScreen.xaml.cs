@@ -85,7 +85,7 @@ namespace PritaFen.Screens.DZCSettings
                 // Any failure while building the page, including a main window that is not a
                 // MainWindow, is only logged. The page still appears with whatever was filled
                 // before the exception.
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "ProducedSignalsScreen", " ", ex.Message, System.DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "ProducedSignalsScreen", " ", ex.Message, System.DateTime.Now.ToString());
             }
             finally
             {
@@ -146,7 +146,7 @@ namespace PritaFen.Screens.DZCSettings
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "Cancel_Click - ProducedSignalsScreen", " ", ex.Message, System.DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "Cancel_Click - ProducedSignalsScreen", " ", ex.Message, System.DateTime.Now.ToString());
             }
             finally
             {
@@ -253,7 +253,7 @@ namespace PritaFen.Screens.DZCSettings
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "Save_Click - ProducedSignalsScreen", " ", ex.Message, System.DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "Save_Click - ProducedSignalsScreen", " ", ex.Message, System.DateTime.Now.ToString());
             }
             finally
             {

@@ -54,7 +54,7 @@ namespace PritaFen.Screens.DZCSettings
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "ReverseOperationScreen", " ", ex.Message, System.DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "ReverseOperationScreen", " ", ex.Message, System.DateTime.Now.ToString());
             }
             finally
             {
@@ -143,7 +143,7 @@ namespace PritaFen.Screens.DZCSettings
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "ReverseOperation_Click - ReverseOperationScreen", " ", ex.Message, System.DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "ReverseOperation_Click - ReverseOperationScreen", " ", ex.Message, System.DateTime.Now.ToString());
             }
         }
 
@@ -179,7 +179,7 @@ namespace PritaFen.Screens.DZCSettings
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "Cancel_Click - ReverseOperationScreen", " ", ex.Message, System.DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "Cancel_Click - ReverseOperationScreen", " ", ex.Message, System.DateTime.Now.ToString());
             }
             finally
             {
@@ -251,7 +251,7 @@ namespace PritaFen.Screens.DZCSettings
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "Save_Click - ReverseOperationScreen", " ", ex.Message, System.DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "Save_Click - ReverseOperationScreen", " ", ex.Message, System.DateTime.Now.ToString());
             }
             finally
             {
@@ -283,7 +283,7 @@ namespace PritaFen.Screens.DZCSettings
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "ButtonMouseEnter - SWDParameterProtectScreen", " ", ex.Message, System.DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "ButtonMouseEnter - SWDParameterProtectScreen", " ", ex.Message, System.DateTime.Now.ToString());
             }
         }
 
@@ -320,7 +320,7 @@ namespace PritaFen.Screens.DZCSettings
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "ButtonMouseLeave - SWDParameterProtectScreen", " ", ex.Message, System.DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "ButtonMouseLeave - SWDParameterProtectScreen", " ", ex.Message, System.DateTime.Now.ToString());
             }
         }
     }

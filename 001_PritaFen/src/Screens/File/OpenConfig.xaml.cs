@@ -1,7 +1,6 @@
 using PritaFen.Classes;
 using PritaFen.Classes.BLDCModels;
 using PritaFen.Controls;
-using PritaFen.Helpers;
 using PritaFen.Windows;
 using System;
 using System.Threading;

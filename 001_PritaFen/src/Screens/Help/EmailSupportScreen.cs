@@ -67,14 +67,14 @@ namespace PritaFen.Screens.Help
 				EmailClient emailClient = new EmailClient();
 				// Each file is attached only if it exists. With neither file present, the e-mail
 				// still opens with no attachments.
-				if (File.Exists(fileName))
+				if (System.IO.File.Exists(fileName))
 				{
 					emailClient.AddAttachment(Path.Combine(new string[]
 					{
 						fileName
 					}));
 				}
-				if (File.Exists(text))
+				if (System.IO.File.Exists(text))
 				{
 					emailClient.AddAttachment(Path.Combine(new string[]
 					{
@@ -126,7 +126,7 @@ namespace PritaFen.Screens.Help
 					if (files[i].Contains("DiagnosticReport"))
 					{
 						// files[i] is already a full path, so Path.Combine returns it unchanged.
-						File.Delete(Path.Combine(text, files[i]));
+						System.IO.File.Delete(Path.Combine(text, files[i]));
 					}
 				}
 			}

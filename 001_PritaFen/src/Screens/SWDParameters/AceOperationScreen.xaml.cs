@@ -62,7 +62,7 @@ namespace PritaFen.Screens.SWDParameters
             {
                 // The exception is logged and swallowed, so the page still appears, possibly with
                 // no button highlighted.
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
             }
             finally
             {
@@ -102,7 +102,7 @@ namespace PritaFen.Screens.SWDParameters
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "AssignValues - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "AssignValues - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
             }
         }
 
@@ -145,7 +145,7 @@ namespace PritaFen.Screens.SWDParameters
                 }
                 catch (Exception ex)
                 {
-                    MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "AceOperation_Click - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                    MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "AceOperation_Click - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
                 }
             }
             else
@@ -176,7 +176,7 @@ namespace PritaFen.Screens.SWDParameters
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "Cancel_Click - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "Cancel_Click - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
             }
             finally
             {
@@ -231,7 +231,7 @@ namespace PritaFen.Screens.SWDParameters
                 }
                 catch (Exception ex)
                 {
-                    MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "Save_Click - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                    MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "Save_Click - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
                 }
                 finally
                 {
@@ -262,7 +262,7 @@ namespace PritaFen.Screens.SWDParameters
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "ButtonMouseEnter - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "ButtonMouseEnter - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
             }
         }
 
@@ -295,7 +295,7 @@ namespace PritaFen.Screens.SWDParameters
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "ButtonMouseLeave - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "ButtonMouseLeave - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
             }
         }
     }

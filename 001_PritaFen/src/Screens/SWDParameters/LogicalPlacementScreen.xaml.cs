@@ -55,7 +55,7 @@ namespace PritaFen.Screens.SWDParameters
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
             }
             finally
             {
@@ -128,7 +128,7 @@ namespace PritaFen.Screens.SWDParameters
                 }
                 catch (Exception ex)
                 {
-                    MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "AceOperation_Click - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                    MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "AceOperation_Click - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
                 }
             }
             else
@@ -159,7 +159,7 @@ namespace PritaFen.Screens.SWDParameters
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "Cancel_Click - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "Cancel_Click - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
             }
             finally
             {
@@ -271,7 +271,7 @@ namespace PritaFen.Screens.SWDParameters
                 }
                 catch (Exception ex)
                 {
-                    MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "Save_Click - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                    MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "Save_Click - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
                 }
                 finally
                 {
@@ -297,7 +297,7 @@ namespace PritaFen.Screens.SWDParameters
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "ButtonMouseEnter - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "ButtonMouseEnter - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
             }
         }
 
@@ -326,7 +326,7 @@ namespace PritaFen.Screens.SWDParameters
             }
             catch (Exception ex)
             {
-                MainWindow.logFile.AddToXMLIfException((int)MainWindow.modelNum, "ButtonMouseLeave - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "ButtonMouseLeave - AceOperationScreen", " ", ex.Message, DateTime.Now.ToString());
             }
         }
     }

@@ -1,5 +1,4 @@
 using PritaFen.Classes;
-using PritaFen.Common;
 
 using System;
 using System.Threading;

@@ -1,0 +1,92 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmOtherAddress
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.lblAddress = New System.Windows.Forms.Label()
+        Me.nudAddress = New System.Windows.Forms.NumericUpDown()
+        Me.OK_Button = New System.Windows.Forms.Button()
+        Me.Cancel_Button = New System.Windows.Forms.Button()
+        CType(Me.nudAddress, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'lblAddress
+        '
+        Me.lblAddress.AutoSize = True
+        Me.lblAddress.Location = New System.Drawing.Point(16, 24)
+        Me.lblAddress.Name = "lblAddress"
+        Me.lblAddress.TabIndex = 0
+        Me.lblAddress.Text = "Controller number:"
+        '
+        'nudAddress
+        '
+        Me.nudAddress.Location = New System.Drawing.Point(170, 22)
+        Me.nudAddress.Maximum = New Decimal(New Integer() {800, 0, 0, 0})
+        Me.nudAddress.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.nudAddress.Name = "nudAddress"
+        Me.nudAddress.Size = New System.Drawing.Size(80, 22)
+        Me.nudAddress.TabIndex = 1
+        Me.nudAddress.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        '
+        'OK_Button
+        '
+        Me.OK_Button.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.OK_Button.Location = New System.Drawing.Point(64, 72)
+        Me.OK_Button.Name = "OK_Button"
+        Me.OK_Button.Size = New System.Drawing.Size(89, 28)
+        Me.OK_Button.TabIndex = 2
+        Me.OK_Button.Text = "OK"
+        '
+        'Cancel_Button
+        '
+        Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Cancel_Button.Location = New System.Drawing.Point(161, 72)
+        Me.Cancel_Button.Name = "Cancel_Button"
+        Me.Cancel_Button.Size = New System.Drawing.Size(89, 28)
+        Me.Cancel_Button.TabIndex = 3
+        Me.Cancel_Button.Text = "Cancel"
+        '
+        'frmOtherAddress
+        '
+        Me.AcceptButton = Me.OK_Button
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 16.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.Cancel_Button
+        Me.ClientSize = New System.Drawing.Size(270, 116)
+        Me.Controls.Add(Me.lblAddress)
+        Me.Controls.Add(Me.nudAddress)
+        Me.Controls.Add(Me.OK_Button)
+        Me.Controls.Add(Me.Cancel_Button)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmOtherAddress"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Other Address"
+        CType(Me.nudAddress, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents lblAddress As System.Windows.Forms.Label
+    Friend WithEvents nudAddress As System.Windows.Forms.NumericUpDown
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+End Class
