@@ -348,8 +348,6 @@ namespace PritaFen
             configFiles.GetConfigFileNames();
             configFiles.ReadModelNames();
 
-            ZoneController.SendReceive.ComPort.PortName = "COM1";
-
             for (int i = 0; i <= 800; i++)
             {
                 AddressMenuItem[i] = new System.Windows.Forms.ToolStripMenuItem() { Tag = i };
@@ -645,12 +643,12 @@ namespace PritaFen
                 if (controllerIsDZC)
                 {
                     comboBoxItem2Text.Text = "Model Number:";
-                    comboBoxItem1Text.Text = "Product Number:";
-                    comboBoxItem3Text.Text = "Serial Number:";
-                    comboBoxItem4Text.Text = "Host Firmware:";
-                    comboBoxItem5Text.Text = "Host Firmware Build:";
-                    comboBoxItem6Text.Text = "ASIC Firmware:";
-                    comboBoxItem7Text.Text = "ASIC Firmware Build:";
+                    comboBoxItem1Text.Text = "Description:";
+                    comboBoxItem3Text.Text = "Device Name:";
+                    comboBoxItem4Text.Text = "Serial Number:";
+                    comboBoxItem5Text.Text = "Application Firmware:";
+                    comboBoxItem6Text.Text = "Application CRC:";
+                    comboBoxItem7Text.Text = "Bootloader Firmware:";
                     comboBoxItem8Text.Text = "PCB Assembly:";
                     comboBoxItem9Text.Text = "Hardware Revision:";
 
@@ -661,10 +659,10 @@ namespace PritaFen
                 {
                     comboBoxItem1Text.Text = "Firmware Version:";
                     comboBoxItem2Text.Text = "Model Number:";
-                    comboBoxItem3Text.Text = "Controller Type:";
-                    comboBoxItem4Text.Text = "Clone Protection:";
-                    comboBoxItem5Text.Text = "Date Of Manufacture:";
-                    comboBoxItem6Text.Text = "Hardware Version:";
+                    comboBoxItem3Text.Text = "Hardware Version:";
+                    comboBoxItem4Text.Text = "Date Of Manufacture:";
+                    comboBoxItem5Text.Text = "Clone Protection:";
+                    comboBoxItem6Text.Text = "Controller Type:";
 
                     comboBoxItem7Lbl.Visibility = comboBoxItem7Text.Visibility = comboBoxItem8Lbl.Visibility = comboBoxItem8Text.Visibility = comboBoxItem9Lbl.Visibility = comboBoxItem9Text.Visibility = Visibility.Collapsed;
                     comboBoxMain.Margin = new Thickness(460, 51, 27, 542);
@@ -745,7 +743,9 @@ namespace PritaFen
                             if(controllerIsBLDC == true)
                             {
                                 offlineControllerSelected = 4;
+                                bldcController.Offline_BLDC_Profile_Object = bldcController.BLDC_Profile_Object;
                             }
+                            dualZoneController.Copy_Online_Object_To_Offline_Object();
 
                             ZoneController.ControllerConnected = false;
 
@@ -763,6 +763,7 @@ namespace PritaFen
                             {
                                 offlineControllerSelected = 1;
                             }
+                            OfflineController = copyInfo.CopyParameters(MyZoneController, OfflineController);
 
                             //To stop timer for Zone Status Monitor
                             if (ZoneStatusMonitorScreen.timMonitor != null)
@@ -2009,7 +2010,7 @@ namespace PritaFen
 
         public void EZCloneUp(int connectedZoneId, object cloneObj)
         {
-            WindowDialogBox dialogBox = new WindowDialogBox("Preparing to Clone Down", "CANCEL");
+            WindowDialogBox dialogBox = new WindowDialogBox("Preparing to Clone Up", "CANCEL");
                         
             BackgroundWorker cloneUpWorker = new BackgroundWorker()
             {
@@ -2131,7 +2132,7 @@ namespace PritaFen
 
         public void EZCloneDown(int connectedZoneId, object cloneObj)
         {
-            WindowDialogBox dialogBox = new WindowDialogBox("Preparing to Clone Up", "CANCEL");
+            WindowDialogBox dialogBox = new WindowDialogBox("Preparing to Clone Down", "CANCEL");
 
             BackgroundWorker cloneDownWorker = new BackgroundWorker()
             {

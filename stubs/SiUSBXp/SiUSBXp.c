@@ -28,6 +28,8 @@ static u8 tx[1024], rx[1024], pend[80];
 static const u8 who0[16] = {0x10,0,0xFC,0x7E,0,0,5,2,0xC9,0xCA,0x5B,7,0x4C,0xDF,0x5D,0};
 static const u8 dia0[41] = {0x20,2,0x26, 0x20,0xCB,0,0, 0x98,0x21,0,0, 0xCC,0x10,0,0,
 	0x66,8,0,0, 0x98,0x21,0,0, 0x40,0xE2,1,0, 3,0, 1,0, 2,0, 0,0, 1,0, 5,0, 2,0};
+/* link status and run diagnostic, read by the zone status monitor */
+static const u8 lnk0[5] = {0x12,0,0,0,0xA0}, run0[8] = {0x13,0,0,0,175,175,100,44};
 /* 21 03..21 13 field writes: config byte, shift, mask (0 = copy the bytes) */
 static const u8 fld[17][3] = {{8,1,7},{8,0,1},{9,0,0},{8,4,1},{8,5,1},{8,6,1},{8,7,1},
 	{7,4,3},{5,0,0},{7,6,1},{0},{0},{13,0,0},{17,3,1},{17,0,7},{17,5,1},{17,6,1}};
@@ -75,6 +77,8 @@ static int run(int i, const u8 *q, int len, u8 *r)
 	switch (q[0] << 8 | x) {
 	case 0x1000: s = p->who; m = 16; break;
 	case 0x1100: s = p->st; m = 6; break;
+	case 0x1200: s = lnk0; m = 5; break;
+	case 0x1300: s = run0; m = 8; break;
 	case 0x2001: s = p->par; m = 53; break;
 	case 0x2002: s = p->dia; m = 41; break;
 	case 0x2003: s = p->cfg; m = 18; break;

@@ -427,8 +427,7 @@ namespace PritaFen.Classes
     {
       try
       {
-        // Neither segment string contains a {0} placeholder. The number text used as the format
-        // decides the output, so these are not inserted.
+        // Masks for the 32-bit part, serial and CRC numbers: 1234567890 gives "123-4567-890".
         string sPartNumberSegment = "##-####-###";
         string sSerialNumberSegment = "##-####-### ";
         Encoding iso = Encoding.UTF8;
@@ -438,12 +437,12 @@ namespace PritaFen.Classes
         // Bytes 15-18 and 23-26 are versions in the form d.dd.dddd (2, 5, 17 give "2.05.0017").
         // Bytes 27-38 and 39-65 are NUL-padded text, with the trailing NULs trimmed.
         return new string[] {
-                    string.Format(Get32U(ChRp.RxMsg, 3).ToString(), sPartNumberSegment),
+                    Get32U(ChRp.RxMsg, 3).ToString(sPartNumberSegment),
                     string.Format("Rev -- {0:d}", ChRp.RxMsg[7]),
                     string.Format("032.{0,3:d}", Get16U(ChRp.RxMsg, 9)),
-                    string.Format(Get32U(ChRp.RxMsg, 11).ToString(),sSerialNumberSegment),
+                    Get32U(ChRp.RxMsg, 11).ToString(sSerialNumberSegment),
                     string.Format("{0:d1}.{1:d2}.{2:d4}",ChRp.RxMsg[15],ChRp.RxMsg[16],Get16U(ChRp.RxMsg, 17)),
-                    string.Format(Get32U(ChRp.RxMsg, 19).ToString(),sSerialNumberSegment),
+                    Get32U(ChRp.RxMsg, 19).ToString(sSerialNumberSegment),
                      string.Format("{0:d1}.{1:d2}.{2:d4}",ChRp.RxMsg[23],ChRp.RxMsg[24], Get16U(ChRp.RxMsg, 25)),
                     iso.GetString(ChRp.RxMsg, 27, 12).Trim('\0'),
                     iso.GetString(ChRp.RxMsg, 39, 27).Trim('\0'),

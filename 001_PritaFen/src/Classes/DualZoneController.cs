@@ -470,17 +470,17 @@ namespace PritaFen.Classes
                 return new string[]
                 {
                         // Module Model //
-                        string.Format((Get32U(ChRp.RxMsg, 3)).ToString(), strFormatModel),
+                        Get32U(ChRp.RxMsg, 3).ToString(strFormatModel),
                         // Hardware Rev //
                         string.Format("Rev -- {0:d}", ChRp.RxMsg[7]),
                         // Hardware Date Code //
                         string.Format("032.{0,3:d}", Get16U(ChRp.RxMsg, 9)),
                         // Product Serial Number //
-                        string.Format((Get32U(ChRp.RxMsg, 11)).ToString(), strFormatString),
+                        Get32U(ChRp.RxMsg, 11).ToString(strFormatString),
                         // Application Firmware //
                         string.Format("{0:d1}.{1:d2}.{2:d4}", ChRp.RxMsg[15], ChRp.RxMsg[16], Get16U(ChRp.RxMsg, 17)),
                         // Application CRC //
-                        string.Format((Get32U(ChRp.RxMsg, 19)).ToString(), strFormatString),
+                        Get32U(ChRp.RxMsg, 19).ToString(strFormatString),
                         // Bootloader Firmware //
                         string.Format("{0:d1}.{1:d2}.{2:d4}", ChRp.RxMsg[23], ChRp.RxMsg[24], Get16U(ChRp.RxMsg, 25)),
                         // Module Device Name //

@@ -245,10 +245,10 @@ namespace PritaFen.Classes
         /// </summary>
         public string CreateDiagnosticReportDZC(DualZoneController dualZone, string report = "")
         {
-            // The fixed whoIs indices used below are: 0 PCB assembly, 1 hardware revision, 2 model
-            // number, 3 and 4 host firmware and build, 5 and 6 ASIC firmware and build, 7 serial
-            // number, 8 product number. The array needs at least nine entries, or the method stops
-            // at the first line that reads past its end.
+            // The fixed whoIs indices used below are those of UpdateWhoIsDZC: 0 PCB assembly, 1
+            // hardware revision, 2 model number, 3 serial number, 4 application firmware, 5
+            // application CRC, 6 bootloader firmware, 7 device name, 8 description. The array needs
+            // at least nine entries, or the method stops at the first line that reads past its end.
             string[] whoIsArray = dualZone.whoIsData;
 
             Gen3ConfigControl para1Controls = new Gen3ConfigControl();
@@ -278,13 +278,13 @@ namespace PritaFen.Classes
 
 
                 str = str + "*** Controller Information:" + Environment.NewLine + Environment.NewLine;
-                str = str + "Product Number: " + whoIsArray[8] + Environment.NewLine;
+                str = str + "Description: " + whoIsArray[8] + Environment.NewLine;
                 str = str + "Model Number: " + whoIsArray[2] + Environment.NewLine;
-                str = str + "Serial Number: " + whoIsArray[7] + Environment.NewLine;
-                str = str + "Host Firmware: " + whoIsArray[3] + Environment.NewLine;
-                str = str + "Host Firmware Build: " + whoIsArray[4] + Environment.NewLine;
-                str = str + "ASIC Firmware: " + whoIsArray[5] + Environment.NewLine;
-                str = str + "ASIC Firmware Build: " + whoIsArray[6] + Environment.NewLine;
+                str = str + "Device Name: " + whoIsArray[7] + Environment.NewLine;
+                str = str + "Serial Number: " + whoIsArray[3] + Environment.NewLine;
+                str = str + "Application Firmware: " + whoIsArray[4] + Environment.NewLine;
+                str = str + "Application CRC: " + whoIsArray[5] + Environment.NewLine;
+                str = str + "Bootloader Firmware: " + whoIsArray[6] + Environment.NewLine;
                 str = str + "PCB Assembly: " + whoIsArray[0] + Environment.NewLine;
                 str = str + "Hardware Revision: " + whoIsArray[1] + Environment.NewLine;
                 str = str + "Controller Type: Dual Zone Controller (DZC)" + Environment.NewLine;

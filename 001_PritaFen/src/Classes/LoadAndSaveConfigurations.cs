@@ -227,15 +227,14 @@ namespace PritaFen.Classes
                 EnhancedLogic tempLogic = null;
 
                 // Source of the values: the edit copy when editing a connected controller, the
-                // offline controller when disconnected with controllerNotAsSelected set, and
-                // otherwise MyZoneController.
+                // offline controller when disconnected, and otherwise MyZoneController.
                 if (MainWindow.EditMode && ZoneController.ControllerConnected)
                 {
                     tempPara = MainWindow.EditController.G3Parameters;
                     tempConfig = MainWindow.EditController.Configuration;
                     tempLogic = MainWindow.EditController.EnhancedLogic;
                 }//else if offline and a controller is selected
-                else if (!ZoneController.ControllerConnected && MainWindow.controllerNotAsSelected)
+                else if (!ZoneController.ControllerConnected)
                 {
                     tempPara = MainWindow.OfflineController.G3Parameters;
                     tempConfig = MainWindow.OfflineController.Configuration;
@@ -370,11 +369,12 @@ namespace PritaFen.Classes
                 MainWindow.dualZoneController.Write_Logic_Block_Object_To_Module(ref logicBlockResponse, (byte)MainWindow.systemMap.ConnectedZoneAddress, ref tempLogicBlockObject, MainWindow.systemMap.ConnectedDZCId);
                 Thread.Sleep(0);
 
-                // Keyed on controllerIsBLDC alone, unlike the filter above, which also accepts
-                // offline selection 4. Without that flag the file is 207 bytes with no profile.
-                if (MainWindow.controllerIsBLDC)
+                // Same test as the filter above: a B-DZC, connected or offline selection 4, gets
+                // the profile, taken from the offline copy when disconnected.
+                bool isBLDC = MainWindow.controllerIsBLDC || MainWindow.offlineControllerSelected == 4;
+                if (isBLDC)
                 {
-                    tempBLDCObject = MainWindow.bldcController.BLDC_Profile_Object;
+                    tempBLDCObject = ZoneController.ControllerConnected ? MainWindow.bldcController.BLDC_Profile_Object : MainWindow.bldcController.Offline_BLDC_Profile_Object;
                     MainWindow.bldcController.Write_Profile_Object_To_Module(ref BLDCProfileResponse, (byte)MainWindow.systemMap.ConnectedZoneAddress, ref tempBLDCObject, MainWindow.systemMap.ConnectedDZCId);
                     Thread.Sleep(0);
 
@@ -382,7 +382,7 @@ namespace PritaFen.Classes
                 // Layout: parameters at 0–68, configuration at 69–137, logic block at 138–206 and,
                 // for BLDC, profile at 207–275.
                 byte[] ConfigFile = new byte[207];
-                if(MainWindow.controllerIsBLDC)
+                if(isBLDC)
                 {
                     ConfigFile = new byte[276];
                 }
@@ -403,7 +403,7 @@ namespace PritaFen.Classes
                     ConfigFile[byteArrayIndex] = logicBlockResponse[i];
                     byteArrayIndex++; ;
                 }
-                if (MainWindow.controllerIsBLDC)
+                if (isBLDC)
                 {
                     for (int i = 0; i <= 68; i++)
                     {

@@ -107,7 +107,7 @@ namespace PritaFen.Controls
                     if (MainWindow.controllerIsBLDC || MainWindow.offlineControllerSelected == 4)
                     {
                         // Controller is detected as an LE6 Zone Control Unit
-                        pageFrame.Source = new Uri(baseUri + "ZoneStatusMonitorDZCScreen.xaml", UriKind.RelativeOrAbsolute);
+                        pageFrame.Source = new Uri(baseUri + "ZoneStatusMonitorBLDCScreen.xaml", UriKind.RelativeOrAbsolute);
                         // The menu column shrinks to 35 px so the monitor gets the width, and
                         // NavigationPaneGrid_PreviewMouseMove widens it back to 400 on hover.
                         screenGrid.Width = new GridLength(35, GridUnitType.Pixel);
@@ -286,14 +286,14 @@ namespace PritaFen.Controls
                                 }
                             }
                             
-                            // LE6 and Dual Zone controllers both use the DZC monitor page.
+                            // LE6 (B-DZC) units get the BLDC monitor page, Dual Zone controllers the DZC one.
                             if (selectedButton.Name == "ZoneStatusMonitor")
                             {
                                 // Determines the navigation pane end point for the controller.
                                 if ((ZoneController.ControllerConnected && MainWindow.controllerIsBLDC) || (!ZoneController.ControllerConnected && MainWindow.offlineControllerSelected == 4))
                                 {
                                     // Controller is detected as an LE6 Zone Control Unit
-                                    pageFrame.Source = new Uri(baseUri + "ZoneStatusMonitorDZCScreen.xaml", UriKind.RelativeOrAbsolute);
+                                    pageFrame.Source = new Uri(baseUri + "ZoneStatusMonitorBLDCScreen.xaml", UriKind.RelativeOrAbsolute);
                                 }
                                 else if ((ZoneController.ControllerConnected && MainWindow.controllerIsDZC) || (!ZoneController.ControllerConnected && MainWindow.offlineControllerSelected == 3))
                                 {
@@ -387,7 +387,7 @@ namespace PritaFen.Controls
                     if (MainWindow.controllerIsBLDC || MainWindow.offlineControllerSelected == 4)
                     {
                         // Mouse has moved beyond the panel control bounds.
-                        pageFrame.Source = new Uri(baseUri + "ZoneStatusMonitorDZCScreen.xaml", UriKind.RelativeOrAbsolute);
+                        pageFrame.Source = new Uri(baseUri + "ZoneStatusMonitorBLDCScreen.xaml", UriKind.RelativeOrAbsolute);
                         // A standard EZ Plus controller takes neither branch, so the menu stays
                         // wide once it has expanded.
                         screenGrid.Width = new GridLength(35, GridUnitType.Pixel);

@@ -14,9 +14,11 @@ namespace PritaFen.Controls
         // References
         private MainWindow mainWindow = Application.Current.MainWindow as MainWindow;
         /// <summary>
-        /// Settings pages are found by adding the button's x:Name and "Screen.xaml" to this folder.
+        /// Settings pages are found by adding the button's x:Name and "Screen.xaml" to this folder;
+        /// the ZoneKillModeDZC page is in the Configuraion folder.
         /// </summary>
         private string baseUri = "/PritaFen;component/Screens/DZCSettings/";
+        private string PageUri(string name) => (name == "ZoneKillModeDZC" ? "/PritaFen;component/Screens/Configuraion/" : baseUri) + name + "Screen.xaml";
 
         /// <summary>
         /// Class constructor
@@ -46,7 +48,7 @@ namespace PritaFen.Controls
                         button.Background = new SolidColorBrush(Color.FromArgb(255, 255, 238, 0));
 
                         // Set the new content window to display the currently selected utility.
-                        pageFrame.Source = new System.Uri(baseUri + button.Name + "Screen.xaml", System.UriKind.RelativeOrAbsolute);
+                        pageFrame.Source = new System.Uri(PageUri(button.Name), System.UriKind.RelativeOrAbsolute);
 
                         // Show the screen selection rocker switch
                         if (ZoneController.ControllerConnected)
@@ -127,9 +129,9 @@ namespace PritaFen.Controls
                             if (ZoneController.ControllerConnected)
                                 mainWindow.comboBoxMain.Visibility = Visibility.Visible;
 
-                            // For example "ZoneKillModeDZC" loads ZoneKillModeDZCScreen.xaml from
-                            // the DZCSettings folder.
-                            pageFrame.Source = new System.Uri(baseUri + button.Name + "Screen.xaml", System.UriKind.RelativeOrAbsolute);
+                            // For example "JamTimer" loads JamTimerScreen.xaml from the
+                            // DZCSettings folder.
+                            pageFrame.Source = new System.Uri(PageUri(button.Name), System.UriKind.RelativeOrAbsolute);
                         }
                     }
                 }

@@ -191,8 +191,8 @@ namespace PritaFen.Controls
         private Uri GetPageSource(string name)
         {
             // Pack path prefix. Other pages resolve as name + "Screen.xaml", e.g. "SleepTimer"
-            // gives ".../Configuration/SleepTimerScreen.xaml".
-            var strURI = @"/PritaFen;component/Screens/Configuration/";
+            // gives ".../Configuraion/SleepTimerScreen.xaml"; SingulateSlug's page has no suffix.
+            var strURI = @"/PritaFen;component/Screens/Configuraion/";
 
             // Special Logic has three page variants: Enhanced, Standard and DZC.
             if (name == "SpecialLogicFunction")
@@ -217,6 +217,10 @@ namespace PritaFen.Controls
                 {
                     pageFrame.Source = new Uri(strURI + name + @"DZCScreen.xaml", UriKind.RelativeOrAbsolute);
                 }
+            }
+            else if (name == "SingulateSlug")
+            {
+                pageFrame.Source = new Uri(strURI + name + @".xaml", UriKind.RelativeOrAbsolute);
             }
             else
             {

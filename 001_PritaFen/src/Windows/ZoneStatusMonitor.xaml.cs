@@ -30,14 +30,12 @@ namespace PritaFen.Windows
 
             // Mouse.OverrideCursor is application-wide; setting it above clears a wait cursor left
             // by whoever opened this window.
+            timMonitor.Tick += TimMonitor_Tick;
             if (ZoneController.RemoteMode == false)
             {
                 // Setting IsChecked raises AutomaticCheckbox_Checked, which enables the timer.
-                // Tick is subscribed on the next line, before the constructor returns and a tick
-                // can run.
                 automaticCheckbox.IsChecked = true;
                 automaticCheckbox.IsEnabled = true;
-                timMonitor.Tick += TimMonitor_Tick;
             }
             else
             {

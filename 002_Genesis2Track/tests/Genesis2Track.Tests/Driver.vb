@@ -34,6 +34,21 @@ Public Module Driver
         Return Sub(f) f.DialogResult = result
     End Function
 
+    ''' <summary>Clicks a button of the dialog after this tick, so that what it opens is answered next.</summary>
+    Public Function Press(ByVal button As Func(Of Form, Button)) As Action(Of Form)
+        Return Sub(f) f.BeginInvoke(New MethodInvoker(Sub() button(f).PerformClick()))
+    End Function
+
+    ''' <summary>Presses Save or Open in a file dialog, for the file name the program gave it.</summary>
+    Public Function PickFile() As Action(Of Form)
+        Return Press(Function(f)
+                         For Each c As Control In f.Controls
+                             If c.Text = "Save" OrElse c.Text = "Open" Then Return c
+                         Next
+                         Return Nothing
+                     End Function)
+    End Function
+
     ''' <summary>Starts the program with a fresh main form, answering its start-up dialogs.</summary>
     Public Function Start(ByVal ParamArray actions() As Action(Of Form)) As Genesis
         Global.Genesis2Track.My.MyProject.Forms.Genesis = Nothing

@@ -103,6 +103,9 @@ namespace PritaFen.Screens.Help
 			"Name: ",
 			this.name.Text.ToString(),
 			Environment.NewLine,
+			"Phone Number: ",
+			this.phoneNumber.Text,
+			Environment.NewLine,
 			"Reason: ",
 			this.reason.Text.ToString(),
 			Environment.NewLine,
@@ -137,6 +140,7 @@ namespace PritaFen.Screens.Help
             try
             {
 				this.name.Text = string.Empty;
+				this.phoneNumber.Text = string.Empty;
 				this.reason.Text = string.Empty;
 			}
             catch (Exception exception)
