@@ -371,8 +371,8 @@ Partial Public Class Genesis
             ' Cleared only on this path; after a preview start it stays True.
             GenesisFirstLoad = False
         Else
-            ' GetWhoIsInfo has already set up the form as with no controller; the flag is reset so
-            ' later checks take the preview paths.
+            ' GetWhoIsInfo has already handled the failed WhoIs as no controller (StartupDialog
+            ' once); the flag is reset so later checks take the preview paths.
             ZoneController.ControllerConnected = False
 
         End If

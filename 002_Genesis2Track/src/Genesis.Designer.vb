@@ -758,7 +758,7 @@ Partial Class Genesis
         Me.lbl_ModelNumber.Location = New System.Drawing.Point(181, 26)
         Me.lbl_ModelNumber.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lbl_ModelNumber.Name = "lbl_ModelNumber"
-        Me.lbl_ModelNumber.Size = New System.Drawing.Size(127, 13)
+        Me.lbl_ModelNumber.Size = New System.Drawing.Size(127, 17)
         Me.lbl_ModelNumber.TabIndex = 2
         Me.lbl_ModelNumber.Text = "lbl_ModelNumber"
         '

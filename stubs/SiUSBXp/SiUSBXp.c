@@ -7,8 +7,10 @@
  * Each request frame written is answered at once with one reply frame, which
  * the program reads back through SI_CheckRXQueue and SI_Read.
  * GENESIS_CHAIN gives the number of controllers: default 3, at most 800,
- * 0 = no adapter. Position 0 is the discharge end, addresses start at 2049,
- * and the adapter is attached to the controller at position N/2.
+ * 0 = no adapter, checked again at each device count so that a running
+ * program can lose or find its adapter. Position 0 is the discharge end,
+ * addresses start at 2049, and the adapter is attached to the controller at
+ * position N/2.
  *
  * Build: gcc -shared -fPIC -O2 -o libSiUSBXp.so SiUSBXp.c
  */
@@ -39,7 +41,7 @@ static void setaddr(int j, int a) { c[j].cfg[3] = a; c[j].cfg[4] = a >> 8; }
 static void init(void)
 {
 	const char *e = getenv("GENESIS_CHAIN");
-	if (n >= 0) return;
+	if (n > 0) return;
 	n = e && *e ? atoi(e) : 3;
 	n = n < 0 ? 0 : n > MAXN ? MAXN : n;
 	loc = n / 2;
@@ -186,9 +188,10 @@ bad:
 
 int SI_GetNumDevices(int *num)
 {
+	const char *e = getenv("GENESIS_CHAIN");
 	init();
-	*num = n > 0;
-	return n > 0 ? 0 : 0xFF;
+	*num = n > 0 && !(e && !strcmp(e, "0"));
+	return *num ? 0 : 0xFF;
 }
 
 int SI_Open(int dev, void **h)

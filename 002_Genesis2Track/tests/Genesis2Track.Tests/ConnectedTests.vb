@@ -293,21 +293,112 @@ Public Class ConnectedTests
         g.Close()
     End Sub
 
+    Private Shared Function Tracking() As EnhancedLogic
+        Dim t As New EnhancedLogic
+        Assert.True(t.GetTrackingParameterInfo(2050, 2050))
+        Return t
+    End Function
+
     <Fact>
-    Public Sub ProbeAccept()
+    Public Sub AcceptedModelOrFileIsWrittenToTheController()
         Dim g = Start(Yes)
-        Dim log As New List(Of String)
-        Dim a As Action(Of Form) = Sub(f)
-                                       log.Add(f.Text & ":" & f.GetType().Name)
-                                       f.DialogResult = DialogResult.OK
-                                   End Sub
-        Answer(a, a, a, a, a)
-        g.LoadModelToolStripMenuItem.DropDownItems(1).PerformClick()
-        Console.WriteLine("preview " & g.gbxPreview.Text & " vis=" & g.btn_AcceptPreview.Visible & " file sleep=" & g.ConfigFiles.SleepTimer & " dev sleep=" & g.MyZoneController.G3Parameters.SleepTimer & " ZL " & g.ConfigFiles.ZoneLength & "/" & g.MyZoneController.EnhancedLogic.ZoneLength)
+        ' Values that neither the model nor the file below holds, saved to a file.
+        g.btn_Edit.PerformClick()
+        g.EditController.G3Parameters.SleepTimer = 77
+        g.EditController.EnhancedLogic.ZoneLength = 40
+        Answer(OK, OK)
+        g.btn_Edit.PerformClick()
+        Dim saved = Path.Combine(Path.GetTempPath(), "saved.ezd")
+        File.Delete(saved)
+        g.SaveFileDialog1.FileName = saved
+        Answer(PickFile())
+        g.SaveToolStripMenuItem.PerformClick()
+        ' Load Model Defaults, Accept: both changed blocks are written (two notices).
+        g.LoadModelToolStripMenuItem.DropDownItems(0).PerformClick()
+        Assert.True(g.btn_AcceptPreview.Visible)
+        Answer(OK, OK)
         g.btn_AcceptPreview.PerformClick()
-        Console.WriteLine("LOG " & String.Join(";", log))
-        Console.WriteLine("after sleep=" & Params(2050).SleepTimer)
-        Threading.Thread.Sleep(100)
+        Assert.False(g.btn_AcceptPreview.Visible)
+        Assert.Equal(g.ConfigFiles.SleepTimer, Params(2050).SleepTimer)
+        Assert.Equal(g.ConfigFiles.ZoneLength, Tracking().ZoneLength)
+        Assert.Equal(Str(g.ConfigFiles.SleepTimer) & " Seconds", g.lbl_SleepTimer.Text)
+        ' Open Configuration, Accept: the saved values go back.
+        g.OpenFileDialog1.FileName = saved
+        Answer(PickFile())
+        g.OpenToolStripMenuItem.PerformClick()
+        Answer(OK, OK)
+        g.btn_AcceptPreview.PerformClick()
+        Assert.Equal(77, Params(2050).SleepTimer)
+        Assert.Equal(40, Tracking().ZoneLength)
+        g.Close()
+    End Sub
+
+    <Fact>
+    Public Sub WithoutTheAdapterTheStartGoesOfflineUntilRefreshFindsIt()
+        Environment.SetEnvironmentVariable("GENESIS_CHAIN", "0")
+        Try
+            ' One "no data" notice per serial port tried, then the program says so and offers
+            ' the offline start.
+            Dim answers As New List(Of Action(Of Form)) From {Yes}
+            For Each port In My.Computer.Ports.SerialPortNames
+                answers.Add(OK)
+            Next
+            answers.Add(OK)
+            answers.Add(Sub(f)
+                            CType(f, StartupDialog).rdoModel.Checked = True
+                            CType(f, StartupDialog).cboModels.SelectedIndex = 0
+                            f.DialogResult = DialogResult.OK
+                        End Sub)
+            Dim g = Start(answers.ToArray())
+            Assert.False(ZoneController.ControllerConnected)
+            Assert.False(ZoneController.SendReceive.AdapterIsUSB)
+            Assert.Equal("No Zone Controller Connected", g.lbl_ModelNumber.Text)
+            Assert.False(g.ControllerToolStripMenuItem.Enabled)
+            ' Plugged in later, Refresh searches again and connects.
+            Environment.SetEnvironmentVariable("GENESIS_CHAIN", Nothing)
+            g.RefreshToolStripButton.PerformClick()
+            Assert.True(ZoneController.ControllerConnected)
+            Assert.Equal("032.508", g.lbl_ModelNumber.Text)
+            Assert.Equal("Local Address:  2", g.tsl_LocalAddress.Text)
+            Assert.True(g.ControllerToolStripMenuItem.Enabled)
+            g.Close()
+        Finally
+            Environment.SetEnvironmentVariable("GENESIS_CHAIN", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ABadFrameReplyIsRetriedThenGivenUpAndTheNextReadWorks()
+        Dim g = Start(Yes)
+        ' A one-byte request is no frame the controller takes: each reply is FF FF, as for a
+        ' frame that came back garbled, until the program gives up after the third.
+        Dim reply = ZoneController.SendReceive.QueryDevice(New Byte() {&H10})
+        Assert.Equal(&HFF, reply(0))
+        Assert.Equal(&HFF, reply(1))
+        Assert.False(ZoneController.SendReceive.ReadTimeOut)
+        g.RefreshToolStripButton.PerformClick()
+        Assert.True(ZoneController.ControllerConnected)
+        g.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnAddressOffTheChainTimesOutAndGoesBackToTheLocalController()
+        Dim g = Start(Yes)
+        Dim notice As Form = Nothing
+        Answer(Sub(f)
+                   CType(f, frmOtherAddress).nudAddress.Value = 5
+                   f.DialogResult = DialogResult.OK
+               End Sub, Sub(f)
+                            notice = f
+                            f.DialogResult = DialogResult.OK
+                        End Sub)
+        g.AddressMenuItem(0).PerformClick()
+        ' "Couldn't reach zone controller.", then the local controller is read again.
+        Assert.Equal("MessageBoxForm", notice.GetType().Name)
+        Assert.False(ZoneController.RemoteMode)
+        Assert.Equal("Local Address:  2", g.tsl_LocalAddress.Text)
+        Assert.Equal("", g.tsl_RemoteAddress.Text)
+        Assert.Equal(2050, g.MyZoneController.Configuration.DeviceAddress)
         g.Close()
     End Sub
 End Class
