@@ -77,7 +77,7 @@ Partial Class frmDiffuse
         Me.MinimizeBox = False
         Me.Name = "frmDiffuse"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Diffuse Sensitivity"
         CType(Me.nudDiffuse, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

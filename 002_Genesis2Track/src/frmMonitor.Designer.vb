@@ -44,12 +44,12 @@ Partial Class frmMonitor
         'colItem
         '
         Me.colItem.Text = "Status"
-        Me.colItem.Width = 220
+        Me.colItem.Width = 170
         '
         'colValue
         '
         Me.colValue.Text = "Value"
-        Me.colValue.Width = 120
+        Me.colValue.Width = 80
         '
         'lblReply
         '
@@ -103,7 +103,7 @@ Partial Class frmMonitor
         Me.MinimizeBox = False
         Me.Name = "frmMonitor"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Zone Status Monitor"
         Me.ResumeLayout(False)
         Me.PerformLayout()

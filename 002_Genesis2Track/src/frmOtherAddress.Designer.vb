@@ -78,7 +78,7 @@ Partial Class frmOtherAddress
         Me.MinimizeBox = False
         Me.Name = "frmOtherAddress"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Other Address"
         CType(Me.nudAddress, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

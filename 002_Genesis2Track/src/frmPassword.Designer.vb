@@ -74,7 +74,7 @@ Partial Class frmPassword
         Me.MinimizeBox = False
         Me.Name = "frmPassword"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Password"
         Me.ResumeLayout(False)
         Me.PerformLayout()

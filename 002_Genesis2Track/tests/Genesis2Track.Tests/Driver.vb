@@ -52,6 +52,7 @@ Public Module Driver
     ''' <summary>Starts the program with a fresh main form, answering its start-up dialogs.</summary>
     Public Function Start(ByVal ParamArray actions() As Action(Of Form)) As Genesis
         Global.Genesis2Track.My.MyProject.Forms.Genesis = Nothing
+        Global.Genesis2Track.My.MyProject.Forms.StartupDialog = Nothing
         Answer(actions)
         Dim g = Global.Genesis2Track.My.MyProject.Forms.Genesis
         g.Show()
