@@ -53,6 +53,7 @@ Public Module Driver
     Public Function Start(ByVal ParamArray actions() As Action(Of Form)) As Genesis
         Global.Genesis2Track.My.MyProject.Forms.Genesis = Nothing
         Global.Genesis2Track.My.MyProject.Forms.StartupDialog = Nothing
+        Pending.Clear()
         Answer(actions)
         Dim g = Global.Genesis2Track.My.MyProject.Forms.Genesis
         g.Show()

@@ -34,16 +34,20 @@ Public Class JoinTests
     End Function
 
     <Fact>
-    Public Sub TimersOpensTheLogicEditorProtected()
+    Public Sub TimersEditsTheLogicTimersProtected()
         Dim g = Edit(StartOffline())
         Dim protect As Boolean
         Answer(Note(Sub(f)
-                        protect = CType(f, frm_LogicBlock).Protect
-                        f.DialogResult = DialogResult.Cancel
+                        Dim block = CType(f, frm_LogicBlock)
+                        protect = block.Protect
+                        block.Timer0.Value = 500
+                        Invoke(block.Timer0, "OnLeave", EventArgs.Empty)
+                        block.btnDone.PerformClick()
                     End Sub))
         g.TimingsToolStripMenuItem.PerformClick()
         Assert.Equal({"Special Logic Timers"}, Seen)
         Assert.True(protect)
+        Assert.Equal(100, g.EditController.G3Parameters.Timer(0))
     End Sub
 
     <Fact>
