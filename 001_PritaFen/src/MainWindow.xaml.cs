@@ -1628,6 +1628,7 @@ namespace PritaFen
                 systemMap.ConnectedZoneAddress = Convert.ToInt32(selectedButton.Tag);
                 if (ZoneController.ControllerConnected)
                 {
+                    dualZoneController.ReadConfigurationsFromZone(channel, systemMap.ConnectedZoneAddress, ref dualZoneController.Module_Configuration_Object, systemMap.ConnectedDZCId);
                     dualZoneController.Module_Configuration_Object.ACE_Zone_OpType = ACE_Operation_Type_e.ACE_Enabled;
                     if (dualZoneController.WriteConfigurationsToZone(channel, systemMap.ConnectedZoneAddress, ref dualZoneController.Module_Configuration_Object, systemMap.ConnectedDZCId))
                     {

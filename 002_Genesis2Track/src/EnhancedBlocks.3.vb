@@ -372,18 +372,6 @@ Partial Public Class EnhancedBlocks
         MapIOP.Show()
     End Sub
 
-    Private Sub btnCloneUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCloneUp.Click
-        Genesis.TrackCloneUpstream()
-    End Sub
-
-    Private Sub btnCloneDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCloneDown.Click
-        Genesis.TrackCloneDownstream()
-    End Sub
-
-    Private Sub btnCloneBoth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCloneBoth.Click
-        Genesis.TrackCloneBothDirections()
-    End Sub
-
     ''' <summary>
     ''' If no option is checked, the previous mode is kept. Yellow marks a selected mode that has
     ''' not been written yet.

@@ -1107,7 +1107,7 @@ ErrHandler:
     ''' <summary>
     ''' Same as the settings clones, but covering the tracking settings only.
     ''' </summary>
-    Friend Sub TrackCloneUpstream()
+    Private Sub TrackCloneUpstream()
         Dim Response As DialogResult
 
         Response = MessageBox.Show("This will replace the tracking settings in all controllers" + Chr(13) + Chr(10) + _
@@ -1123,7 +1123,7 @@ ErrHandler:
 
 
     End Sub
-    Friend Sub TrackCloneDownstream()
+    Private Sub TrackCloneDownstream()
         Dim Response As DialogResult
 
         Response = MessageBox.Show("This will replace the tracking settings in all controllers" + Chr(13) + Chr(10) + _
@@ -1137,7 +1137,7 @@ ErrHandler:
         End If
     End Sub
 
-    Friend Sub TrackCloneBothDirections()
+    Private Sub TrackCloneBothDirections()
         Dim Response As DialogResult
 
         Response = MessageBox.Show("This will replace the tracking settings in all controllers" + Chr(13) + Chr(10) + _

@@ -10,6 +10,7 @@ Public Class SpecialWizardEnhanced
     ''' </summary>
     Dim FunctionNumber As New List(Of Integer)
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        Me.Close()
         Me.Dispose()
     End Sub
 
@@ -162,6 +163,7 @@ Public Class SpecialWizardEnhanced
         ' refilled, so the refill reflects the changed parameters.
         Genesis.LogicMethods.IdentifyCurrentLogic()
         Genesis.RefillFormParameters()
+        Me.Close()
         Me.Dispose()
     End Sub
 

@@ -35,6 +35,7 @@ Public Class SpecialWizardStandard
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         ' Cancel closes the dialog without refreshing the main screen.
+        Me.Close()
         Me.Dispose()
     End Sub
 
@@ -120,6 +121,7 @@ Public Class SpecialWizardStandard
             ' After installing new logic - reload data fields and exit
             Genesis.RefillFormParameters()
 
+            Me.Close()
             Me.Dispose()
         End If
     End Sub

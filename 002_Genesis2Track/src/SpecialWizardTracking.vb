@@ -12,6 +12,7 @@ Public Class SpecialWizardTracking
     'Allows the user to cancel the wizard
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         'The form is disposed
+        Me.Close()
         Me.Dispose()
 
     End Sub
@@ -218,6 +219,7 @@ Leap:
         ' is refilled before this form is disposed.
         Genesis.TrackLogicMethods.IdentifyCurrentLogic()
         Genesis.RefillFormTracking()
+        Me.Close()
         Me.Dispose()
     End Sub
 

@@ -1,5 +1,3 @@
-Imports System.Runtime.InteropServices
-
 ' Declarations of the Silicon Labs USBXpress driver DLL (SiUSBXp.dll, see AN197) that
 ' SendReceiveUSB and Genesis.CheckForController call. Every function returns an SI_STATUS:
 ' 0 = success, &HFF = device not found.

@@ -943,6 +943,7 @@ Public Class WizardNew
             ' the next file is loaded in place.
             lisp_halt()
             Clear()
+            Close()
             Dispose()
 
         Else

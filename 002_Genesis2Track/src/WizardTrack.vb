@@ -902,6 +902,7 @@ Public Class WizardTrack
             lisp_halt()
             Clear()
             Genesis.TrackingWizardActive = False
+            Me.Close()
             Me.Dispose()
         Else
             ' Same load order as WizardTrack_Load but without reset_lisp_machine, so Lisp

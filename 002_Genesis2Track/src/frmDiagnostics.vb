@@ -2,7 +2,8 @@ Public Class frmDiagnostics
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
 
-        ' Disposing the form closes it. This instance cannot be shown again afterwards.
+        ' Closed, then disposed: this instance cannot be shown again afterwards.
+        Me.Close()
         Me.Dispose()
 
     End Sub
@@ -19,6 +20,7 @@ Public Class frmDiagnostics
         Else
             ' A failed read closes the window, whether it came from Load, Read/Refresh or the
             ' re-read after Clear.
+            Me.Close()
             Me.Dispose()
         End If
 

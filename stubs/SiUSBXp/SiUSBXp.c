@@ -10,7 +10,10 @@
  * 0 = no adapter, checked again at each device count so that a running
  * program can lose or find its adapter. Position 0 is the discharge end,
  * addresses start at 2049, and the adapter is attached to the controller at
- * position N/2.
+ * position N/2. Every controller is a tracking one, but those whose positions
+ * GENESIS_STANDARD lists (comma-separated, read at each SI_Open) are standard
+ * ones: a standard model number and hardware revision, the enhanced status bit
+ * clear, and a parameter block of one logic rule.
  *
  * Build: gcc -shared -fPIC -O2 -o libSiUSBXp.so SiUSBXp.c
  */
@@ -21,9 +24,9 @@ typedef unsigned char u8;
 #define MAXN 800
 
 /* Each reply is kept whole, echo included, so indexes match the program's:
-   WhoIs, status, parameter block, diagnostics, configuration, tracking ID,
-   tracking parameters. */
-static struct ctl { u8 who[16], st[6], par[53], dia[41], cfg[18], tid[7], trk[64]; } c[MAXN];
+   WhoIs, status, parameter block, diagnostics, configuration, tracking
+   parameters. */
+static struct ctl { u8 who[16], st[6], par[53], dia[41], cfg[18], trk[64]; } c[MAXN];
 static int n = -1, loc, txn, esc, rxn, rxp, pstate, pendn; /* pstate: 0 idle, 1 waiting, 2 done */
 static u8 tx[1024], rx[1024], pend[80];
 
@@ -52,9 +55,31 @@ static void init(void)
 		memcpy(p->st, (u8[]){0x11,0,0,0,4 | (j == 0) << 1 | (j == n - 1),175}, 6);
 		memcpy(p->par, (u8[]){0x20,1,0x32,1,0x70,30}, 6);
 		memcpy(p->cfg, (u8[]){0x20,3,0x0F}, 3);
-		memcpy(p->tid, (u8[]){0x20,5,4}, 3);
 		memcpy(p->trk, (u8[]){0x20,6,0x3D,36,25}, 5);
 		setaddr(j, 2049 + j);
+	}
+}
+
+/* Makes the controllers listed in GENESIS_STANDARD standard, the others tracking. */
+static void kinds(void)
+{
+	const char *e = getenv("GENESIS_STANDARD");
+	char *end;
+	for (int j = 0; j < n; j++) {
+		memcpy(c[j].who, who0, 16);
+		c[j].st[4] |= 4;
+		c[j].par[2] = 0x32;
+	}
+	while (e && *e) {
+		int j = strtol(e, &end, 10);
+		if (end == e) break;
+		if (j >= 0 && j < n) {
+			c[j].who[2] = 0xF8;	/* model 032.504: not tracking */
+			c[j].who[8] = 0x65;	/* hardware revision 12-34561 REV 01: not enhanced */
+			c[j].st[4] &= ~4;
+			c[j].par[2] = 0x11;
+		}
+		e = *end ? end + 1 : end;
 	}
 }
 
@@ -81,25 +106,23 @@ static int run(int i, const u8 *q, int len, u8 *r)
 	case 0x1100: s = p->st; m = 6; break;
 	case 0x1200: s = lnk0; m = 5; break;
 	case 0x1300: s = run0; m = 8; break;
-	case 0x2001: s = p->par; m = 53; break;
+	case 0x2001: s = p->par; m = p->par[2] == 0x32 ? 53 : 20; break;
 	case 0x2002: s = p->dia; m = 41; break;
 	case 0x2003: s = p->cfg; m = 18; break;
-	case 0x2005: s = p->tid; m = 7; break;
 	case 0x2006: s = p->trk; m = 64; break;
 	case 0x2101: cpy(p->par, q, len, 50); break;
-	case 0x210D: cpy(p->tid, q, len, 4); break;
 	case 0x210E: cpy(p->trk, q, len, 61); break;
 	case 0x2202: case 0x2203: case 0x2204: case 0x220A: case 0x220B: case 0x220C:
 		for (j = 0; j < n; j++)
 			if (side(i, j, x < 5 ? x - 1 : x - 9) && !(c[j].cfg[8] & 1)) {
-				if (x < 5) memcpy(c[j].par, p->par, 53);
+				if (x < 5) memcpy(c[j].par + 3, p->par + 3, 50);
 				else memcpy(c[j].trk, p->trk, 64);
 			}
 		break;
 	case 0x2205: clear(p); break;
 	case 0x2206:
 		j = i ? i - 1 : i + 1;
-		if (j < n) memcpy(p->par, c[j].par, 53);
+		if (j < n) memcpy(p->par + 3, c[j].par + 3, 50);
 		break;
 	case 0x2207: case 0x2208: case 0x2209:
 		for (j = 0; j < n; j++)
@@ -198,6 +221,7 @@ int SI_Open(int dev, void **h)
 {
 	init();
 	if (!n || dev) return 0xFF;
+	kinds();
 	*h = c;
 	return 0;
 }

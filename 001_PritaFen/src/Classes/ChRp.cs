@@ -258,7 +258,7 @@ namespace PritaFen.Classes
                 if (ZoneController.SendReceive.AdapterIsUSB)
                 {
                     // Open device driver
-                    ZoneController.SendReceive.OpenCom();
+                    ZoneController.SendReceive.OpenUSB();
                 }
 
                 int Counter = 0;

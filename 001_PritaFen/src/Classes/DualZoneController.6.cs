@@ -1097,7 +1097,7 @@ namespace PritaFen.Classes
         }
         public int Get8U(byte[] buf, int idx)
         {
-            return BitConverter.ToChar(buf, idx);
+            return buf[idx];
         }
 
         public int Get16U(byte[] buf, int idx)

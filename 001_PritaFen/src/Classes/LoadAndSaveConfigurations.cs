@@ -15,7 +15,7 @@ namespace PritaFen.Classes
     public class LoadAndSaveConfigurations
     {
         /// <summary>
-        /// Set to true once a save path is chosen; nothing in this class sets it back to false.
+        /// Set to true once a save path is chosen, and back to false when the save dialog is cancelled.
         /// </summary>
         public static bool isOpen = false;
         /// <summary>
@@ -192,6 +192,7 @@ namespace PritaFen.Classes
             }
             else
             {
+                isOpen = false;
                 return false;
             }
 

@@ -10,6 +10,15 @@ namespace PritaFen.Classes
     public class SendReceiveUSB : Genesis2Track.SendReceiveUSB
     {
         /// <summary>
+        /// Opens the USB adapter; a serial cable has none, so nothing is opened then.
+        /// </summary>
+        public void OpenUSB()
+        {
+            if (AdapterIsUSB)
+                OpenCom();
+        }
+
+        /// <summary>
         /// Writes a frame that ChRp has already closed with its CRC, then reads for up to 1.5 s
         /// until a whole reply frame (payload length in byte 2, plus 5) has come. The reply goes
         /// to ChRp.RxMsg, cut to the frame when whole and all zero when nothing came. True means a

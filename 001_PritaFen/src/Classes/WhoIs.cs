@@ -243,7 +243,7 @@ namespace PritaFen.Classes
             {
                 // The USB link must be opened before either query path.
                 var Comm = ZoneController.SendReceive;
-                Comm.OpenCom();
+                Comm.OpenUSB();
                 if (ZoneController.RemoteMode)
                 {
                     Comm.ReturnBytesNew = Comm.AccessRemoteController(xBytes, LocalAddress, RemoteAddress);

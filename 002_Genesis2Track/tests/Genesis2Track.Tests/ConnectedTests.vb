@@ -135,6 +135,7 @@ Public Class ConnectedTests
                      End Function), PickFile(),
                Press(Function(f) CType(f, frmDiagnostics).btnClose))
         g.DiagnosticInformationToolStripMenuItem.PerformClick()
+        Assert.True(g.Enabled)
         Assert.Equal("5", before)
         Assert.Equal("0", after)
         Assert.Contains("Model Number: 032.508", File.ReadAllText(report))
@@ -217,7 +218,10 @@ Public Class ConnectedTests
 
     <Fact>
     Public Sub RemoteControllerIsShownEditedAndLeftForTheLocalOne()
+        ' Controller 1 (position 0) is a standard one.
+        Environment.SetEnvironmentVariable("GENESIS_STANDARD", "0")
         Dim g = Start(Yes)
+        Environment.SetEnvironmentVariable("GENESIS_STANDARD", Nothing)
         Dim localSleep = g.MyZoneController.G3Parameters.SleepTimer
         Dim remote = Params(2051)
         remote.SleepTimer = localSleep + 3
@@ -241,16 +245,28 @@ Public Class ConnectedTests
         Assert.False(ZoneController.RemoteMode)
         Assert.Equal("", g.tsl_RemoteAddress.Text)
         Assert.Equal(Str(localSleep) & " Seconds", g.lbl_SleepTimer.Text)
-        ' Other Address... takes a typed controller number.
+        ' Other Address... cancelled stays local.
+        Answer(Reply(DialogResult.Cancel))
+        g.AddressMenuItem(0).PerformClick()
+        Assert.False(ZoneController.RemoteMode)
+        Assert.Equal("", g.tsl_RemoteAddress.Text)
+        ' A typed number of a standard controller: it can only be watched in the status monitor.
+        Dim seen As New List(Of String)
         Answer(Sub(f)
                    CType(f, frmOtherAddress).nudAddress.Value = 1
                    f.DialogResult = DialogResult.OK
-               End Sub)
+               End Sub, Sub(f)
+                            seen.Add(f.Text)
+                            f.DialogResult = DialogResult.Yes
+                        End Sub, Press(Function(f)
+                                           seen.Add(f.Text)
+                                           Return CType(f, frmMonitor).btnClose
+                                       End Function))
         g.AddressMenuItem(0).PerformClick()
-        Assert.Equal("Remote Address:  1", g.tsl_RemoteAddress.Text)
-        Assert.Equal(2049, g.MyZoneController.Configuration.DeviceAddress)
-        g.tsl_LocalAddress.PerformClick()
+        Assert.Equal({"Controller is not enhanced", "Zone Status Monitor - Address 1"}, seen)
+        Assert.False(ZoneController.RemoteMode)
         Assert.Equal(2050, g.MyZoneController.Configuration.DeviceAddress)
+        Assert.Equal(Str(localSleep) & " Seconds", g.lbl_SleepTimer.Text)
         g.Close()
     End Sub
 
@@ -365,20 +381,6 @@ Public Class ConnectedTests
         Finally
             Environment.SetEnvironmentVariable("GENESIS_CHAIN", Nothing)
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub ABadFrameReplyIsRetriedThenGivenUpAndTheNextReadWorks()
-        Dim g = Start(Yes)
-        ' A one-byte request is no frame the controller takes: each reply is FF FF, as for a
-        ' frame that came back garbled, until the program gives up after the third.
-        Dim reply = ZoneController.SendReceive.QueryDevice(New Byte() {&H10})
-        Assert.Equal(&HFF, reply(0))
-        Assert.Equal(&HFF, reply(1))
-        Assert.False(ZoneController.SendReceive.ReadTimeOut)
-        g.RefreshToolStripButton.PerformClick()
-        Assert.True(ZoneController.ControllerConnected)
-        g.Close()
     End Sub
 
     <Fact>

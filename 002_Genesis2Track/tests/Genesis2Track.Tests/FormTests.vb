@@ -58,15 +58,4 @@ Public Class FormTests
         Assert.False(g.Password)
         Assert.False(g.LorririaToolStripMenuItem.Visible)
     End Sub
-
-    <Fact>
-    Public Sub OtherAddressCancelStaysLocal()
-        Dim g = StartOffline()
-        g.LocalAddress = 2050
-        g.RemoteAddress = 2051
-        Answer(Reply(DialogResult.Cancel))
-        Dim other As New frmOtherAddress
-        other.ShowDialog()
-        Assert.Equal(2050, g.RemoteAddress)
-    End Sub
 End Class

@@ -54,6 +54,9 @@ Public Class JoinTests
     Public Sub AdvancedOptionsOpensTheAdvancedTrackingForm()
         Dim g = StartConnected()
         Invoke(g, "OnKeyUp", New KeyEventArgs(Keys.F7 Or Keys.Alt))
+        ' At the form's normal width the menu bar makes room for it.
+        Assert.Equal(437, g.ClientSize.Width)
+        Assert.Equal(ToolStripItemPlacement.Main, g.AdvancedToolStripMenuItem.Placement)
         Answer(Note(Reply(DialogResult.Cancel)))
         g.AdvancedSettingsMenuItem.PerformClick()
         Assert.Equal({"Advanced Options"}, Seen)
@@ -117,31 +120,14 @@ Public Class JoinTests
         Answer(Note(Reply(DialogResult.Yes)))
         g.CloneTrackingBothDirectionsToolStripMenuItem.PerformClick()
         Assert.Equal({length + 1, length + 1}, {ZoneLength(2049), ZoneLength(2051)})
-        Assert.Equal(CloneQuestions, Seen)
-    End Sub
-
-    <Fact>
-    Public Sub TrackCloneToolbarButtonsAskBeforeCloning()
-        Dim g = StartConnected()
+        ' The toolbar buttons ask the same questions; No clones nothing.
+        SetZoneLength(g, length + 2)
         For Each button In {g.TrackCloneUpToolStripButton, g.TrackCloneDownToolStripButton, g.TrackCloneBothToolStripButton}
             Answer(Note(Reply(DialogResult.No)))
             button.PerformClick()
         Next
-        Assert.Equal(CloneQuestions, Seen)
-    End Sub
-
-    <Fact>
-    Public Sub EnhancedBlocksCloneButtonsRunTheTrackClones()
-        Dim g = Lorriria(Edit(StartConnected()))
-        g.TrackingLogicToolStripMenuItem.PerformClick()
-        Dim blocks = Global.Genesis2Track.My.MyProject.Forms.EnhancedBlocks
-        ' The three buttons are laid out hidden, so their Click is raised as a click would.
-        For Each button In {blocks.btnCloneUp, blocks.btnCloneDown, blocks.btnCloneBoth}
-            Answer(Note(Reply(DialogResult.No)))
-            Invoke(button, "OnClick", EventArgs.Empty)
-        Next
-        blocks.Close()
-        Assert.Equal(CloneQuestions, Seen)
+        Assert.Equal({length + 1, length + 1}, {ZoneLength(2049), ZoneLength(2051)})
+        Assert.Equal(CloneQuestions.Concat(CloneQuestions), Seen)
     End Sub
 
     <Fact>
@@ -177,6 +163,31 @@ Public Class JoinTests
         Invoke(g.lbl_SpecialLogic, "OnDoubleClick", EventArgs.Empty)
         Dim logic = g.LogicMethods
         Assert.Equal(logic.LogicDescription(Array.IndexOf(logic.LogicTitle, title)), shown)
+    End Sub
+
+    <Fact>
+    Public Sub HelpContentsShowsTheHelpFile()
+        ' Mono starts the program in MONO_HELP_VIEWER with the help file: here a script that keeps a copy.
+        Dim viewer = Path.Combine(Path.GetTempPath(), "viewer.sh")
+        Dim shown = Path.Combine(Path.GetTempPath(), "shown.chm")
+        File.Delete(shown)
+        File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "cp ""$1"" '" & shown & "'" & vbLf)
+        Process.Start("chmod", "+x " & viewer).WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        ' The program's own folder, as README's start command has it.
+        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        Try
+            Dim g = StartOffline()
+            g.ContentsToolStripMenuItem.PerformClick()
+            For tries = 1 To 50
+                If File.Exists(shown) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            ' A compiled help file.
+            Assert.Equal("ITSF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(shown), 0, 4))
+        Finally
+            Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
+        End Try
     End Sub
 
     ''' <summary>A folder of the stand-in update server, stubs/UpdateServer of the repository.</summary>

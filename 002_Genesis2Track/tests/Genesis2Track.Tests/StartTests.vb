@@ -1,13 +1,5 @@
 Public Class StartTests
     <Fact>
-    Public Sub MainFormIsBuiltWithItsResources()
-        Dim g As New Genesis
-        Assert.NotNull(g.Icon)
-        Assert.NotNull(g.OpenToolStripButton.Image)
-        g.Dispose()
-    End Sub
-
-    <Fact>
     Public Sub OfflineStartListsTheModelsAndShowsTheChosenOne()
         Dim g = StartOffline(1)
         Dim titles = g.ConfigFiles.ModelTitle

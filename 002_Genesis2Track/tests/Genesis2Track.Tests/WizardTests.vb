@@ -90,6 +90,8 @@ Public Class WizardTests
         Answer(Wizard(typed))
         DoubleClick(value)
         Assert.Equal(shown, value.Text)
+        ' The wizard closed, and the main window it disabled takes input again.
+        Assert.True(g.Enabled)
     End Sub
 
     <Fact>
@@ -118,20 +120,37 @@ Public Class WizardTests
         DoubleClick(g.lbl_SpecialLogic)
         Assert.Equal("Delayed Release", g.lbl_SpecialLogic.Text)
         Assert.Equal(50, g.EditController.G3Parameters.Timer(0))
+        Assert.True(g.Enabled)
     End Sub
 
     <Fact>
-    Public Sub StandardSpecialLogicWizardInstallsAOneBlockFunction()
-        Dim g = Editing()
-        Answer(Sub(f)
-                   Dim w = CType(f, SpecialWizardStandard)
-                   w.cmdOK.PerformClick()
-                   w.lstLogic.SelectedItem = "Delayed Release *"
-                   w.BeginInvoke(New MethodInvoker(AddressOf w.cmdOK.PerformClick))
-               End Sub, Wizard("1000"))
-        Global.Genesis2Track.My.MyProject.Forms.SpecialWizardStandard.ShowDialog()
-        Assert.Equal("Delayed Release", g.lbl_SpecialLogic.Text)
-        Assert.Equal(200, g.EditController.G3Parameters.Timer(0))
+    Public Sub StandardControllerGetsAOneBlockFunctionWrittenByDone()
+        ' The stand-in makes the local controller (position 1 of 3) a standard one.
+        Environment.SetEnvironmentVariable("GENESIS_STANDARD", "1")
+        Try
+            Dim g = Start(Reply(DialogResult.Yes))
+            Assert.Equal("Standard", g.lbl_ControllerType.Text)
+            Assert.False(g.EnhancedToolStripMenuItem.Enabled)
+            g.btn_Edit.PerformClick()
+            Answer(Sub(f)
+                       Dim w = CType(f, SpecialWizardStandard)
+                       w.cmdOK.PerformClick()
+                       w.lstLogic.SelectedItem = "Delayed Release *"
+                       w.BeginInvoke(New MethodInvoker(AddressOf w.cmdOK.PerformClick))
+                   End Sub, Wizard("1000"))
+            DoubleClick(g.lbl_SpecialLogic)
+            Assert.Equal("Delayed Release", g.lbl_SpecialLogic.Text)
+            Assert.True(g.Enabled)
+            Answer(Reply(DialogResult.OK))
+            g.btn_Edit.PerformClick()
+            Dim written As New G3Parameters
+            Assert.True(written.GetParameterInfo(2050, 2050))
+            Assert.Equal(200, written.Timer(0))
+            Assert.Equal(&H11, written.SizeByte)
+            g.Close()
+        Finally
+            Environment.SetEnvironmentVariable("GENESIS_STANDARD", Nothing)
+        End Try
     End Sub
 
     <Fact>
@@ -140,6 +159,7 @@ Public Class WizardTests
         Answer(Functions({"Divert on ID (1)"}, {}), Wizard(""))
         DoubleClick(g.lbl_TrackFunction)
         Assert.Equal("Divert on ID", g.lbl_TrackFunction.Text)
+        Assert.True(g.Enabled)
     End Sub
 
     <Fact>
