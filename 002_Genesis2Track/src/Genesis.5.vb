@@ -773,6 +773,10 @@ Partial Public Class Genesis
             AdvancedSettingsMenuItem.Enabled = False
             TrackingLogicToolStripMenuItem.Enabled = False
         End If
+        ' Mono moves only visible anchored controls with the form, so the hidden ones take Edit's row.
+        btn_Cancel.Top = btn_Edit.Top
+        btn_AcceptPreview.Top = btn_Edit.Top
+        btn_CancelPreview.Top = btn_Edit.Top
 
     End Sub
     Private Sub lbl_ZoneLength_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_ZoneLength.DoubleClick

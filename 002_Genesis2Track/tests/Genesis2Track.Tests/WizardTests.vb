@@ -132,6 +132,8 @@ Public Class WizardTests
             Assert.Equal("Standard", g.lbl_ControllerType.Text)
             Assert.False(g.EnhancedToolStripMenuItem.Enabled)
             g.btn_Edit.PerformClick()
+            ' The standard layout is the shortest: Cancel stands inside it, beside Done.
+            Assert.True(g.ClientRectangle.Contains(g.btn_Cancel.Bounds))
             Answer(Sub(f)
                        Dim w = CType(f, SpecialWizardStandard)
                        w.cmdOK.PerformClick()
@@ -147,6 +149,10 @@ Public Class WizardTests
             Assert.True(written.GetParameterInfo(2050, 2050))
             Assert.Equal(200, written.Timer(0))
             Assert.Equal(&H11, written.SizeByte)
+            g.LoadModelToolStripMenuItem.DropDownItems(0).PerformClick()
+            Assert.True(g.ClientRectangle.Contains(g.btn_AcceptPreview.Bounds))
+            Assert.True(g.ClientRectangle.Contains(g.btn_CancelPreview.Bounds))
+            g.btn_CancelPreview.PerformClick()
             g.Close()
         Finally
             Environment.SetEnvironmentVariable("GENESIS_STANDARD", Nothing)
