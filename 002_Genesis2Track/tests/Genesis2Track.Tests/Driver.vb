@@ -70,6 +70,14 @@ Public Module Driver
                                              End Sub)
     End Function
 
+    ''' <summary>Opens the Lorriria menu the only way there is, once Password is True.</summary>
+    Public Function Lorriria(ByVal g As Genesis) As Genesis
+        g.Password = True
+        Invoke(g, "OnKeyUp", New KeyEventArgs(Keys.H Or Keys.Control Or Keys.Alt Or Keys.Shift))
+        Assert.True(g.LorririaToolStripMenuItem.Visible)
+        Return g
+    End Function
+
     Public Function Invoke(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(target, args)
     End Function

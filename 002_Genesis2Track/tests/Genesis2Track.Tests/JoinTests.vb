@@ -25,14 +25,6 @@ Public Class JoinTests
         Return g
     End Function
 
-    ''' <summary>Opens the Lorriria menu the only way there is, once Password is True.</summary>
-    Private Function Lorriria(ByVal g As Genesis) As Genesis
-        g.Password = True
-        Invoke(g, "OnKeyUp", New KeyEventArgs(Keys.H Or Keys.Control Or Keys.Alt Or Keys.Shift))
-        Assert.True(g.LorririaToolStripMenuItem.Visible)
-        Return g
-    End Function
-
     <Fact>
     Public Sub TimersEditsTheLogicTimersProtected()
         Dim g = Edit(StartOffline())

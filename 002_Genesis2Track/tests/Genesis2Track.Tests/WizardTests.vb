@@ -18,11 +18,6 @@ Public Class WizardTests
         Return g
     End Function
 
-    ''' <summary>Takes the file name the program's file dialog offers.</summary>
-    Private Sub Accept(ByVal f As Form)
-        f.AcceptButton.PerformClick()
-    End Sub
-
     ''' <summary>The first visible control of the form of the given type, and text if given.</summary>
     Private Function Find(Of T As Control)(ByVal f As Control, Optional ByVal text As String = Nothing) As T
         For Each c As Control In f.Controls
@@ -206,7 +201,7 @@ Public Class WizardTests
         Dim saved = Path.Combine(Path.GetTempPath(), "WizardTests.ezl")
         File.Delete(saved)
         g.SaveFileDialog1.FileName = saved
-        Answer(AddressOf Accept)
+        Answer(PickFile())
         g.SaveToolStripMenuItem.PerformClick()
         Dim read As New ConfigFiles
         Assert.NotEmpty(read(saved))
@@ -217,7 +212,7 @@ Public Class WizardTests
     Public Sub OpenConfigurationPreviewsTheFileAndAcceptTakesIt()
         Dim g = Standard()
         g.OpenFileDialog1.FileName = Path.Combine(Path.GetDirectoryName(GetType(Genesis).Assembly.Location), "defaults", "Transport.ezd")
-        Answer(AddressOf Accept)
+        Answer(PickFile())
         g.OpenToolStripMenuItem.PerformClick()
         Assert.Equal(" 60 Seconds", g.lblSleepTimerPreview.Text)
         Assert.Equal(" 30 Seconds", g.lbl_SleepTimer.Text)
@@ -237,15 +232,12 @@ Public Class WizardTests
 
     <Fact>
     Public Sub SavedModelDefaultsAreListedAsAModel()
-        Dim g = Standard()
-        g.Password = True
-        Invoke(g, "OnKeyUp", New KeyEventArgs(Keys.H Or Keys.Control Or Keys.Alt Or Keys.Shift))
-        Assert.True(g.LorririaToolStripMenuItem.Visible)
+        Dim g = Lorriria(Standard())
         Answer(Sub(f)
                    Dim d = CType(f, SaveModelDefaults)
                    d.txtModelName.Text = "Test Zone"
                    d.BeginInvoke(New MethodInvoker(AddressOf d.OK_Button.PerformClick))
-               End Sub, AddressOf Accept)
+               End Sub, PickFile())
         g.SaveModelDefaultsToolStripMenuItem.PerformClick()
         Try
             Assert.Contains("Test Zone", Models())
