@@ -50,7 +50,6 @@ static void init(void)
 	loc = n / 2;
 	for (int j = 0; j < n; j++) {
 		struct ctl *p = &c[j];
-		memcpy(p->who, who0, 16);
 		memcpy(p->dia, dia0, 41);
 		memcpy(p->st, (u8[]){0x11,0,0,0,4 | (j == 0) << 1 | (j == n - 1),175}, 6);
 		memcpy(p->par, (u8[]){0x20,1,0x32,1,0x70,30}, 6);
