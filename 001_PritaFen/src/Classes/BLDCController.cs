@@ -1359,7 +1359,7 @@ namespace PritaFen.Classes
           Zone = 1;
         }
       }
-      TxData[PARM] = PARM_ACE_BLDC_PROFILE;                // Parameter object
+      TxData[PARM] = PARM_ACE_CONFIGURATION;               // Parameter object
       TxData[LEN] = 0x3F;                                  // Length
       TxData[3] = Zone;                                     //Zone Information
       // Payload bytes 0 and 1 hold the legacy address low then high, and 2 and 3 the app code low
