@@ -91,6 +91,8 @@ namespace PritaFen.Classes
         {
             int dzcId = (int)e.Argument;
 
+            try
+            {
             // A dzcId of 0 means every controller in the system map. Any other value selects that
             // one controller.
             if (dzcId == 0)
@@ -135,9 +137,13 @@ namespace PritaFen.Classes
 
                 worker.ProgressChanged -= new ProgressChangedEventHandler(IndividualBackup_ProgressChanged);
             }
+            }
+            finally
+            {
             // This is reached both after a normal finish and after a cancel break. It releases the
             // UI thread waiting at resetEvent.WaitOne.
             resetEvent.Set();
+            }
         }
 
         private void SystemBackup_ProgressChanged(object sender, ProgressChangedEventArgs e)
@@ -160,6 +166,8 @@ namespace PritaFen.Classes
 
         private void Worker_BackupCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
+            if (e.Error != null && !((BackgroundWorker)sender).CancellationPending)
+                MainWindow.reportList.Clear();
             // On cancel, the dialog has already returned from ShowDialog, so any error from
             // closing it again is ignored.
             if (e.Cancelled)
@@ -241,6 +249,8 @@ namespace PritaFen.Classes
         {
             int dzcId = (int)e.Argument;
 
+            try
+            {
             if (dzcId == 0)
             {
                 worker.ProgressChanged += new ProgressChangedEventHandler(SystemRestore_ProgressChanged);
@@ -260,10 +270,10 @@ namespace PritaFen.Classes
                     string fileName = string.Empty;
                     try
                     {
-                        // First throws when no file name contains this id. The catch then records
+                        // First throws when no file is named for this id. The catch then records
                         // a Report holding only DzcId, so the controller still shows in the
                         // report. fileName stays empty, so no restore is attempted for it.
-                        fileName = fileNames.Where(zone => zone.Contains("DZC_" + zoneInfo.DzcId.ToString())).First();
+                        fileName = fileNames.Where(zone => System.IO.Path.GetFileName(zone) == "DZC_" + zoneInfo.DzcId.ToString() + ".ezlbak").First();
                     }
                     catch (Exception)
                     {
@@ -287,7 +297,7 @@ namespace PritaFen.Classes
 
                 // FirstOrDefault gives null when nothing matches. In that case no report is added,
                 // the list stays empty and the run ends as "Restore failed".
-                var fileName = fileNames.Where(zone => zone.Contains("DZC_" + dzcId.ToString())).FirstOrDefault();
+                var fileName = fileNames.Where(zone => System.IO.Path.GetFileName(zone) == "DZC_" + dzcId.ToString() + ".ezlbak").FirstOrDefault();
 
                 if (string.IsNullOrEmpty(fileName))
                 {
@@ -302,7 +312,11 @@ namespace PritaFen.Classes
 
                 worker.ProgressChanged -= new ProgressChangedEventHandler(IndividualRestore_ProgressChanged);
             }
+            }
+            finally
+            {
             resetEvent.Set();
+            }
         }
 
         private void SystemRestore_ProgressChanged(object sender, ProgressChangedEventArgs e)
@@ -324,6 +338,8 @@ namespace PritaFen.Classes
 
         private void Worker_RestoreCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
+            if (e.Error != null && !((BackgroundWorker)sender).CancellationPending)
+                MainWindow.reportList.Clear();
             if (e.Cancelled)
             {
                 try
