@@ -434,19 +434,17 @@ namespace PritaFen.Classes
                 byte[] RBuffer = new byte[266];
                 byte RBbytes = 0;
 
+                Monitor.Enter(bufLock);
                 if (buf.Count > 0)
                 {
-                    // Count is read before the lock. Bytes appended in between stay in buf for the
-                    // next pass.
+                    // Count is read under the lock, which stays held while Tbuf is examined.
                     x = buf.Count;
-                    Monitor.Enter(bufLock);
 
                     Tbuf.AddRange(buf.GetRange(0, x));
                     // mybuf keeps everything received since the last request, for the hex dump
                     // built on timeout.
                     mybuf.AddRange(buf.GetRange(0, x));
                     buf.RemoveRange(0, x);
-                    Monitor.Exit(bufLock);
 
                     // At least 5 bytes, the size of a frame with an empty payload.
                     if (Tbuf.Count > 4)
@@ -494,6 +492,7 @@ namespace PritaFen.Classes
                         }
                     }
                 }
+                Monitor.Exit(bufLock);
 
                 // Set by Receive after each read and by the close paths.
                 procproto.WaitOne();
@@ -559,17 +558,23 @@ namespace PritaFen.Classes
 
             if (PritaFen.MainWindow.controllerIsDZC)
             {
-                buf.Clear();    // Clear byte buffers dirtied from stream reception.
+                lock (bufLock)
+                {
+                    buf.Clear();    // Clear byte buffers dirtied from stream reception.
 
-                Tbuf.Clear();
+                    Tbuf.Clear();
+                }
             }
             else
             {
                 // Otherwise only a single leftover byte is dropped. Longer partial data is kept
                 // and may run into the reply.
-                if (Tbuf.Count == 1)
+                lock (bufLock)
                 {
-                    Tbuf.Clear();
+                    if (Tbuf.Count == 1)
+                    {
+                        Tbuf.Clear();
+                    }
                 }
             }
 
@@ -623,8 +628,11 @@ namespace PritaFen.Classes
             }
 
             // Both buffers are cleared on every exit so the next request starts empty.
-            mybuf.Clear();
-            Tbuf.Clear();
+            lock (bufLock)
+            {
+                mybuf.Clear();
+                Tbuf.Clear();
+            }
             return result;
         }
 
