@@ -415,7 +415,7 @@ Public Class Configuration
         m_IOP(7) = ((m_ConfigBytes(12) And &HF0) / 16)
         ' Only longer responses carry the divert IDs (bytes 13 to 16) and the EBlock flags (byte
         ' 17). Shorter responses take the defaults in the Else branch.
-        If (m_ConfigBytes.GetUpperBound(0)) > 14 Then
+        If (m_ConfigBytes.GetUpperBound(0)) > 16 Then
             m_DivertID(0) = m_ConfigBytes(13)
             m_DivertID(1) = m_ConfigBytes(14)
             m_DivertID(2) = m_ConfigBytes(15)

@@ -222,9 +222,9 @@ namespace PritaFen.Classes
                 m_IOP[7] = (ReturnByteData[12] & 0xF0) / 0x10;
 
                 // The divert IDs and E-Block flags are decoded only when the reply's last index is
-                // above 14, which means it holds at least 16 bytes. Otherwise the else branch sets
+                // above 16, which means it holds at least 18 bytes. Otherwise the else branch sets
                 // defaults in their place.
-                if (ReturnByteData.GetUpperBound(0) > 14)
+                if (ReturnByteData.GetUpperBound(0) > 16)
                 {
                     m_DivertID[0] = ReturnByteData[13];
                     m_DivertID[1] = ReturnByteData[14];
