@@ -130,6 +130,8 @@ namespace PritaFen.Classes
                 if (!SendReceive.AdapterIsUSB)
                 {
                     string[] ports = SerialPort.GetPortNames();
+                    if (SendReceive.ComPort.IsOpen)
+                        SendReceive.ComPort.Close();
                     for (var i = 0; i < ports.Length; i++)
                     {
                         // Each port is named in turn. The first one whose WhoIs answers is left as
