@@ -657,14 +657,14 @@ ErrHandler:
 
         Else
             ' A failed reply marks the controller disconnected. On a remote timeout the view falls
-            ' back to the local controller; any other failure is handled as no controller
+            ' back to the local controller instead; any other failure is handled as no controller
             ' connected.
-            ZoneController.ControllerConnected = False
             'reset to look at the last controller you actually got information back from
             If ZoneController.SendReceive.RemoteTimeOut Then
                 ResetToLocal()
                 Return GotIt
             Else
+                ZoneController.ControllerConnected = False
                 NoControllerConnected()
             End If
 

@@ -17,8 +17,8 @@ namespace PritaFen.Classes
 
         /// <summary>
         /// Returns false without querying when no controller is connected. A failed WhoIs marks the
-        /// controller disconnected. If the failure was a remote timeout, it falls back to the local
-        /// controller and still returns false.
+        /// controller disconnected, except after a remote timeout: then it falls back to the local
+        /// controller, which is marked disconnected only if it fails too, and still returns false.
         /// </summary>
         public bool GetWhoIsInfo()
         {
@@ -34,14 +34,13 @@ namespace PritaFen.Classes
 
                 if (!Votes)
                 {
-                    ZoneController.ControllerConnected = false;
-
                     if (ZoneController.SendReceive.RemoteTimeOut)
                     {
                         ResetToLocal();
                         return Votes;
                     }
 
+                    ZoneController.ControllerConnected = false;
                 }
 
             }
@@ -377,6 +376,16 @@ namespace PritaFen.Classes
                         else
                         {
                             g3params = CopyDZCLogicBlock(g3params, MainWindow.configFiles);
+                            setMask = g3params.SetMask;
+                            setPattern = g3params.SetPattern;
+                            clearMask = g3params.ClearMask;
+                            clearPattern = g3params.ClearPattern;
+                            stateMask = g3params.StateMask;
+                            statePattern = g3params.StatePattern;
+                            outDelay = g3params.OutDelay;
+                            outState = g3params.OutState;
+                            flags = g3params.Flags;
+                            timer = g3params.Timer;
                         }
                     }
                     else
@@ -398,6 +407,16 @@ namespace PritaFen.Classes
                         else
                         {
                             g3params = CopyDZCLogicBlock(g3params, MainWindow.configFiles);
+                            setMask = g3params.SetMask;
+                            setPattern = g3params.SetPattern;
+                            clearMask = g3params.ClearMask;
+                            clearPattern = g3params.ClearPattern;
+                            stateMask = g3params.StateMask;
+                            statePattern = g3params.StatePattern;
+                            outDelay = g3params.OutDelay;
+                            outState = g3params.OutState;
+                            flags = g3params.Flags;
+                            timer = g3params.Timer;
                         }
                     }
                 }

@@ -401,6 +401,19 @@ Public Class ConnectedTests
         Assert.Equal("Local Address:  2", g.tsl_LocalAddress.Text)
         Assert.Equal("", g.tsl_RemoteAddress.Text)
         Assert.Equal(2050, g.MyZoneController.Configuration.DeviceAddress)
+        ' A remote controller that no longer answers a Refresh: the local one is read again.
+        g.AddressMenuItem(3).PerformClick()
+        ZoneController.RemoteMode = False
+        ZoneController.Addressing.StartingAddress = 2060
+        ZoneController.SendReceive.QueryDevice(ZoneController.Addressing.InitializeAddressingUpstream)
+        ZoneController.RemoteMode = True
+        Answer(OK)
+        g.RefreshToolStripButton.PerformClick()
+        Assert.False(ZoneController.RemoteMode)
+        Assert.Equal("032.508", g.lbl_ModelNumber.Text)
+        Assert.Equal(2060, g.MyZoneController.Configuration.DeviceAddress)
+        ZoneController.Addressing.StartingAddress = 2050
+        ZoneController.SendReceive.QueryDevice(ZoneController.Addressing.InitializeAddressingUpstream)
         g.Close()
     End Sub
 End Class
