@@ -147,11 +147,15 @@ namespace PritaFen.Classes
                     if (MainWindow.OfflineController.G3Parameters.SizeByte == 0)
                     {
                         // SizeByte is filled in only while it is still zero, so a size already
-                        // known from the offline model is kept. Selection 1 gets 17 and every
-                        // other selection gets 30 here.
+                        // known from the offline model is kept. Selection 1 gets 17, selection 2
+                        // gets 50 and every other selection gets 30 here.
                         if (MainWindow.offlineControllerSelected == 1)
                         {
                             MainWindow.OfflineController.G3Parameters.SizeByte = 17;
+                        }
+                        else if (MainWindow.offlineControllerSelected == 2)
+                        {
+                            MainWindow.OfflineController.G3Parameters.SizeByte = 50;
                         }
                         else
                         {
