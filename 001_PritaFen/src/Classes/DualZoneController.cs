@@ -502,8 +502,8 @@ namespace PritaFen.Classes
         /// <summary>
         /// Returns true at the first field where the live Module_Parameter_Object differs from
         /// Offline_Module_Parameter_Object, false when every checked field matches. e24_Speed, the
-        /// ZPA window size and offset, Accumulate_Mode, Tracking_Mode and SSC_Motor_Speed are not
-        /// checked, although Write_Parameter_Object_To_Module packs them. A null object or nested
+        /// ZPA window size and offset, Accumulate_Mode, Tracking_Mode and SSC_Motor_Speed are
+        /// checked last, as Write_Parameter_Object_To_Module packs them. A null object or nested
         /// block throws, and nothing here catches it.
         /// </summary>
         private bool CompareParameterObjects()
@@ -777,6 +777,20 @@ namespace PritaFen.Classes
             }
 
             if (Module_Parameter_Object.SSC_Channel_3.Type != Offline_Module_Parameter_Object.SSC_Channel_3.Type)
+            {
+                return true;
+            }
+
+            // Check the remaining packed fields //
+
+            if (Module_Parameter_Object.e24_Speed != Offline_Module_Parameter_Object.e24_Speed ||
+                Module_Parameter_Object.ZPA_Window_Size != Offline_Module_Parameter_Object.ZPA_Window_Size ||
+                Module_Parameter_Object.ZPA_Window_Offset != Offline_Module_Parameter_Object.ZPA_Window_Offset ||
+                Module_Parameter_Object.Accumulate_Mode != Offline_Module_Parameter_Object.Accumulate_Mode ||
+                Module_Parameter_Object.Tracking_Mode != Offline_Module_Parameter_Object.Tracking_Mode ||
+                Module_Parameter_Object.SSC_Motor_Speed.Zone != Offline_Module_Parameter_Object.SSC_Motor_Speed.Zone ||
+                Module_Parameter_Object.SSC_Motor_Speed.Signal != Offline_Module_Parameter_Object.SSC_Motor_Speed.Signal ||
+                Module_Parameter_Object.SSC_Motor_Speed.Type != Offline_Module_Parameter_Object.SSC_Motor_Speed.Type)
             {
                 return true;
             }
