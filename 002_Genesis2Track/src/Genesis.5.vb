@@ -523,6 +523,7 @@ Partial Public Class Genesis
         For i = 1 To 800
             If i <> LocalAddress - 2048 Then
                 AddressMenuItem(i).Text = String.Empty
+                AddressMenuItem(i).Enabled = True
             End If
         Next
 

@@ -191,7 +191,10 @@ namespace PritaFen.Classes
                 for (int i = 1; i <= 800; i++)
                 {
                     if (i != MainWindow.LocalAddress - 2048)
+                    {
                         MainWindow.AddressMenuItem[i].Text = "";
+                        MainWindow.AddressMenuItem[i].Enabled = true;
+                    }
                 }
 
                 MainWindow.controllerInfo.GetDeviceStatus();
