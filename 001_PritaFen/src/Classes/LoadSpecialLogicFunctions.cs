@@ -90,9 +90,9 @@ namespace PritaFen.Classes
                         i++;
                     }
                 }
-                // Pads up to index 3 when fewer than three blocks are read. One block gives 1 + 3
-                // padding = 4 registers, but three blocks are kept as 3 with no padding.
-                if(i < 3)
+                // Pads up to index 3 when fewer than four blocks are read. One block gives 1 + 3
+                // padding = 4 registers, and three blocks give 3 + 1 padding = 4 registers.
+                if(i <= 3)
                 {
                     regList = WriteToRegisters(regList, i);
                 }
