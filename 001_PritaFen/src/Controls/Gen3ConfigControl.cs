@@ -506,14 +506,17 @@ namespace PritaFen.Controls
                 numberExtended += 1;
             }
             // 0 blocks set gives "Empty" and 2 or more give "Multiple...". With exactly one set,
-            // block 1's Logic_ID is shown with underscores as spaces, e.g. A_B shows as "A B".
+            // that block's Logic_ID is shown with underscores as spaces, e.g. A_B shows as "A B".
             if (numberExtended == 0)
             {
                 ret = "Empty";
             }
             else if (numberExtended == 1)
             {
-                ret = paramObject.Standard_Logic_Block_1.Logic_ID.ToString().Replace('_', ' ');
+                ret = (paramObject.Standard_Logic_Block_1.Logic_ID != Logic_Block_Function_e.No_Function ? paramObject.Standard_Logic_Block_1.Logic_ID
+                    : paramObject.Standard_Logic_Block_2.Logic_ID != Logic_Block_Function_e.No_Function ? paramObject.Standard_Logic_Block_2.Logic_ID
+                    : paramObject.Standard_Logic_Block_3.Logic_ID != Logic_Block_Function_e.No_Function ? paramObject.Standard_Logic_Block_3.Logic_ID
+                    : paramObject.Standard_Logic_Block_4.Logic_ID).ToString().Replace('_', ' ');
             }
             else if (numberExtended > 1)
             {

@@ -841,7 +841,7 @@ namespace PritaFen.Screens.File
 
         /// <summary>
         /// Builds the special logic summary for a parameter set. It is "Empty" when no block has a
-        /// non-zero Logic_ID, the text of block 1's Logic_ID when exactly one is non-zero, and
+        /// non-zero Logic_ID, the text of that block's Logic_ID when exactly one is non-zero, and
         /// "Multiple..." for two or more. IdentifyCurrentLogic is then merged in.
         /// </summary>
         public static string CalculateSpecialLogicPreviewLabel(EZPlus_Parameter_Object loadParams)
@@ -873,7 +873,10 @@ namespace PritaFen.Screens.File
             else if (numOfSpecialLogicFunc == 1)
             {
                 // Underscores in the enum name become spaces, so an ID named A_B shows as "A B".
-                specialLogicFunc = loadParams.Standard_Logic_Block_1.Logic_ID.ToString().Replace('_', ' ');
+                specialLogicFunc = (loadParams.Standard_Logic_Block_1.Logic_ID != Logic_Block_Function_e.No_Function ? loadParams.Standard_Logic_Block_1.Logic_ID
+                    : loadParams.Standard_Logic_Block_2.Logic_ID != Logic_Block_Function_e.No_Function ? loadParams.Standard_Logic_Block_2.Logic_ID
+                    : loadParams.Standard_Logic_Block_3.Logic_ID != Logic_Block_Function_e.No_Function ? loadParams.Standard_Logic_Block_3.Logic_ID
+                    : loadParams.Standard_Logic_Block_4.Logic_ID).ToString().Replace('_', ' ');
             }
             else if (numOfSpecialLogicFunc > 1)
             {
@@ -935,7 +938,10 @@ namespace PritaFen.Screens.File
             }
             else if (numOfSpecialLogicFunc == 1)
             {
-                specialLogicFunc = parameters.Standard_Logic_Block_1.Logic_ID.ToString().Replace('_', ' ');
+                specialLogicFunc = (parameters.Standard_Logic_Block_1.Logic_ID != Logic_Block_Function_e.No_Function ? parameters.Standard_Logic_Block_1.Logic_ID
+                    : parameters.Standard_Logic_Block_2.Logic_ID != Logic_Block_Function_e.No_Function ? parameters.Standard_Logic_Block_2.Logic_ID
+                    : parameters.Standard_Logic_Block_3.Logic_ID != Logic_Block_Function_e.No_Function ? parameters.Standard_Logic_Block_3.Logic_ID
+                    : parameters.Standard_Logic_Block_4.Logic_ID).ToString().Replace('_', ' ');
             }
             else if (numOfSpecialLogicFunc > 1)
             {
