@@ -146,10 +146,12 @@ namespace PritaFen.Controls
                 if (this._DialAngle < 0)
                 {
                     this.DialAngle = 0;
+                    MainWindow.timerValue = Convert.ToInt32(this.DialAngle * 0.22222222);
                 }
                 if (this._DialAngle > 270)
                 {
                     this.DialAngle = 270;
+                    MainWindow.timerValue = Convert.ToInt32(this.DialAngle * 0.22222222);
                 }
             }
             catch (Exception ex)
