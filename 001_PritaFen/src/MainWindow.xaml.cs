@@ -1450,6 +1450,9 @@ namespace PritaFen
                 {
                     if(dualZoneController.GetDZCWhoIs(channel, Convert.ToInt32(tempObj.Tag), systemMap.ConnectedDZCId, true))
                     {
+                        var previousZoneAddress = systemMap.ConnectedZoneAddress;
+                        var previousZoneId = systemMap.ConnectedZoneId;
+                        bool previousRemote = isConnectedToRemoteDZC;
                         systemMap.ConnectedZoneAddress = Convert.ToInt32(tempObj.Tag);
                         systemMap.ConnectedZoneId = Convert.ToInt32(tempObj.Content.ToString());
 
@@ -1476,6 +1479,9 @@ namespace PritaFen
                             dualZoneController.QuerySystemMap(channel, 0);
                             System.Windows.Input.Mouse.OverrideCursor = Cursors.Arrow;
                             TOAST_NOTIFICATION.ShowWarning("SmartWire Network is not ready. Can not access remote controllers. Please refresh the application after couple of minutes");
+                            systemMap.ConnectedZoneAddress = previousZoneAddress;
+                            systemMap.ConnectedZoneId = previousZoneId;
+                            isConnectedToRemoteDZC = previousRemote;
                             return;
                         }                                                
 
