@@ -84,8 +84,9 @@ namespace PritaFen.Screens.BLDCSettings
                 // connected non-BLDC controller, changes only the offline profile.
                 if (ZoneController.ControllerConnected == true && MainWindow.controllerIsBLDC == true)
                 {
-                    // The live profile takes the new ramp before the write and keeps it if the
-                    // write fails.
+                    // The live profile takes the new ramp before the write and gets the previous
+                    // ramp back if the write fails.
+                    Motor_Accel_Ramp_e previousRamp = MainWindow.bldcController.BLDC_Profile_Object.Accel_Ramp;
                     MainWindow.bldcController.BLDC_Profile_Object.Accel_Ramp = (Motor_Accel_Ramp_e)accelRampComboBox.SelectedIndex;
                     if (MainWindow.bldcController.WriteParametersToZone(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, ref MainWindow.bldcController.BLDC_Profile_Object, MainWindow.systemMap.ConnectedDZCId) == true)
                     {
@@ -93,6 +94,7 @@ namespace PritaFen.Screens.BLDCSettings
                     }
                     else
                     {
+                        MainWindow.bldcController.BLDC_Profile_Object.Accel_Ramp = previousRamp;
                         System.Threading.Thread.Sleep(0);
                         MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
                     }

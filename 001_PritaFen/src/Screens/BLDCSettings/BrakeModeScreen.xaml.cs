@@ -171,6 +171,7 @@ namespace PritaFen.Screens.BLDCSettings
                     // connected controller that is not BLDC falls through to the offline branch.
                     // The field is set first because the whole profile object is passed to
                     // WriteParametersToZone.
+                    Motor_Brake_Mode_e previousBrakeMode = MainWindow.bldcController.BLDC_Profile_Object.Brake_Mode;
                     MainWindow.bldcController.BLDC_Profile_Object.Brake_Mode = (Motor_Brake_Mode_e)brakeMode;
 
                     if (MainWindow.bldcController.WriteParametersToZone(MainWindow.channel,
@@ -180,6 +181,7 @@ namespace PritaFen.Screens.BLDCSettings
                     }
                     else
                     {
+                        MainWindow.bldcController.BLDC_Profile_Object.Brake_Mode = previousBrakeMode;
                         System.Threading.Thread.Sleep(0);
                         MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
                     }

@@ -95,6 +95,7 @@ namespace PritaFen.Screens.BLDCSettings
                     // Reads SelectedIndex, not decelSpeed; with nothing selected it is -1 and is
                     // cast as is. The zone is written only when both ControllerConnected and
                     // controllerIsBLDC hold; otherwise the offline profile receives the value.
+                    Motor_Decel_Ramp_e previousRamp = MainWindow.bldcController.BLDC_Profile_Object.Decel_Ramp;
                     MainWindow.bldcController.BLDC_Profile_Object.Decel_Ramp = (Motor_Decel_Ramp_e)decelRampComboBox.SelectedIndex;
 
                     if (MainWindow.bldcController.WriteParametersToZone(MainWindow.channel,
@@ -104,6 +105,7 @@ namespace PritaFen.Screens.BLDCSettings
                     }
                     else
                     {
+                        MainWindow.bldcController.BLDC_Profile_Object.Decel_Ramp = previousRamp;
                         System.Threading.Thread.Sleep(0);
                         MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
                     }

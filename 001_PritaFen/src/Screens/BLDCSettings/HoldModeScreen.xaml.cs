@@ -170,6 +170,7 @@ namespace PritaFen.Screens.BLDCSettings
                     // connected controller that is not BLDC falls through to the offline branch.
                     // The field is set first because the whole profile object is passed to
                     // WriteParametersToZone.
+                    Motor_Hold_Mode_e previousHoldMode = MainWindow.bldcController.BLDC_Profile_Object.Hold_Mode;
                     MainWindow.bldcController.BLDC_Profile_Object.Hold_Mode = (Motor_Hold_Mode_e)holdMode;
 
                     if (MainWindow.bldcController.WriteParametersToZone(MainWindow.channel,
@@ -179,6 +180,7 @@ namespace PritaFen.Screens.BLDCSettings
                     }
                     else
                     {
+                        MainWindow.bldcController.BLDC_Profile_Object.Hold_Mode = previousHoldMode;
                         System.Threading.Thread.Sleep(0);
                         MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
                     }

@@ -96,6 +96,7 @@ namespace PritaFen.Screens.BLDCSettings
                     // Adding 1 turns the list index back into a model ID. The ID is set on the
                     // profile before the write, and the write's result only decides which toast is
                     // shown.
+                    BLDC_Motor_Model_e previousMotorModel = MainWindow.bldcController.BLDC_Profile_Object.Motor_Model_ID;
                     MainWindow.bldcController.BLDC_Profile_Object.Motor_Model_ID = (BLDC_Motor_Model_e)(motorModelComboBox.SelectedIndex + 1);
                     if (MainWindow.bldcController.WriteParametersToZone(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, ref MainWindow.bldcController.BLDC_Profile_Object, MainWindow.systemMap.ConnectedDZCId))
                     {
@@ -103,6 +104,7 @@ namespace PritaFen.Screens.BLDCSettings
                     }
                     else
                     {
+                        MainWindow.bldcController.BLDC_Profile_Object.Motor_Model_ID = previousMotorModel;
                         System.Threading.Thread.Sleep(0);
                         MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
                     }

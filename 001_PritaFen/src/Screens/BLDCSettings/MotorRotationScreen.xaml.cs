@@ -93,6 +93,7 @@ namespace PritaFen.Screens.BLDCSettings
                 {
                     // The list index is cast straight back to the enum, so the list order must
                     // follow the enum order.
+                    Motor_Default_Rotation_e previousRotation = MainWindow.bldcController.BLDC_Profile_Object.Motor_Forward_Rotation;
                     MainWindow.bldcController.BLDC_Profile_Object.Motor_Forward_Rotation = (Motor_Default_Rotation_e)motorRotationComboBox.SelectedIndex;
                     if (MainWindow.bldcController.WriteParametersToZone(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, ref MainWindow.bldcController.BLDC_Profile_Object, MainWindow.systemMap.ConnectedDZCId))
                     {
@@ -100,6 +101,7 @@ namespace PritaFen.Screens.BLDCSettings
                     }
                     else
                     {
+                        MainWindow.bldcController.BLDC_Profile_Object.Motor_Forward_Rotation = previousRotation;
                         System.Threading.Thread.Sleep(0);
                         MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
                     }

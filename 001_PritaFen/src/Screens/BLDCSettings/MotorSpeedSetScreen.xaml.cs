@@ -158,6 +158,9 @@ namespace PritaFen.Screens.BLDCSettings
                         }
                     }
                     // The profile fields change only once the range checks have passed.
+                    ushort previousSpeedSetPoint = MainWindow.bldcController.BLDC_Profile_Object.Speed_Set_Point;
+                    Conveyor_Spool_Type_e previousSpoolType = MainWindow.bldcController.BLDC_Profile_Object.Conveyor_Spool_Type;
+                    Roller_Diameter_Type_e previousRollerDiameter = MainWindow.bldcController.BLDC_Profile_Object.Roller_Diameter;
                     MainWindow.bldcController.BLDC_Profile_Object.Speed_Set_Point = Convert.ToUInt16(speedSetTextBox.Text);
                     MainWindow.bldcController.BLDC_Profile_Object.Conveyor_Spool_Type = (Conveyor_Spool_Type_e)spoolTypeCombo.SelectedIndex;
                     MainWindow.bldcController.BLDC_Profile_Object.Roller_Diameter = (Roller_Diameter_Type_e)rollerDiameterCombo.SelectedIndex;
@@ -167,6 +170,9 @@ namespace PritaFen.Screens.BLDCSettings
                     }
                     else
                     {
+                        MainWindow.bldcController.BLDC_Profile_Object.Speed_Set_Point = previousSpeedSetPoint;
+                        MainWindow.bldcController.BLDC_Profile_Object.Conveyor_Spool_Type = previousSpoolType;
+                        MainWindow.bldcController.BLDC_Profile_Object.Roller_Diameter = previousRollerDiameter;
                         System.Threading.Thread.Sleep(0);
                         MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
                     }

@@ -116,6 +116,7 @@ namespace PritaFen.Screens.BLDCSettings
                     // Amps to tenths: 2.5 becomes 25. Convert.ToInt16 rounds halves to even.
                     // Convert.ToByte throws above 255 (25.5 A); the catch logs that and nothing is
                     // written.
+                    byte previousMaxCurrent = MainWindow.bldcController.BLDC_Profile_Object.Max_Motor_Current;
                     MainWindow.bldcController.BLDC_Profile_Object.Max_Motor_Current = Convert.ToByte(Convert.ToInt16(motorSupplyCurrentSlider.Value * 10.0));
                     if (MainWindow.bldcController.WriteParametersToZone(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, ref MainWindow.bldcController.BLDC_Profile_Object, MainWindow.systemMap.ConnectedDZCId))
                     {
@@ -123,6 +124,7 @@ namespace PritaFen.Screens.BLDCSettings
                     }
                     else
                     {
+                        MainWindow.bldcController.BLDC_Profile_Object.Max_Motor_Current = previousMaxCurrent;
                         // Yields the rest of this thread's time slice before the error toast.
                         System.Threading.Thread.Sleep(0);
                         MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");

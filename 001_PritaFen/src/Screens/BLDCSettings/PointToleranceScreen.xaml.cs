@@ -87,6 +87,7 @@ namespace PritaFen.Screens.BLDCSettings
                 {
                     // The index is cast straight to the enum. With no selection, -1 would be
                     // stored.
+                    Speed_Setpoint_Tolerance_e previousTolerance = MainWindow.bldcController.BLDC_Profile_Object.Set_Point_Tolerance;
                     MainWindow.bldcController.BLDC_Profile_Object.Set_Point_Tolerance = (Speed_Setpoint_Tolerance_e)setPointToleranceComboBox.SelectedIndex;
                     if (MainWindow.bldcController.WriteParametersToZone(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, ref MainWindow.bldcController.BLDC_Profile_Object, MainWindow.systemMap.ConnectedDZCId))
                     {
@@ -94,6 +95,7 @@ namespace PritaFen.Screens.BLDCSettings
                     }
                     else
                     {
+                        MainWindow.bldcController.BLDC_Profile_Object.Set_Point_Tolerance = previousTolerance;
                         MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
                     }
                 }

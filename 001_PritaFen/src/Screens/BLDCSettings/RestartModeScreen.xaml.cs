@@ -327,8 +327,9 @@ namespace PritaFen.Screens.BLDCSettings
                 // A connected controller that is not BLDC falls through to the offline profile.
                 if (ZoneController.ControllerConnected && MainWindow.controllerIsBLDC)
                 {
-                    // The in-memory profile is changed before the write, so it keeps the new mode
-                    // even when the write fails.
+                    // The in-memory profile is changed before the write and gets the previous
+                    // mode back if the write fails.
+                    Classes.BLDCModels.Motor_Restart_Mode_e previousRestartMode = MainWindow.bldcController.BLDC_Profile_Object.Restart_Mode;
                     MainWindow.bldcController.BLDC_Profile_Object.Restart_Mode = (Classes.BLDCModels.Motor_Restart_Mode_e)restartMode;
 
                     if (MainWindow.bldcController.WriteParametersToZone(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, ref MainWindow.bldcController.BLDC_Profile_Object, MainWindow.systemMap.ConnectedDZCId))
@@ -341,6 +342,7 @@ namespace PritaFen.Screens.BLDCSettings
                     }
                     else
                     {
+                        MainWindow.bldcController.BLDC_Profile_Object.Restart_Mode = previousRestartMode;
                         Thread.Sleep(0);
                         MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
                     }
