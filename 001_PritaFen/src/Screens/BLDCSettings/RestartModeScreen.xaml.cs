@@ -85,10 +85,16 @@ namespace PritaFen.Screens.BLDCSettings
             // byte 41 = 0x00 shows only the Motor A label.
             BitArray bits = new BitArray(new byte[] { motorFaultByteA, motorFaultByteB, motorFaultByteA_2, motorFaultByteB_2 });
 
+            // Clear any earlier fault warning before showing the current state
+            motorFaultRect.Visibility = Visibility.Hidden;
+            motorFaultLblA.Visibility = Visibility.Hidden;
+            motorFaultLblB.Visibility = Visibility.Hidden;
+            motorFaultLblAB.Visibility = Visibility.Hidden;
+
             if (bits[6] || bits[22])
             {
-                // The three labels overlap in one grid cell. This method only turns the border and
-                // labels on; nothing on this page hides them again.
+                // The three labels overlap in one grid cell. This method hides the border and
+                // labels above, then turns on only those for the current fault.
                 motorFaultRect.Visibility = Visibility.Visible;
 
                 // Determine which motor has a fault and enable the corresponding fault message
