@@ -130,6 +130,12 @@ namespace PritaFen.Screens.BLDCSettings
                 Mouse.OverrideCursor = Cursors.Wait;
                 Save.IsEnabled = false;
 
+                if (!UInt16.TryParse(speedSetTextBox.Text, out _))
+                {
+                    MainWindow.TOAST_NOTIFICATION.ShowError("Motor speed set point must be a number from 0 to 65535");
+                    return;
+                }
+
                 // Range checks run only on this connected-BLDC path and only for the two models
                 // below. The offline path stores any value that parses.
                 if (ZoneController.ControllerConnected && MainWindow.controllerIsBLDC)
@@ -137,8 +143,6 @@ namespace PritaFen.Screens.BLDCSettings
                     // The range follows the motor model held in the live profile.
                     if (MainWindow.bldcController.BLDC_Profile_Object.Motor_Model_ID == BLDC_Motor_Model_e._033_09024_48W)
                     {
-                        // Empty text throws a FormatException here, which ends in the catch and is
-                        // logged only.
                         if (Convert.ToUInt16(speedSetTextBox.Text) < 56 || Convert.ToUInt16(speedSetTextBox.Text) > 280)
                         {
                             MainWindow.TOAST_NOTIFICATION.ShowWarning("Valid ranges for a 48W motor are 56-280 RPM.");

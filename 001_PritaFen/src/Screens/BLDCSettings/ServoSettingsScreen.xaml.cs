@@ -109,20 +109,25 @@ namespace PritaFen.Screens.BLDCSettings
 				Mouse.OverrideCursor = Cursors.Wait;
 				Save.IsEnabled = false;
 
+				if (!UInt16.TryParse(slugSignalZone.Text, out ushort servoIncrement))
+				{
+					MainWindow.TOAST_NOTIFICATION.ShowError("Servo rotation increment must be a number from 0 to 65535");
+					return;
+				}
+
 				// A connected controller that is not BLDC has its values saved into the offline
 				// configuration.
 				if (ZoneController.ControllerConnected && MainWindow.controllerIsBLDC)
 				{
-					// This is converted first. MaxLength 5 with digit-only input still allows up
-					// to 99999, but UInt16 stops at 65535, and empty text is not a number. Either
-					// case throws here before any field is set, and the catch logs it without a
-					// toast.
-					MainWindow.dualZoneController.Module_Configuration_Object.Servo_Rotation_Increment = Convert.ToUInt16(slugSignalZone.Text);
+					// MaxLength 5 with digit-only input still allows up to 99999, but UInt16 stops
+					// at 65535, and empty text is not a number. Either case is rejected above with
+					// an error toast before any field is set.
+					MainWindow.dualZoneController.Module_Configuration_Object.Servo_Rotation_Increment = servoIncrement;
 					MainWindow.dualZoneController.Module_Configuration_Object.Servo_Mode_Source = (BLDC_Control_Signal_Source_e)servoSignalComboBox.SelectedIndex;
 					MainWindow.dualZoneController.Module_Configuration_Object.Servo_Mode_Polarity = (byte)invertedCombo.SelectedIndex;
 
-					// The fields are set before the write, so the in-memory configuration keeps
-					// them even if the write fails.
+					// The fields are set before the write; a failed write reads the zone's
+					// configuration back in their place.
 					if (MainWindow.dualZoneController.WriteConfigurationsToZone(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, ref MainWindow.dualZoneController.Module_Configuration_Object, MainWindow.systemMap.ConnectedDZCId))
 					{
 						MainWindow.TOAST_NOTIFICATION.ShowSuccess("Configuration saved successfully");
@@ -130,12 +135,13 @@ namespace PritaFen.Screens.BLDCSettings
 					else
 					{
 						Thread.Sleep(0);
+						MainWindow.dualZoneController.ReadConfigurationsFromZone(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, ref MainWindow.dualZoneController.Module_Configuration_Object, MainWindow.systemMap.ConnectedDZCId);
 						MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
 					}
 				}
 				else
 				{
-					MainWindow.dualZoneController.Offline_Module_Configuration_Object.Servo_Rotation_Increment = Convert.ToUInt16(slugSignalZone.Text);
+					MainWindow.dualZoneController.Offline_Module_Configuration_Object.Servo_Rotation_Increment = servoIncrement;
 					MainWindow.dualZoneController.Offline_Module_Configuration_Object.Servo_Mode_Source = (BLDC_Control_Signal_Source_e)servoSignalComboBox.SelectedIndex;
 					MainWindow.dualZoneController.Offline_Module_Configuration_Object.Servo_Mode_Polarity = (byte)invertedCombo.SelectedIndex;
 
