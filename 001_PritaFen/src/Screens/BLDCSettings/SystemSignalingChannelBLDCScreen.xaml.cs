@@ -117,8 +117,8 @@ namespace PritaFen.Screens.BLDCSettings
                 this.Save.IsEnabled = false;
                 if (PritaFen.Classes.ZoneController.ControllerConnected)
                 {
-                    //if value is 0
-                    if ((Convert.ToInt32(String.IsNullOrEmpty(this.sscMotorSpeed.Text) ? "0" : this.sscMotorSpeed.Text) == 0 && (Convert.ToInt32(String.IsNullOrEmpty(this.sscMotorSpeed.Text) ? "0" : this.sscMotorSpeed.Text) < MainWindow.minZoneID)) || Convert.ToInt32(String.IsNullOrEmpty(this.sscMotorSpeed.Text) ? "0" : this.sscMotorSpeed.Text) > MainWindow.maxZoneID)
+                    // Blank or 0 skips the range check; any other ID must lie in minZoneID..maxZoneID.
+                    if ((Convert.ToInt32(String.IsNullOrEmpty(this.sscMotorSpeed.Text) ? "0" : this.sscMotorSpeed.Text) != 0 && (Convert.ToInt32(String.IsNullOrEmpty(this.sscMotorSpeed.Text) ? "0" : this.sscMotorSpeed.Text) < MainWindow.minZoneID)) || Convert.ToInt32(String.IsNullOrEmpty(this.sscMotorSpeed.Text) ? "0" : this.sscMotorSpeed.Text) > MainWindow.maxZoneID)
                         MainWindow.TOAST_NOTIFICATION.ShowWarning("Entered Zone ID is invalid. Please enter a valid number [" + MainWindow.minZoneID.ToString() + " - " + MainWindow.maxZoneID.ToString() + "]");
                     else
                     {
