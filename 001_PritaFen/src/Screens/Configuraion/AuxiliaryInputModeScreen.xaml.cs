@@ -30,6 +30,7 @@ namespace PritaFen.Screens.Configuraion
                 Mouse.OverrideCursor = Cursors.Wait;
                 if (ZoneController.ControllerConnected)
                 {
+                    MainWindow.EditController.Configuration.AuxInMode = MainWindow.MyZoneController.Configuration.AuxInMode;
                     AssignValues(MainWindow.MyZoneController.Configuration.AuxInMode);
                 }
                 else

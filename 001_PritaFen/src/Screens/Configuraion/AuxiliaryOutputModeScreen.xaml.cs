@@ -36,7 +36,8 @@ namespace PritaFen.Screens.Configuraion
                 {
                     // When connected, the boxes show the controller's value from MyZoneController,
                     // while the click handlers stage changes in EditController. Save compares the
-                    // two.
+                    // two, so a change left unsaved on an earlier page is dropped here.
+                    MainWindow.EditController.Configuration.AuxOutMode = MainWindow.MyZoneController.Configuration.AuxOutMode;
                     AssignValues(MainWindow.MyZoneController.Configuration.AuxOutMode);
                 }
                 else
