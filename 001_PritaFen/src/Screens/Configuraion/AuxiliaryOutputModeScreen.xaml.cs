@@ -340,6 +340,7 @@ namespace PritaFen.Screens.Configuraion
                 }
                 else
                 {
+                    offlineValue = MainWindow.OfflineController.Configuration.AuxOutMode;
                     AssignValues(MainWindow.OfflineController.Configuration.AuxOutMode);
                 }
             }
