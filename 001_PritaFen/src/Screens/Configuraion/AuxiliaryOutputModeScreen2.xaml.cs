@@ -18,9 +18,8 @@ namespace PritaFen.Screens.Configuraion
         /// </summary>
         static string[] idleState = { "Normal", "Inverted" };
         /// <summary>
-        /// Offline polarities are staged across pages. They start at 0 and are not loaded from
-        /// OfflineController, yet offline Save writes all three, so any polarity not chosen since
-        /// start up is stored as 0.
+        /// Offline polarities are staged across pages. They are loaded from OfflineController
+        /// when this page is created, and offline Save writes all three.
         /// </summary>
         static int offlineTransOutVal = 0;
         static int offlineBlockedVal = 0;
@@ -49,6 +48,9 @@ namespace PritaFen.Screens.Configuraion
                 }
                 else
                 {
+                    offlineTransOutVal = MainWindow.OfflineController.Configuration.TransOutPolarity;
+                    offlineBlockedVal = MainWindow.OfflineController.Configuration.BlockedStoppedPolarity;
+                    offlineLogicOutVal = MainWindow.OfflineController.Configuration.LogicOutPolarity;
                     AssignValues(AuxiliaryOutputModeScreen.offlineValue,
                         MainWindow.OfflineController.Configuration.TransOutPolarity,
                         MainWindow.OfflineController.Configuration.BlockedStoppedPolarity,
