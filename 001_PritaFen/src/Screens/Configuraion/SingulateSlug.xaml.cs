@@ -25,7 +25,8 @@ namespace PritaFen.Screens.Configuraion
         /// </summary>
         string buttonName = string.Empty;
         /// <summary>
-        /// Static, so the pending offline choice survives between instances of this page.
+        /// Pending offline choice: loaded by the constructor and Cancel_Click, set by the click
+        /// handlers, read by Save_Click.
         /// </summary>
         static int offlineValue;
         /// <summary>
@@ -64,10 +65,11 @@ namespace PritaFen.Screens.Configuraion
                     if (MainWindow.offlineControllerSelected == 3 || MainWindow.offlineControllerSelected == 4)
                     {
                         dzcSelectedSlug = (int)MainWindow.dualZoneController.Offline_Module_Parameter_Object.Slug_Mode;
+                        offlineValue = dzcSelectedSlug;
                         AssignValues(dzcSelectedSlug);
                     }
                     else
-                        AssignValues(MainWindow.OfflineController.G3Parameters.SingulateSlug);
+                        AssignValues(offlineValue = MainWindow.OfflineController.G3Parameters.SingulateSlug);
                 }
             }
             catch (Exception ex)
@@ -296,10 +298,11 @@ namespace PritaFen.Screens.Configuraion
                     if (MainWindow.offlineControllerSelected == 3 || MainWindow.offlineControllerSelected == 4)
                     {
                         dzcSelectedSlug = (int)MainWindow.dualZoneController.Offline_Module_Parameter_Object.Slug_Mode;
+                        offlineValue = dzcSelectedSlug;
                         AssignValues(dzcSelectedSlug);
                     }
                     else
-                        AssignValues(MainWindow.OfflineController.G3Parameters.SingulateSlug);
+                        AssignValues(offlineValue = MainWindow.OfflineController.G3Parameters.SingulateSlug);
                 }
             }
             catch (Exception ex)
