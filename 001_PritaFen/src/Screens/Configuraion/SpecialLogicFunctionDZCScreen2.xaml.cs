@@ -532,7 +532,11 @@ namespace PritaFen.Screens.Configuraion
             TextBox text = sender as TextBox;
             if (!String.IsNullOrEmpty(text.Text))
             {
-                int timer = Convert.ToInt32(text.Text);
+                int timer;
+                if (!Int32.TryParse(text.Text, out timer))
+                {
+                    return;
+                }
                 // The block index comes back out of the name "timer" + index set in
                 // setupSpecialLogicLabelsAndInputs, so the two must keep the same format.
                 int index = Convert.ToInt32(text.Name.Replace("timer", ""));
