@@ -518,11 +518,13 @@ namespace PritaFen.Screens.Configuraion
                 endIndexLogicBlock = 4;
             }
 
-            // The bound is read again on every pass, and blocksUsed grows inside the loop, so the
-            // number of passes shrinks as blocks are written. Example on a controller whose last
-            // block is 3, with blocksUsed 0 and a one-block function: block 0 is written, blocks 1
-            // and 2 are cleared, and the loop ends with blocksUsed 1 and startBlock 3.
-            for (int i = 0; i <= endIndexLogicBlock - blocksUsed; i++)
+            // The number of passes is fixed on entry, so blocks startBlock to endIndexLogicBlock
+            // are each visited once: the first numOfBlocks get the file's blocks in order and the
+            // rest are cleared. Example on a controller whose last block is 3, with blocksUsed 0
+            // and a one-block function: block 0 is written, blocks 1 to 3 are cleared, and the
+            // loop ends with blocksUsed 1.
+            int lastPass = endIndexLogicBlock - startBlock;
+            for (int i = 0; i <= lastPass; i++)
             {
                 //Only the first logic must use 1 or 2 logic block(s)
                 if (i < numOfBlocks)
@@ -532,9 +534,9 @@ namespace PritaFen.Screens.Configuraion
                         var blocks = from block in loadedFunction.Elements("blocks")
                                      select (XElement)block;
 
-                        // Every <block> element of the file is written to the same startBlock
-                        // index on this pass, and blocksUsed counts each one.
-                        foreach (var block in blocks.Elements())
+                        // Only the i-th <block> element of the file is written to the startBlock
+                        // index on this pass, and blocksUsed counts it.
+                        foreach (var block in blocks.Elements().Skip(i).Take(1))
                         {
                             var registers = block.Elements();
 
