@@ -234,6 +234,11 @@ namespace PritaFen.Screens.Configuraion
                 Mouse.OverrideCursor = System.Windows.Input.Cursors.Wait; //Sets Cursor To Hour Glass
 
                 Save.IsEnabled = false;
+                if (isTextboxPresent && !int.TryParse(splLogicTextbox.Text, out _))
+                {
+                    MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
+                    return;
+                }
                 // The function now on screen is written before loopIndex moves on. If the write
                 // throws, the catch leaves loopIndex and the screen as they were.
                 WriteNewLogic(blocksUsed);

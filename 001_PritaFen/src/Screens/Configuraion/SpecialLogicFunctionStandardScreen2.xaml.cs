@@ -146,6 +146,11 @@ namespace PritaFen.Screens.Configuraion
             {
                 Mouse.OverrideCursor = Cursors.Wait;
                 Save.IsEnabled = false;
+                if (isTextboxPresent && !int.TryParse(splLogicTextbox.Text, out _))
+                {
+                    MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
+                    return;
+                }
                 this.WriteNewLogic(blocksUsed);
                 // These go into G3Parameters, so no dedicated write call follows. When connected,
                 // they depend on the parameter write below.
@@ -230,6 +235,7 @@ namespace PritaFen.Screens.Configuraion
             catch (Exception error)
             {
                 MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "Save_Click - SpecialLogicFunctionStandardScreen2", " ", error.Message, DateTime.Now.ToString());
+                MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
             }
             finally
             {
@@ -306,7 +312,6 @@ namespace PritaFen.Screens.Configuraion
                             block_i++;
                         }
                     }
-                    i++;
                 }
                 else
                 {
@@ -400,7 +405,7 @@ namespace PritaFen.Screens.Configuraion
                 if (isTextboxPresent)
                 {
                     // Integer division by 5 truncates: 1000 gives 200, and 1004 also gives 200.
-                    // Empty text makes Convert.ToInt32 throw, and Save_Click logs it.
+                    // Save_Click rejects empty or non-numeric text before any write.
                     g3Params.Timer[index] = Convert.ToInt32(splLogicTextbox.Text) / 5;
                 }
                 else
