@@ -82,9 +82,9 @@ namespace PritaFen.Screens.Configuraion
                 else
                 {
                     if (ZoneController.ControllerConnected)
-                        unloadingTimer.timerValue.Text = MainWindow.dualZoneController.Module_Parameter_Object.Transport_Delay_Timer.ToString();
+                        unloadingZoneTimer = MainWindow.dualZoneController.Module_Parameter_Object.Transport_Delay_Timer;
                     else
-                        unloadingTimer.timerValue.Text = MainWindow.dualZoneController.Offline_Module_Parameter_Object.Transport_Delay_Timer.ToString();
+                        unloadingZoneTimer = MainWindow.dualZoneController.Offline_Module_Parameter_Object.Transport_Delay_Timer;
                     
                     unloadingTimer.timerValue.Text = unloadingZoneTimer.ToString();
                 }
@@ -181,10 +181,9 @@ namespace PritaFen.Screens.Configuraion
                     }
                     else
                     {
-                        // The unchecked cast keeps only the low 8 bits, so 300 is stored as 44
-                        // (300 − 256). The connected path's Convert.ToByte throws for the same
-                        // input.
-                        MainWindow.dualZoneController.Offline_Module_Parameter_Object.Transport_Delay_Timer = (byte)Convert.ToInt32(unloadingTimer.timerValue.Text);
+                        // Convert.ToByte throws for values outside 0..255, as on the connected
+                        // path, so nothing is stored and no success toast appears.
+                        MainWindow.dualZoneController.Offline_Module_Parameter_Object.Transport_Delay_Timer = Convert.ToByte(unloadingTimer.timerValue.Text);
                         MainWindow.dualZoneController.Offline_Module_Parameter_Object.Transport_Mode = Transport_Delay_e.No_Delay;
                     }
                     
