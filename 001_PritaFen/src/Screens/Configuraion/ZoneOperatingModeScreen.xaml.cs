@@ -24,8 +24,8 @@ namespace PritaFen.Screens.Configuraion
         private string buttonName = string.Empty;
         /// <summary>
         /// Pending mode for an offline controller that does not take the dualZoneController path.
-        /// It is set only by the click handlers and read only by Save_Click. Being static, it keeps
-        /// its value from an earlier page.
+        /// It is loaded by the constructor and Cancel_Click, set by the click handlers and read only
+        /// by Save_Click. Being static, it is shared by every instance of the page.
         /// </summary>
         private static int offlineValue;
         /// <summary>
@@ -70,6 +70,7 @@ namespace PritaFen.Screens.Configuraion
                     // Show values from current parameters opened from file 
                     if ((MainWindow.offlineControllerSelected != 3) && (MainWindow.offlineControllerSelected != 4))     // mcz 
                     {
+                        offlineValue = MainWindow.OfflineController.G3Parameters.ZoneOperatingMode;
                         AssignValues(MainWindow.OfflineController.G3Parameters.ZoneOperatingMode);
                     }
                     else                                                                            // dzc 
@@ -228,7 +229,7 @@ namespace PritaFen.Screens.Configuraion
         /// Reloads the stored mode and re-highlights. For a connected non-DZC controller it also
         /// copies MyZoneController's value back into EditController, so Save_Click then sees no
         /// change. The DZC paths reload dzcZoneOperatingMode. The offline OfflineController path
-        /// only re-highlights.
+        /// reloads offlineValue.
         /// </summary>
         private void Cancel_Click(object sender, RoutedEventArgs e)
         {
@@ -259,6 +260,7 @@ namespace PritaFen.Screens.Configuraion
                     // Show values from current parameters opened from file 
                     if( (MainWindow.offlineControllerSelected != 3) && (MainWindow.offlineControllerSelected != 4) )     // mcz 
                     {
+                    offlineValue = MainWindow.OfflineController.G3Parameters.ZoneOperatingMode;
                     AssignValues(MainWindow.OfflineController.G3Parameters.ZoneOperatingMode);
                     }
                     else                                                                            // dzc 
@@ -372,8 +374,8 @@ namespace PritaFen.Screens.Configuraion
                     // Show values from current parameters opened from file 
                     if ((MainWindow.offlineControllerSelected != 3) && (MainWindow.offlineControllerSelected != 4))     // mcz 
                     {                    
-                        // The constructor does not load offlineValue. It holds the last value
-                        // clicked on any instance of this page, or 0 if none.
+                        // offlineValue holds the stored mode loaded by the constructor or
+                        // Cancel_Click, or the mode last clicked on this page.
                         MainWindow.OfflineController.G3Parameters.ZoneOperatingMode = offlineValue;
                         AssignValues(MainWindow.OfflineController.G3Parameters.ZoneOperatingMode);
                     }
