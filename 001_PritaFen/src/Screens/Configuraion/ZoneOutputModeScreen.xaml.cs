@@ -20,7 +20,7 @@ namespace PritaFen.Screens.Configuraion
         MainWindow mainWindow = Application.Current.MainWindow as MainWindow;
         /// <summary>
         /// Static, so an offline selection outlives this page instance and is what a later offline
-        /// Save writes. It stays 0 until an offline click sets it.
+        /// Save writes. It is reset to the stored offline mode on load and on Cancel.
         /// </summary>
         private static int offlineValue;
         /// <summary>
@@ -44,6 +44,7 @@ namespace PritaFen.Screens.Configuraion
                 }
                 else
                 {
+                    offlineValue = MainWindow.OfflineController.G3Parameters.ZoneOutputMode;
                     AssignValues(MainWindow.OfflineController.G3Parameters.ZoneOutputMode);
                 }
             }
@@ -273,6 +274,7 @@ namespace PritaFen.Screens.Configuraion
                 }
                 else
                 {
+                    offlineValue = MainWindow.OfflineController.G3Parameters.ZoneOutputMode;
                     AssignValues(MainWindow.OfflineController.G3Parameters.ZoneOutputMode);
                 }
             }
