@@ -11,8 +11,8 @@ namespace PritaFen.Screens.Configuraion
     public partial class ZoneStopModeScreen : Page
     {
         /// <summary>
-        /// Holds the offline Static/Count choice (0 or 1) between a button click and Save. Being
-        /// static, it keeps the last click across instances of this page.
+        /// Holds the offline Static/Count choice (0 or 1) between a button click and Save. The
+        /// constructor and Cancel load it from the stored offline mode.
         /// </summary>
         static int offlineValue;
         private MainWindow mainWindow = System.Windows.Application.Current.MainWindow as MainWindow;
@@ -49,6 +49,7 @@ namespace PritaFen.Screens.Configuraion
                 }
                 else if (MainWindow.offlineControllerSelected != 3 && MainWindow.offlineControllerSelected != 4)
                 {
+                    offlineValue = MainWindow.OfflineController.G3Parameters.ZoneStopMode != 0 ? 1 : 0;
                     AssignValues(MainWindow.OfflineController.G3Parameters.ZoneStopMode);
                 }
                 else
@@ -254,9 +255,9 @@ namespace PritaFen.Screens.Configuraion
                 Cancel.IsEnabled = false;
                 if (ZoneController.ControllerConnected)
                 {
-                    // A connected BLDC controller is read from the dual-zone parameter object
-                    // here, unlike in the constructor.
-                    if (MainWindow.controllerIsDZC == false && MainWindow.controllerIsBLDC == false)
+                    // The same test as the constructor and Save (controllerIsDZC only), so Cancel
+                    // resets the value that Save compares.
+                    if (MainWindow.controllerIsDZC == false)
                     {
                         AssignValues(MainWindow.MyZoneController.G3Parameters.ZoneStopMode);
                         // Resets the pending G3 value too, so a following Save compares against
@@ -271,6 +272,7 @@ namespace PritaFen.Screens.Configuraion
                 }
                 else if (MainWindow.offlineControllerSelected != 3 && MainWindow.offlineControllerSelected != 4)
                 {
+                    offlineValue = MainWindow.OfflineController.G3Parameters.ZoneStopMode != 0 ? 1 : 0;
                     AssignValues(MainWindow.OfflineController.G3Parameters.ZoneStopMode);
                 }
                 else
