@@ -24,8 +24,8 @@ namespace PritaFen.Screens.Controller
         private string buttonName = string.Empty;
         /// <summary>
         /// Holds the selection while no controller is connected. Because it is static, it outlives
-        /// any one page and is shared between them. It is 0 until Disable or Enable is first
-        /// clicked.
+        /// any one page and is shared between them. The constructor and Cancel load it from the
+        /// stored offline setting.
         /// </summary>
         private static int offlineValue = 0;
         /// <summary>
@@ -66,11 +66,13 @@ namespace PritaFen.Screens.Controller
                     // value uses OfflineController.
                     if ((MainWindow.offlineControllerSelected != 3) && (MainWindow.offlineControllerSelected != 4))
                     {
+                        offlineValue = MainWindow.OfflineController.Configuration.CloneProtection;
                         AssignValues(MainWindow.OfflineController.Configuration.CloneProtection);
                     }
                     else
                     {
                         dzcWriteProtection = (byte)MainWindow.dualZoneController.Offline_Module_Configuration_Object.Clone_Copy_Protect;
+                        offlineValue = dzcWriteProtection;
                         AssignDZCValues(dzcWriteProtection);
                     }
                 }
@@ -280,11 +282,13 @@ namespace PritaFen.Screens.Controller
                 {
                     if ((MainWindow.offlineControllerSelected != 3) && (MainWindow.offlineControllerSelected != 4))
                     {
+                        offlineValue = MainWindow.OfflineController.Configuration.CloneProtection;
                         AssignValues(MainWindow.OfflineController.Configuration.CloneProtection);
                     }
                     else
                     {
                         dzcWriteProtection = (byte)MainWindow.dualZoneController.Offline_Module_Configuration_Object.Clone_Copy_Protect;
+                        offlineValue = dzcWriteProtection;
                         AssignDZCValues(dzcWriteProtection);
                     }
                 }
