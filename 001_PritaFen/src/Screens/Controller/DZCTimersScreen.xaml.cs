@@ -376,7 +376,17 @@ namespace PritaFen.Screens.Controller
                 logicNameCount++;
 
             }
-            if (logicNameCount > 1)
+            int usedCount = 0;
+            logicName = "Empty";
+            for (int i = 0; i < 4; i++)
+            {
+                if (specialLogics[i] != "Empty")
+                {
+                    logicName = specialLogics[i];
+                    usedCount++;
+                }
+            }
+            if (usedCount > 1)
             {
                 logicName = "Multiple";
                 splLogicGrid.Visibility = Visibility.Visible;
@@ -917,8 +927,8 @@ namespace PritaFen.Screens.Controller
                 Mouse.OverrideCursor = Cursors.Wait;
                 Cancel.IsEnabled = false;
 
-                // Here timers hold the raw Time_Base and raw G3 timer units, not the milliseconds
-                // the constructor stores in slots 4-8. Logic_ID must again be 0-8 to index
+                // Here timers hold the raw Time_Base in slots 0-3 and milliseconds in slots 4-8,
+                // as the constructor stores them. Logic_ID must again be 0-8 to index
                 // stdLogic.
                 specialLogics[0] = stdLogic[(int)dzcParams.Standard_Logic_Block_1.Logic_ID];
                 timers[0] = dzcParams.Standard_Logic_Block_1.Time_Base;
@@ -935,9 +945,10 @@ namespace PritaFen.Screens.Controller
                 for (int i = 0; i < MainWindow.loadedSplLogics.Count; i++)
                 {
                     specialLogics[splLogCnt] = MainWindow.loadedSplLogics[i];
-                    timers[splLogCnt] = g3Params.Timer[i];
+                    timers[splLogCnt] = g3Params.Timer[i] * 5;
                     splLogCnt++;
                 }
+                AssignValues(specialLogics, timers, dzcParams);
 
                 Cancel.IsEnabled = true;
                 Mouse.OverrideCursor = Cursors.Arrow;
