@@ -91,8 +91,15 @@ namespace PritaFen.Screens.Controller
                         // The reset call returns the readings taken after the clear, so the screen
                         // shows the kept lifetime totals next to the cleared counters.
                         ReadDiagnostics diagNew = MainWindow.diagInfo.ResetDiagnosticsInfo();
-                        AssignDiagnosticValues(diagNew);
-                        MainWindow.TOAST_NOTIFICATION.ShowSuccess("Clear successful");
+                        if (diagNew != null)
+                        {
+                            AssignDiagnosticValues(diagNew);
+                            MainWindow.TOAST_NOTIFICATION.ShowSuccess("Clear successful");
+                        }
+                        else
+                        {
+                            MainWindow.TOAST_NOTIFICATION.ShowError("Failed to clear Diagnostic Information for the controller connected");
+                        }
                     }
                 }
                 else
@@ -125,10 +132,17 @@ namespace PritaFen.Screens.Controller
                     // queue overlapping reads.
                     readOrRefresh.IsEnabled = false;
                     ReadDiagnostics diagNew = MainWindow.diagInfo.GetDiagnosticInfo();
-                    AssignDiagnosticValues(diagNew);
-                    // This success toast follows any return from AssignDiagnosticValues, since
-                    // that method catches and logs its own failures.
-                    MainWindow.TOAST_NOTIFICATION.ShowSuccess("Refreshing Diagnostic Information successful");
+                    if (diagNew != null)
+                    {
+                        AssignDiagnosticValues(diagNew);
+                        // This success toast follows any return from AssignDiagnosticValues, since
+                        // that method catches and logs its own failures.
+                        MainWindow.TOAST_NOTIFICATION.ShowSuccess("Refreshing Diagnostic Information successful");
+                    }
+                    else
+                    {
+                        MainWindow.TOAST_NOTIFICATION.ShowError("Failed to fetch Diagnostic Information for the controller connected. Please refresh and try again later");
+                    }
                 }
                 else
                 {
