@@ -114,7 +114,7 @@ namespace PritaFen.Screens.Controller
                 {
                     block0Logic.Content = MainWindow.loadedSplLogics[0];
                 }
-                else if(MainWindow.loadedSplLogics[0] == "" && MainWindow.loadedSplLogics[1] == "Loading Zone")
+                else if(MainWindow.loadedSplLogics[0] == "" && MainWindow.loadedSplLogics.Count >= 2 && MainWindow.loadedSplLogics[1] == "Loading Zone")
                 {
                     // An empty slot 0 followed by a "Loading Zone" in slot 1 is labelled as the
                     // loading zone's slot 0.
