@@ -24,8 +24,8 @@ using System.Windows.Media;
         /// </summary>
         public static Timer timMonitor = new Timer();
         /// <summary>
-        /// Static, so the value outlives the page and a new instance starts from whatever the last
-        /// one left. SetFlipButtonContents is the only place that changes it, and it toggles it on
+        /// Static, so the value outlives the page; the constructor resets it to false before it sets
+        /// up the button. Otherwise SetFlipButtonContents is the only place that changes it, and it toggles it on
         /// every call, including the call in the constructor. The flag therefore names the layout
         /// the next Flip View click applies: true means the click mirrors the strip, false means it
         /// restores the XAML layout.
@@ -83,6 +83,8 @@ using System.Windows.Media;
                             // Must be created and started before automaticCheckbox is checked
                             // below. That assignment runs AutomaticCheckbox_Checked, which finds
                             // this timer already enabled and does not start it again.
+                            timMonitor.Stop();
+                            timMonitor.Dispose();
                             timMonitor = new Timer();
                             timMonitor.Elapsed += new ElapsedEventHandler(TimerEventHandler_Elapsed);
                             // System.Timers.Timer raises Elapsed on a thread-pool thread, and
@@ -111,6 +113,7 @@ using System.Windows.Media;
                     noControllerRect.Visibility = Visibility.Visible;
                     noControllerLbl.Visibility = Visibility.Visible;
                 }
+                isDirectionFlipped = false;
                 SetFlipButtonContents();
             }
             catch (Exception ex)
