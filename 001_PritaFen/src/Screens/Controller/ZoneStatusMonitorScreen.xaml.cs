@@ -466,7 +466,7 @@ namespace PritaFen.Screens.Controller
                 {
                     zone3Lbl.Visibility = zone4Lbl.Visibility = Visibility.Hidden;
                 }
-                else if ((Convert.ToInt32(zone4Lbl.Content) <= 0))
+                else if ((MainWindow.MyZoneController.Configuration.DeviceAddress != 0) && (Convert.ToInt32(zone4Lbl.Content) <= 0))
                 {
                     zone4Lbl.Visibility = Visibility.Hidden;
                     if (Convert.ToInt32(zone3Lbl.Content) <= 0)
