@@ -683,6 +683,7 @@ namespace PritaFen.Screens.DZCSettings
             catch (Exception ex)
             {
                 MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "Worker_DoWork - CompleteSystemMapInfoScreen", " ", ex.Message, DateTime.Now.ToString());
+                e.Result = false;
             }
             finally
             {
