@@ -331,8 +331,8 @@ namespace PritaFen.Screens.Enhanced
 
         /// <summary>
         /// Writes the on-screen settings through MainWindow.enhanced. The success toast text
-        /// depends on ControllerConnected, read after the write. An exception is only logged and
-        /// shows no toast. Finally re-enables Save and resets the cursor on every path.
+        /// depends on ControllerConnected, read after the write. An exception is logged and shows
+        /// the failure toast. Finally re-enables Save and resets the cursor on every path.
         /// </summary>
         private void Save_Click(object sender, RoutedEventArgs e)
         {
@@ -361,6 +361,7 @@ namespace PritaFen.Screens.Enhanced
             catch (Exception ex)
             {
                 MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "Save_Click - IOPConfigurationScreen", " ", ex.Message, DateTime.Now.ToString());
+                MainWindow.TOAST_NOTIFICATION.ShowError("Configuration save failed");
             }
             finally
             {
@@ -372,8 +373,8 @@ namespace PritaFen.Screens.Enhanced
         /// <summary>
         /// Builds a Configuration from a fresh ZoneController, so only the eight port codes and
         /// four polarities come from the screen. Every other field keeps the value a new
-        /// ZoneController starts with. If a step throws, the partly filled Configuration is still
-        /// returned and Save_Click passes it on.
+        /// ZoneController starts with. If a step throws, the exception is logged and rethrown, so
+        /// Save_Click writes nothing.
         /// </summary>
         private Configuration CreateDataToBeSent()
         {
@@ -445,6 +446,7 @@ namespace PritaFen.Screens.Enhanced
             catch (Exception ex)
             {
                 MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "CreateDataToBeSent - IOPConfigurationScreen", " ", ex.Message, DateTime.Now.ToString());
+                throw;
             }
             return zoneController.Configuration;
         }
