@@ -1270,13 +1270,20 @@ namespace PritaFen.Screens.File
                                 MainWindow.dualZoneController.WriteConfigurationsToZone(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, ref MainWindow.dualZoneController.Module_Configuration_Object, MainWindow.systemMap.ConnectedDZCId);
                                 Thread.Sleep(0);
                             }
+                            if (MainWindow.controllerIsBLDC)
+                            {
+                                MainWindow.bldcController.BLDC_Profile_Object = MainWindow.bldcController.Loaded_BLDC_Profile_Object;
+                                MainWindow.bldcController.WriteParametersToZone(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, ref MainWindow.bldcController.Loaded_BLDC_Profile_Object, MainWindow.systemMap.ConnectedDZCId);
+                                Thread.Sleep(0);
+                            }
                         }
                         else
                         {
+                            MainWindow.dualZoneController.Module_Configuration_Object = MainWindow.dualZoneController.Loaded_Module_Configuration_Object;
                             MainWindow.dualZoneController.WriteConfigurationsToZone(MainWindow.channel, MainWindow.systemMap.ConnectedZoneAddress, ref MainWindow.dualZoneController.Module_Configuration_Object, MainWindow.systemMap.ConnectedDZCId);
 
-                            // The BLDC profile is sent on this branch, after the configuration
-                            // write.
+                            // The BLDC profile is sent after the configuration write, as on the
+                            // guarded path.
                             if (MainWindow.controllerIsBLDC)
                             {
                                 MainWindow.bldcController.BLDC_Profile_Object = MainWindow.bldcController.Loaded_BLDC_Profile_Object;
