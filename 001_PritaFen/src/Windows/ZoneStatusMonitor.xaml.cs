@@ -25,6 +25,13 @@ namespace PritaFen.Windows
         {
             InitializeComponent();
 
+            // Stops polling however the window is closed.
+            Closed += (s, e) =>
+            {
+                timMonitor.Stop();
+                timMonitor.Dispose();
+            };
+
             // Normal pointer
             Mouse.OverrideCursor = Cursors.Arrow;
 
