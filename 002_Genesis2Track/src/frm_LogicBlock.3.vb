@@ -1,8 +1,0 @@
-Partial Public Class frm_LogicBlock
-    Inherits System.Windows.Forms.Form
-
-#Region " Windows Form Designer generated code "
-
-#End Region
-
-End Class
