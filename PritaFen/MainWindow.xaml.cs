@@ -382,7 +382,7 @@ namespace PritaFen
 
                     Thread.Sleep(0);
 
-                    if (dualZoneController.GetDZCWhoIs(channel, (int)systemMap.ConnectedZoneAddress, systemMap.ConnectedDZCId, true))
+                    if (dualZoneController.GetDZCWhoIs(channel, systemMap.ConnectedZoneAddress, systemMap.ConnectedDZCId, true))
                     {
 
                         Thread.Sleep(0);
@@ -436,19 +436,19 @@ namespace PritaFen
                             });
                         }
                         ProgressLabel = "Reading Zone Parameters";
-                        dualZoneController.ReadParametersFromZone(channel, (int)systemMap.ConnectedZoneAddress, ref dualZoneController.Module_Parameter_Object, systemMap.ConnectedDZCId);
+                        dualZoneController.ReadParametersFromZone(channel, systemMap.ConnectedZoneAddress, ref dualZoneController.Module_Parameter_Object, systemMap.ConnectedDZCId);
                         System.Windows.Application.Current.Dispatcher.Invoke(delegate
                         {
                             this.UserControlFrame.Refresh();
                         });
                         ProgressLabel = "Reading Zone Configurations";
-                        dualZoneController.ReadConfigurationsFromZone(channel, (int)systemMap.ConnectedZoneAddress, ref dualZoneController.Module_Configuration_Object, systemMap.ConnectedDZCId);
+                        dualZoneController.ReadConfigurationsFromZone(channel, systemMap.ConnectedZoneAddress, ref dualZoneController.Module_Configuration_Object, systemMap.ConnectedDZCId);
                         System.Windows.Application.Current.Dispatcher.Invoke(delegate
                         {
                             this.UserControlFrame.Refresh();
                         });
                         ProgressLabel = "Reading Zone Logic Blocks";
-                        if (dualZoneController.ReadLogicBlocksFromZone(channel, (int)systemMap.ConnectedZoneAddress, ref dualZoneController.Module_Logic_Block_Object, systemMap.ConnectedDZCId))
+                        if (dualZoneController.ReadLogicBlocksFromZone(channel, systemMap.ConnectedZoneAddress, ref dualZoneController.Module_Logic_Block_Object, systemMap.ConnectedDZCId))
                         {
                             logicBlock = ChRp.RxMsg;
 
@@ -495,7 +495,7 @@ namespace PritaFen
                         });
                         System.Windows.Application.Current.Dispatcher.Invoke(delegate
                         {
-                            IsEnhanced = (bool)MyZoneController.Whois.IsEnhanced;
+                            IsEnhanced = MyZoneController.Whois.IsEnhanced;
                         });
 
 
@@ -1551,7 +1551,7 @@ namespace PritaFen
 
                         if (controllerIsBLDC == true)
                         {
-                            bool bldc_recvdstatus = bldcController.ReadBLDCProfile(channel, (int)systemMap.ConnectedZoneAddress, ref bldcController.BLDC_Profile_Object, systemMap.ConnectedDZCId);
+                            bool bldc_recvdstatus = bldcController.ReadBLDCProfile(channel, systemMap.ConnectedZoneAddress, ref bldcController.BLDC_Profile_Object, systemMap.ConnectedDZCId);
                             Console.WriteLine("bldc_profile: " + bldc_recvdstatus.ToString());
                         }
 

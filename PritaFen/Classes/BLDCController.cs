@@ -430,7 +430,7 @@ namespace PritaFen.Classes
         // Masks for the 32-bit part, serial and CRC numbers: 1234567890 gives "123-4567-890".
         string sPartNumberSegment = "##-####-###";
         string sSerialNumberSegment = "##-####-### ";
-        Encoding iso = Encoding.UTF8;
+        Encoding utf8 = Encoding.UTF8;
 
         // Layout, all little-endian. Bytes 3-6 and 11-14 and 19-22 are 32-bit numbers, 7 is the
         // revision, 9-10 is a 16-bit value shown right-aligned in width 3 (5 gives "032.  5").
@@ -444,8 +444,8 @@ namespace PritaFen.Classes
                     string.Format("{0:d1}.{1:d2}.{2:d4}",ChRp.RxMsg[15],ChRp.RxMsg[16],Get16U(ChRp.RxMsg, 17)),
                     Get32U(ChRp.RxMsg, 19).ToString(sSerialNumberSegment),
                      string.Format("{0:d1}.{1:d2}.{2:d4}",ChRp.RxMsg[23],ChRp.RxMsg[24], Get16U(ChRp.RxMsg, 25)),
-                    iso.GetString(ChRp.RxMsg, 27, 12).Trim('\0'),
-                    iso.GetString(ChRp.RxMsg, 39, 27).Trim('\0'),
+                    utf8.GetString(ChRp.RxMsg, 27, 12).Trim('\0'),
+                    utf8.GetString(ChRp.RxMsg, 39, 27).Trim('\0'),
                 };
       }//end try
       catch (Exception e)
@@ -623,7 +623,7 @@ namespace PritaFen.Classes
         TxData[index++] = PayloadByte;  // PARM_ACE_PARAMETER DEC 8
 
         //Payload: RPM Speed Set Point DEC 9-10
-        ushort setpoint = (ushort)currentObject.Speed_Set_Point;
+        ushort setpoint = currentObject.Speed_Set_Point;
 
         // The speed set point is sent low byte first. For example, 1750 (0x06D6) goes out as D6,
         // then 06.
@@ -1061,16 +1061,16 @@ namespace PritaFen.Classes
 
         // Byte 5 holds the accel ramp in bits 0-1, the decel ramp in bits 2-3 and the restart mode
         // in bits 4-5.
-        BitArray baud = new BitArray(new int[] { RxData[5] });
-        if (baud[0] == false && baud[1] == false)
+        BitArray profileBits = new BitArray(new int[] { RxData[5] });
+        if (profileBits[0] == false && profileBits[1] == false)
         {
           copyTo.Accel_Ramp = Motor_Accel_Ramp_e.Accel_Ramp_Full;
         }
-        else if (baud[0] == true && baud[1] == false)
+        else if (profileBits[0] == true && profileBits[1] == false)
         {
           copyTo.Accel_Ramp = Motor_Accel_Ramp_e.Accel_Ramp_075;
         }
-        else if (baud[0] == false && baud[1] == true)
+        else if (profileBits[0] == false && profileBits[1] == true)
         {
           copyTo.Accel_Ramp = Motor_Accel_Ramp_e.Accel_Ramp_050;
         }
@@ -1079,15 +1079,15 @@ namespace PritaFen.Classes
           copyTo.Accel_Ramp = Motor_Accel_Ramp_e.Accel_Ramp_025;
         }
 
-        if (baud[2] == false && baud[3] == false)
+        if (profileBits[2] == false && profileBits[3] == false)
         {
           copyTo.Decel_Ramp = Motor_Decel_Ramp_e.Decel_Ramp_Full;
         }
-        else if (baud[2] == true && baud[3] == false)
+        else if (profileBits[2] == true && profileBits[3] == false)
         {
           copyTo.Decel_Ramp = Motor_Decel_Ramp_e.Decel_Ramp_075;
         }
-        else if (baud[2] == false && baud[3] == true)
+        else if (profileBits[2] == false && profileBits[3] == true)
         {
           copyTo.Decel_Ramp = Motor_Decel_Ramp_e.Decel_Ramp_050;
         }
@@ -1096,11 +1096,11 @@ namespace PritaFen.Classes
           copyTo.Decel_Ramp = Motor_Decel_Ramp_e.Decel_Ramp_025;
         }
 
-        if (baud[4] == false && baud[5] == false)
+        if (profileBits[4] == false && profileBits[5] == false)
         {
           copyTo.Restart_Mode = Motor_Restart_Mode_e.Restart_Mode_Auto;
         }
-        else if (baud[4] == true && baud[5] == false)
+        else if (profileBits[4] == true && profileBits[5] == false)
         {
           copyTo.Restart_Mode = Motor_Restart_Mode_e.Restart_Mode_Semi;
         }
@@ -1113,9 +1113,9 @@ namespace PritaFen.Classes
 
         // Two bytes copied through BitArray into an int give RxData[7] | RxData[8] << 8. For
         // example, D6 06 gives 1750.
-        baud = new BitArray(new byte[] { RxData[7], RxData[8] });
+        profileBits = new BitArray(new byte[] { RxData[7], RxData[8] });
         int[] array = new int[1];
-        baud.CopyTo(array, 0);
+        profileBits.CopyTo(array, 0);
         // The cast keeps the low 16 bits, which is the whole two-byte value.
         copyTo.Speed_Set_Point = (ushort)array[0];
       }//end try
@@ -1827,7 +1827,7 @@ namespace PritaFen.Classes
     #endregion SetOpsForBlocksMap
 
 
-    #region Payback
+    #region Logic Block Object
 
 
 
@@ -3341,7 +3341,7 @@ namespace PritaFen.Classes
     }//end CloneLogicBlockDownstream()
 
 
-    #endregion Payback
+    #endregion Logic Block Object
 
 
 

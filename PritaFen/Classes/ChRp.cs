@@ -396,7 +396,7 @@ namespace PritaFen.Classes
                             //if read length is not equal to bytes to read(didn't read sending data really)
                             if (numBytesRead != readBuffer.Length)
                             {
-                                Array.Resize(ref readBuffer, (int)numBytesRead);
+                                Array.Resize(ref readBuffer, numBytesRead);
                             }
                             // buf is shared with Protocol. The lock keeps this AddRange apart from
                             // Protocol's copy-and-remove.
@@ -461,9 +461,9 @@ namespace PritaFen.Classes
                             RBuffer = Tbuf.ToArray();
                             RBbytes = (byte)(RBuffer[2] + 5);
 
-                            // 3911 is INV_GOOD_RESULT (0x0F47), the value an intact frame gives
-                            // when its CRC bytes are included.
-                            if (CRC16_calcCrc(ref RBuffer, RBbytes) == (UInt16)3911)
+                            // INV_GOOD_RESULT is the value an intact frame gives when its CRC bytes
+                            // are included.
+                            if (CRC16_calcCrc(ref RBuffer, RBbytes) == INV_GOOD_RESULT)
                             {
                                 Console.WriteLine("Serial Recieve: " + string.Join(",", (IEnumerable<byte>)RBuffer) + "\r\n");
 

@@ -549,31 +549,31 @@ namespace PritaFen.Classes
                 // Every exchange goes through the one shared SendReceive object, whose
                 // ReturnBytesNew is replaced on each call. The reply must therefore be used before
                 // another exchange starts.
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 // LocalAddress and RemoteAddress are used only in remote mode. A direct USB query
                 // sends the request bytes as they are.
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
                 // Both timeout flags are tested first, and && stops at the first false test, so a
                 // timed-out exchange never indexes the reply. If either of the first two reply
                 // bytes is 255, the exchange counts as failed. A null or one-byte reply throws
                 // here and is caught below, so the method returns false.
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
-                    LoadConfigData(objControllerB.ReturnBytesNew);
+                    LoadConfigData(SendReceive.ReturnBytesNew);
                     Success = true;
                 }
                 // The ConfigRequest getter runs again for the log and refills the same buffer with
                 // the same two bytes, so the logged request matches what was sent. The exchange is
                 // logged whether or not it passed the checks, but not when an exception is thrown
                 // before this line.
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "ReadConfiguration", ConfigRequest, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "ReadConfiguration", ConfigRequest, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -595,19 +595,19 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteAuxInMode;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
                 // Success only means the controller answered without a timeout and without 255 in
                 // its first two bytes. The reply is not compared with what was written, and the
                 // settings are not read back.
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -617,7 +617,7 @@ namespace PritaFen.Classes
                 }
                 // The getter is called again to build the logged request, which refills the same
                 // buffer from the current field value.
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetAuxInputMode", WriteAuxInMode, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetAuxInputMode", WriteAuxInMode, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -638,16 +638,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteZoneStopPolarity;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -655,7 +655,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetZoneStopPolarity", WriteZoneStopPolarity, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetZoneStopPolarity", WriteZoneStopPolarity, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -676,16 +676,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteAuxOutMode;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -693,7 +693,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetAuxOutputMode", WriteAuxOutMode, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetAuxOutputMode", WriteAuxOutMode, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -714,16 +714,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteAuxOutPolarity;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -731,7 +731,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetAuxOutPolarity", WriteAuxOutPolarity, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetAuxOutPolarity", WriteAuxOutPolarity, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -753,16 +753,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteTransOutPolarity;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -770,7 +770,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetTransducerOutPolarity", WriteTransOutPolarity, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetTransducerOutPolarity", WriteTransOutPolarity, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -792,16 +792,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteBlockedStoppedPolarity;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -809,7 +809,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetBlocked/StoppedPolarity", WriteBlockedStoppedPolarity, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetBlocked/StoppedPolarity", WriteBlockedStoppedPolarity, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -830,16 +830,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteLogicOutPolarity;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -847,7 +847,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetLogicOutPolarity", WriteLogicOutPolarity, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetLogicOutPolarity", WriteLogicOutPolarity, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -868,16 +868,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteCloneProtection;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -885,7 +885,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetCloneProtection", WriteCloneProtection, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetCloneProtection", WriteCloneProtection, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -906,16 +906,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteIOP;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -923,7 +923,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetIOPChannels", WriteIOP, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "SetIOPChannels", WriteIOP, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -944,16 +944,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteDivertID;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -961,7 +961,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "WriteDivertID", WriteDivertID, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "WriteDivertID", WriteDivertID, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -982,16 +982,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteForceIOP;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -999,7 +999,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "WriteForceIOPInfo", WriteForceIOP, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "WriteForceIOPInfo", WriteForceIOP, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -1020,16 +1020,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteIOPOperationMode;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -1037,7 +1037,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "WriteIOPOperationModeInfo", WriteIOPOperationMode, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "WriteIOPOperationModeInfo", WriteIOPOperationMode, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -1058,16 +1058,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteChanAPolarity;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -1075,7 +1075,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "WriteChannelAPolarity", WriteChanAPolarity, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "WriteChannelAPolarity", WriteChanAPolarity, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {
@@ -1096,16 +1096,16 @@ namespace PritaFen.Classes
             try
             {
                 byte[] WriteData = WriteChanBPolarity;
-                SendReceiveUSB objControllerB = ZoneController.SendReceive;
+                SendReceiveUSB SendReceive = ZoneController.SendReceive;
                 if (ZoneController.RemoteMode == true)
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
+                    SendReceive.ReturnBytesNew = SendReceive.AccessRemoteController(WriteData, LocalAddress, RemoteAddress);
                 }
                 else
                 {
-                    objControllerB.ReturnBytesNew = objControllerB.QueryDevice(WriteData);
+                    SendReceive.ReturnBytesNew = SendReceive.QueryDevice(WriteData);
                 }
-                if ((!objControllerB.ReadTimeOut) && (!objControllerB.RemoteTimeOut) && (objControllerB.ReturnBytesNew[0] != 255) && (objControllerB.ReturnBytesNew[1] != 255))
+                if ((!SendReceive.ReadTimeOut) && (!SendReceive.RemoteTimeOut) && (SendReceive.ReturnBytesNew[0] != 255) && (SendReceive.ReturnBytesNew[1] != 255))
                 {
                     Success = true;
                 }
@@ -1113,7 +1113,7 @@ namespace PritaFen.Classes
                 {
                     Success = false;
                 }
-                MainWindow.logFile.AddToXML(MainWindow.modelNum, "WriteChannelBPolarity", WriteChanBPolarity, objControllerB.ReturnBytesNew, DateTime.Now.ToString());
+                MainWindow.logFile.AddToXML(MainWindow.modelNum, "WriteChannelBPolarity", WriteChanBPolarity, SendReceive.ReturnBytesNew, DateTime.Now.ToString());
             }
             catch (Exception ex)
             {

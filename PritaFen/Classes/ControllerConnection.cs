@@ -113,7 +113,7 @@ namespace PritaFen.Classes
         /// </summary>
         public bool CheckForController() 
         {
-            bool Votes = false;
+            bool whoIsAnswered = false;
 
             try
             {
@@ -139,11 +139,11 @@ namespace PritaFen.Classes
                         SendReceive.ComPort.PortName = ports[i].ToString();
 
                         if (ZoneController.RemoteMode)
-                            Votes = MainWindow.MyZoneController.Whois.GetWhoIsInfo(MainWindow.LocalAddress, MainWindow.RemoteAddress);
+                            whoIsAnswered = MainWindow.MyZoneController.Whois.GetWhoIsInfo(MainWindow.LocalAddress, MainWindow.RemoteAddress);
                         else
-                            Votes = MainWindow.MyZoneController.Whois.GetWhoIsInfo(0, 0);
+                            whoIsAnswered = MainWindow.MyZoneController.Whois.GetWhoIsInfo(0, 0);
 
-                        if (Votes)
+                        if (whoIsAnswered)
                             break;
 
                         // Closed only when this port gave no answer.
@@ -158,9 +158,9 @@ namespace PritaFen.Classes
                     System.Threading.Thread.Sleep(0);
 
                     if (ZoneController.RemoteMode)
-                        Votes = MainWindow.MyZoneController.Whois.GetWhoIsInfo(MainWindow.LocalAddress, MainWindow.RemoteAddress);
+                        whoIsAnswered = MainWindow.MyZoneController.Whois.GetWhoIsInfo(MainWindow.LocalAddress, MainWindow.RemoteAddress);
                     else
-                        Votes = MainWindow.MyZoneController.Whois.GetWhoIsInfo(0, 0);
+                        whoIsAnswered = MainWindow.MyZoneController.Whois.GetWhoIsInfo(0, 0);
                 }
 
             }
@@ -169,7 +169,7 @@ namespace PritaFen.Classes
                 MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "CheckForController - ControllerConnection", " ", ex.Message, System.DateTime.Now.ToString());
             }
 
-            return Votes;
+            return whoIsAnswered;
         }
     }
 }

@@ -22,7 +22,7 @@ namespace PritaFen.Classes
         /// </summary>
         public bool GetWhoIsInfo()
         {
-            bool Votes = false;
+            bool whoIsAnswered = false;
 
             try
             {
@@ -30,14 +30,14 @@ namespace PritaFen.Classes
                 if (!ZoneController.ControllerConnected)
                     return false;
 
-                Votes = MainWindow.MyZoneController.Whois.GetWhoIsInfo(MainWindow.LocalAddress, MainWindow.RemoteAddress);
+                whoIsAnswered = MainWindow.MyZoneController.Whois.GetWhoIsInfo(MainWindow.LocalAddress, MainWindow.RemoteAddress);
 
-                if (!Votes)
+                if (!whoIsAnswered)
                 {
                     if (ZoneController.SendReceive.RemoteTimeOut)
                     {
                         ResetToLocal();
-                        return Votes;
+                        return whoIsAnswered;
                     }
 
                     ZoneController.ControllerConnected = false;
@@ -50,7 +50,7 @@ namespace PritaFen.Classes
             }
 
 
-            return Votes;
+            return whoIsAnswered;
         }
 
         /// <summary>

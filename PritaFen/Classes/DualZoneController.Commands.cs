@@ -333,19 +333,16 @@ namespace PritaFen.Classes
                         // exception was thrown, so callers must check the length before indexing.
                         if (rdVal == true)
                         {
-                            byte[] result = ChRp.RxMsg;
-                            return (result);
+                            return ChRp.RxMsg;
                         }
                     }
                 }
-                byte[] nulResult = new byte[0];
-                return (nulResult);
+                return new byte[0];
             }
             catch (Exception ex)
             {
                 MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "QueryPerformanceRecord - DualZoneController", " ", ex.Message, System.DateTime.Now.ToString());
-                byte[] nulResult = new byte[0];
-                return (nulResult);
+                return new byte[0];
             }
          }
 
@@ -448,19 +445,16 @@ namespace PritaFen.Classes
                         }
                         if (rdVal == true)
                         {
-                            byte[] result = ChRp.RxMsg;
-                            return (result);
+                            return ChRp.RxMsg;
                         }
                     }
                 }
-                byte[] nulResult = new byte[0];
-                return (nulResult);
+                return new byte[0];
             }
             catch (Exception ex)
             {
                 MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "ReadDiagnsoticRecord - DualZoneController", " ", ex.Message, System.DateTime.Now.ToString());
-                byte[] nulResult = new byte[0];
-                return (nulResult);
+                return new byte[0];
             }
         }
 
@@ -561,19 +555,16 @@ namespace PritaFen.Classes
                         System.Threading.Thread.Sleep(0);
                         if (rdVal == true)
                         {
-                            byte[] result = ChRp.RxMsg;
-                            return (result);
+                            return ChRp.RxMsg;
                         }
                     }
                 }
-                byte[] nulResult = new byte[0];
-                return (nulResult);
+                return new byte[0];
             }
             catch (Exception ex)
             {
                 MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "QueryHistoricalRecord - DualZoneController", " ", ex.Message, System.DateTime.Now.ToString());
-                byte[] nulResult = new byte[0];
-                return (nulResult);
+                return new byte[0];
             }
         }
 
@@ -672,19 +663,16 @@ namespace PritaFen.Classes
                         }
                         if (rdVal == true)
                         {
-                            byte[] result = ChRp.RxMsg;
-                            return (result);
+                            return ChRp.RxMsg;
                         }
                     }
                 }
-                byte[] nulResult = new byte[0];
-                return (nulResult);
+                return new byte[0];
             }
             catch (Exception ex)
             {
                 MainWindow.logFile.AddToXMLIfException(MainWindow.modelNum, "QueryPerformanceRecord - DualZoneController", " ", ex.Message, System.DateTime.Now.ToString());
-                byte[] nulResult = new byte[0];
-                return (nulResult);
+                return new byte[0];
             }
         }
 
@@ -761,7 +749,7 @@ namespace PritaFen.Classes
                 {
                     if (SendOpUnlock(channel))
                     {
-                        txBytearray[0] = 0x19;
+                        txBytearray[0] = MID_QUERY_SYSTEM_MAP;
                         txBytearray[1] = Parm;
                         txBytearray[2] = 0;
                         if (ZoneController.SendReceive.AdapterIsUSB)

@@ -30,16 +30,16 @@ namespace PritaFen.Classes
                 copyTo.Zone_Length_Mode = (Zone_Length_e)((RxData[4] & 0x04) >> 2);
                 copyTo.Diffuse_Attenuation = (byte)((RxData[4] & 0xF0) >> 4);
 
-                copyTo.Sleep_Timer = (byte)(RxData[5]);
-                copyTo.Transport_Delay_Timer = (byte)(RxData[6]);
-                copyTo.Zone_Stop_Mode = (byte)(RxData[7]);
-                copyTo.Loading_Zone_Timer = (byte)(RxData[8]);
-                copyTo.Cascaded_Release_Timer = (byte)(RxData[9]);
-                copyTo.NBEZ_Brake_Timer = (byte)(RxData[10]);
+                copyTo.Sleep_Timer = RxData[5];
+                copyTo.Transport_Delay_Timer = RxData[6];
+                copyTo.Zone_Stop_Mode = RxData[7];
+                copyTo.Loading_Zone_Timer = RxData[8];
+                copyTo.Cascaded_Release_Timer = RxData[9];
+                copyTo.NBEZ_Brake_Timer = RxData[10];
                 // Low byte comes first: 0x2C at index 11 and 0x01 at index 12 give 0x012C = 300.
                 copyTo.Travel_Zone_Timer = (UInt16)((RxData[12] << 8) | (RxData[11]));  //little endian
                 copyTo.Conveyor_Speed = (UInt16)((RxData[14] << 8) | (RxData[13]));      //little endian
-                copyTo.Zone_Length = (byte)(RxData[15]);
+                copyTo.Zone_Length = RxData[15];
                 // Byte 16: low nibble e24 speed (0-15), bits 4-5 window size, bits 6-7 window
                 // offset.
                 copyTo.e24_Speed = (byte)(RxData[16] & 0x0F);
@@ -59,49 +59,49 @@ namespace PritaFen.Classes
                 // base. 0x45 gives ID 5 and multiplier 2.
                 copyTo.Standard_Logic_Block_1.Logic_ID = (Logic_Block_Function_e)(RxData[19] & 0x1F);
                 copyTo.Standard_Logic_Block_1.Multiplier = (Time_Base_Mulitplier_e)((RxData[19] & 0xE0) >> 5);
-                copyTo.Standard_Logic_Block_1.Time_Base = (byte)(RxData[20]);
+                copyTo.Standard_Logic_Block_1.Time_Base = RxData[20];
 
                 copyTo.Standard_Logic_Block_2.Logic_ID = (Logic_Block_Function_e)(RxData[21] & 0x1F);
                 copyTo.Standard_Logic_Block_2.Multiplier = (Time_Base_Mulitplier_e)((RxData[21] & 0xE0) >> 5);
-                copyTo.Standard_Logic_Block_2.Time_Base = (byte)(RxData[22]);
+                copyTo.Standard_Logic_Block_2.Time_Base = RxData[22];
 
                 copyTo.Standard_Logic_Block_3.Logic_ID = (Logic_Block_Function_e)(RxData[23] & 0x1F);
                 copyTo.Standard_Logic_Block_3.Multiplier = (Time_Base_Mulitplier_e)((RxData[23] & 0xE0) >> 5);
-                copyTo.Standard_Logic_Block_3.Time_Base = (byte)(RxData[24]);
+                copyTo.Standard_Logic_Block_3.Time_Base = RxData[24];
 
                 copyTo.Standard_Logic_Block_4.Logic_ID = (Logic_Block_Function_e)(RxData[25] & 0x1F);
                 copyTo.Standard_Logic_Block_4.Multiplier = (Time_Base_Mulitplier_e)((RxData[25] & 0xE0) >> 5);
-                copyTo.Standard_Logic_Block_4.Time_Base = (byte)(RxData[26]);
+                copyTo.Standard_Logic_Block_4.Time_Base = RxData[26];
 
                 //These are the Smart Soft Channels
-                copyTo.SSC_Slug_Mode.Zone = (byte)(RxData[27]);
+                copyTo.SSC_Slug_Mode.Zone = RxData[27];
                 // Each soft channel is a zone byte followed by a byte with the signal in the low
                 // nibble and the type in the high nibble. The PCS channels are packed the same way
                 // in Write_Configuration_Object_To_Module.
                 copyTo.SSC_Slug_Mode.Signal = (System_Signal_Channel_e)(RxData[28] & 0x0F);
                 copyTo.SSC_Slug_Mode.Type = (byte)((RxData[28] & 0xF0) >> 4);
 
-                copyTo.SSC_Direction.Zone = (byte)(RxData[29]);
+                copyTo.SSC_Direction.Zone = RxData[29];
                 copyTo.SSC_Direction.Signal = (System_Signal_Channel_e)(RxData[30] & 0x0F);
                 copyTo.SSC_Direction.Type = (byte)((RxData[30] & 0xF0) >> 4);
 
-                copyTo.SSC_Zone_Kill.Zone = (byte)(RxData[31]);
+                copyTo.SSC_Zone_Kill.Zone = RxData[31];
                 copyTo.SSC_Zone_Kill.Signal = (System_Signal_Channel_e)(RxData[32] & 0x0F);
                 copyTo.SSC_Zone_Kill.Type = (byte)((RxData[32] & 0xF0) >> 4);
 
-                copyTo.SSC_Channel_1.Zone = (byte)(RxData[33]);
+                copyTo.SSC_Channel_1.Zone = RxData[33];
                 copyTo.SSC_Channel_1.Signal= (System_Signal_Channel_e)(RxData[34] & 0x0F);
                 copyTo.SSC_Channel_1.Type = (byte)((RxData[34] & 0xF0) >> 4);
 
-                copyTo.SSC_Channel_2.Zone = (byte)(RxData[35]);
+                copyTo.SSC_Channel_2.Zone = RxData[35];
                 copyTo.SSC_Channel_2.Signal = (System_Signal_Channel_e)(RxData[36] & 0x0F);
                 copyTo.SSC_Channel_2.Type = (byte)((RxData[36] & 0xF0) >> 4);
 
-                 copyTo.SSC_Channel_3.Zone = (byte)(RxData[37]);
+                 copyTo.SSC_Channel_3.Zone = RxData[37];
                 copyTo.SSC_Channel_3.Signal = (System_Signal_Channel_e)(RxData[38] & 0x0F);
                 copyTo.SSC_Channel_3.Type = (byte)((RxData[38] & 0xF0) >> 4);
 
-                copyTo.SSC_Motor_Speed.Zone = (byte)(RxData[39]);
+                copyTo.SSC_Motor_Speed.Zone = RxData[39];
                 copyTo.SSC_Motor_Speed.Signal = (System_Signal_Channel_e)(RxData[40] & 0x0F);
                 copyTo.SSC_Motor_Speed.Type = (byte)((RxData[40] & 0xF0) >> 4);
 

@@ -399,7 +399,7 @@ namespace PritaFen.Classes
                 MainWindow.controllerInfo.GetDeviceStatus();
 
                 // We ran into a bug with Gen3 due to various reasons. If the zone controller you're connecting to doesn't return successful we need to reset the connection.
-                if (ZoneController.SendReceive.ReturnBytesNew[1] == 0x83)
+                if (ZoneController.SendReceive.ReturnBytesNew[1] == MainWindow.REMOTETIMEERROR)
                 {
                     MainWindow.TOAST_NOTIFICATION.ShowError("Couldn't reach zone controller.");
                     MainWindow.controllerInfo.ResetToLocal();

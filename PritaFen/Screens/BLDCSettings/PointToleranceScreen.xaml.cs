@@ -33,7 +33,7 @@ namespace PritaFen.Screens.BLDCSettings
                 {
                     speedTolerance = (int)MainWindow.bldcController.Offline_BLDC_Profile_Object.Set_Point_Tolerance;
                 }
-                setPointToleranceComboBox.SelectedIndex = (int)speedTolerance;
+                setPointToleranceComboBox.SelectedIndex = speedTolerance;
                 Mouse.OverrideCursor = Cursors.Wait;
             }
             catch (Exception ex)
@@ -58,12 +58,12 @@ namespace PritaFen.Screens.BLDCSettings
                 if (Classes.ZoneController.ControllerConnected == true)
                 {
                     speedTolerance = (int)MainWindow.bldcController.BLDC_Profile_Object.Set_Point_Tolerance;
-                    setPointToleranceComboBox.SelectedIndex = (int)speedTolerance;
+                    setPointToleranceComboBox.SelectedIndex = speedTolerance;
                 }
                 else
                 {
                     speedTolerance = (int)MainWindow.bldcController.Offline_BLDC_Profile_Object.Set_Point_Tolerance;
-                    setPointToleranceComboBox.SelectedIndex = (int)speedTolerance;
+                    setPointToleranceComboBox.SelectedIndex = speedTolerance;
                 }
             }
             catch (Exception ex)

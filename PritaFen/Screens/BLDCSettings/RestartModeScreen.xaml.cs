@@ -74,10 +74,10 @@ namespace PritaFen.Screens.BLDCSettings
             // bytes; a shorter one throws, and the caller's catch logs it.
             byte[] queryIODeviceStatusResponseData = MainWindow.ioDeviceStatus;
 
-            byte motorFaultByteA = (byte)queryIODeviceStatusResponseData[23];
-            byte motorFaultByteB = (byte)queryIODeviceStatusResponseData[24];
-            byte motorFaultByteA_2 = (byte)queryIODeviceStatusResponseData[41];
-            byte motorFaultByteB_2 = (byte)queryIODeviceStatusResponseData[42];
+            byte motorFaultByteA = queryIODeviceStatusResponseData[23];
+            byte motorFaultByteB = queryIODeviceStatusResponseData[24];
+            byte motorFaultByteA_2 = queryIODeviceStatusResponseData[41];
+            byte motorFaultByteB_2 = queryIODeviceStatusResponseData[42];
 
             // BitArray numbers bits low-first within each byte, in array order: bits 0-7 come from
             // byte 23, 8-15 from byte 24, 16-23 from byte 41 and 24-31 from byte 42. So bits[6] is

@@ -193,7 +193,7 @@ namespace PritaFen.Screens.Controller
                     // The report is built from the controller object, not from the labels shown,
                     // and before the save dialog, so it is produced even when the save is
                     // cancelled.
-                    string sensorOutput = MainWindow.generateDiagnosticInfo.CreateDiagnosticReportDZC(MainWindow.dualZoneController, "Historical");
+                    string diagnosticString = MainWindow.generateDiagnosticInfo.CreateDiagnosticReportDZC(MainWindow.dualZoneController, "Historical");
 
                     SaveFileDialog saveFileDialog = new SaveFileDialog()
                     {
@@ -207,7 +207,7 @@ namespace PritaFen.Screens.Controller
                         StreamWriter output = new StreamWriter(saveFileDialog.FileName);
                         // StreamWriter replaces any existing file at the chosen path; WriteLine
                         // adds a line break after the report.
-                        output.WriteLine(sensorOutput);
+                        output.WriteLine(diagnosticString);
                         output.Close();
                         MainWindow.TOAST_NOTIFICATION.ShowSuccess("File saved successfully");
                     }

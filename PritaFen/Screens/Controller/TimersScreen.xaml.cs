@@ -566,10 +566,10 @@ namespace PritaFen.Screens.Controller
 
                     // The cursor is reset before the modal prompt so it does not stay as the wait
                     // cursor while the user answers.
-                    bool sttus = (bool)WindowDialogBox.ShowDialogBox("File saved successfully. Do you want to open it?");
+                    bool openFile = WindowDialogBox.ShowDialogBox("File saved successfully. Do you want to open it?");
                     // Process.Start opens the file with its associated application, and only if it
                     // still exists.
-                    if (sttus == true && System.IO.File.Exists(dlg.FileName))
+                    if (openFile == true && System.IO.File.Exists(dlg.FileName))
                     {
                         Process.Start(dlg.FileName);
                     }

@@ -108,43 +108,43 @@ namespace PritaFen.Screens.File
             row.Height = new GridLength(30, GridUnitType.Pixel);
             reportGrid.RowDefinitions.Add(row);
 
-            Label dites = new Label();
-            dites.Content = text;
-            dites.FontSize = 13;
-            dites.HorizontalAlignment = HorizontalAlignment.Left;
-            dites.VerticalAlignment = VerticalAlignment.Center;
+            Label label = new Label();
+            label.Content = text;
+            label.FontSize = 13;
+            label.HorizontalAlignment = HorizontalAlignment.Left;
+            label.VerticalAlignment = VerticalAlignment.Center;
 
-            Border borders = new Border();
-            borders.BorderBrush = new SolidColorBrush(Color.FromArgb(255, 228, 223, 223));
-            borders.BorderThickness = new Thickness(1, 1, 1, 1);
-            borders.Child = dites;
+            Border border = new Border();
+            border.BorderBrush = new SolidColorBrush(Color.FromArgb(255, 228, 223, 223));
+            border.BorderThickness = new Thickness(1, 1, 1, 1);
+            border.Child = label;
 
-            Grid.SetColumn(borders, 1);
-            Grid.SetRow(borders, rowIndex);
-            reportGrid.Children.Add(borders);
+            Grid.SetColumn(border, 1);
+            Grid.SetRow(border, rowIndex);
+            reportGrid.Children.Add(border);
 
 
-            dites = new Label();
-            dites.Content = content;
+            label = new Label();
+            label.Content = content;
 
             // Callers pass only "SUCCESS" or "FAILED". Any other text would also be shown in red.
             if (content.ToUpper() == "SUCCESS")
-                dites.Foreground = new SolidColorBrush(System.Windows.Media.Colors.Green);
+                label.Foreground = new SolidColorBrush(System.Windows.Media.Colors.Green);
             else
-                dites.Foreground = new SolidColorBrush(System.Windows.Media.Colors.Red);
+                label.Foreground = new SolidColorBrush(System.Windows.Media.Colors.Red);
 
-            dites.FontSize = 13;
-            dites.HorizontalAlignment = HorizontalAlignment.Left;
-            dites.VerticalAlignment = VerticalAlignment.Center;
+            label.FontSize = 13;
+            label.HorizontalAlignment = HorizontalAlignment.Left;
+            label.VerticalAlignment = VerticalAlignment.Center;
 
-            borders = new Border();
-            borders.BorderBrush = new SolidColorBrush(Color.FromArgb(255, 228, 223, 223));
-            borders.BorderThickness = new Thickness(1, 1, 1, 1);
-            borders.Child = dites;
+            border = new Border();
+            border.BorderBrush = new SolidColorBrush(Color.FromArgb(255, 228, 223, 223));
+            border.BorderThickness = new Thickness(1, 1, 1, 1);
+            border.Child = label;
 
-            Grid.SetColumn(borders, 2);
-            Grid.SetRow(borders, rowIndex);
-            reportGrid.Children.Add(borders);
+            Grid.SetColumn(border, 2);
+            Grid.SetRow(border, rowIndex);
+            reportGrid.Children.Add(border);
         }
 
         private void SaveToExcel_Click(object sender, RoutedEventArgs e)
