@@ -81,24 +81,24 @@ Public Class AdvancedTracking
     End Sub
 
     Private Sub SetIDMaskLabelValue()
-        Dim bitval As Integer
+        Dim bitPos As Integer
         Dim strValue As String = ""
 
-        For bitval = 31 To 0 Step -1
+        For bitPos = 31 To 0 Step -1
             ' Bits print in groups of four with a space after each group, so 31 shows as "... 0001
             ' 1111 ", including a trailing space.
-            If valIDMask And 2 ^ bitval Then strValue += "1" Else strValue += "0"
-            If (bitval Mod 4) = 0 Then strValue += " "
+            If valIDMask And 2 ^ bitPos Then strValue += "1" Else strValue += "0"
+            If (bitPos Mod 4) = 0 Then strValue += " "
         Next
         lblIDMask.Text = strValue
     End Sub
     Private Sub SetIDLabelValue()
-        Dim bitval As Integer
+        Dim bitPos As Integer
         Dim strValue As String = ""
 
-        For bitval = 31 To 0 Step -1
-            If valID And 2 ^ bitval Then strValue += "1" Else strValue += "0"
-            If (bitval Mod 4) = 0 Then strValue += " "
+        For bitPos = 31 To 0 Step -1
+            If valID And 2 ^ bitPos Then strValue += "1" Else strValue += "0"
+            If (bitPos Mod 4) = 0 Then strValue += " "
         Next
         lblID.Text = strValue
     End Sub

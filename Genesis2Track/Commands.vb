@@ -548,7 +548,7 @@ Public Class BoxTracking
     Private Sub LoadTrackingIDData(ByVal ReturnByteData() As Byte)
         ReDim m_TrackingBytes(ReturnByteData.GetUpperBound(0))
         For iRow = 0 To ReturnByteData.GetUpperBound(0)
-            m_TrackingBytes(iRow) = CByte(ReturnByteData(iRow))
+            m_TrackingBytes(iRow) = ReturnByteData(iRow)
         Next
 
         m_SizeByte = m_TrackingBytes(2)
@@ -862,7 +862,7 @@ Public Class EnhancedLogic
     Private Sub LoadELogicData(ByVal ReturnByteData() As Byte)
         ReDim m_ELogicBytes(ReturnByteData.GetUpperBound(0))
         For iRow = 0 To ReturnByteData.GetUpperBound(0)
-            m_ELogicBytes(iRow) = CByte(ReturnByteData(iRow))
+            m_ELogicBytes(iRow) = ReturnByteData(iRow)
         Next
 
         m_SizeByte = m_ELogicBytes(2)

@@ -941,9 +941,9 @@ Public Class ConfigFiles
 
         'Open models.lst for enumeration.
         Dim ModelLst As String = My.Application.Info.DirectoryPath + "\models.lst"
-        Dim ModelEnum As Int64 = FreeFile()
+        Dim FileNumber As Int64 = FreeFile()
         ' Output mode replaces any existing models.lst.
-        FileOpen(ModelEnum, ModelLst, OpenMode.Output)
+        FileOpen(FileNumber, ModelLst, OpenMode.Output)
 
         'Add all files found to list.
         Dim ConfigFile As String = Dir(My.Application.Info.DirectoryPath + "\defaults\", FileAttribute.Normal)
@@ -952,7 +952,7 @@ Public Class ConfigFiles
             If (ConfigFile = ".") Or (ConfigFile = "..") Then
             Else
                 ' WriteLine puts each name in double quotes, which ReadModelNames strips.
-                WriteLine(ModelEnum, ConfigFile)
+                WriteLine(FileNumber, ConfigFile)
             End If
             ' Dir() continues the enumeration started above, and any other Dir call in between
             ' would restart it.
@@ -960,7 +960,7 @@ Public Class ConfigFiles
         Loop
 
         'Close models.lst.
-        FileClose(ModelEnum)
+        FileClose(FileNumber)
     End Sub
 
     ''' <summary>

@@ -156,58 +156,58 @@ Partial Public Class EnhancedBlocks
                         txtInput(cnt, cnt2) = ctrl1
                         ' Typed values are acted on when focus leaves the box, not on each
                         ' keystroke.
-                        AddHandler txtInput(cnt, cnt2).Leave, AddressOf txtBox_TextChanged
+                        AddHandler txtInput(cnt, cnt2).Leave, AddressOf txtBox_Leave
 
                     ElseIf ctrl1.Name.Contains("SetMask") Then
                         cnt = Val(Mid$(ctrl1.Name, Len(ctrl1.Name), 1))
                         txtSetMask(cnt) = ctrl1
-                        AddHandler txtSetMask(cnt).Leave, AddressOf txtBox_TextChanged
+                        AddHandler txtSetMask(cnt).Leave, AddressOf txtBox_Leave
 
                     ElseIf ctrl1.Name.Contains("SetPattern") Then
                         cnt = Val(Mid$(ctrl1.Name, Len(ctrl1.Name), 1))
                         txtSetPattern(cnt) = ctrl1
-                        AddHandler txtSetPattern(cnt).Leave, AddressOf txtBox_TextChanged
+                        AddHandler txtSetPattern(cnt).Leave, AddressOf txtBox_Leave
 
                     ElseIf ctrl1.Name.Contains("ClearMask") Then
                         cnt = Val(Mid$(ctrl1.Name, Len(ctrl1.Name), 1))
                         txtClearMask(cnt) = ctrl1
-                        AddHandler txtClearMask(cnt).Leave, AddressOf txtBox_TextChanged
+                        AddHandler txtClearMask(cnt).Leave, AddressOf txtBox_Leave
 
                     ElseIf ctrl1.Name.Contains("ClearPattern") Then
                         cnt = Val(Mid$(ctrl1.Name, Len(ctrl1.Name), 1))
                         txtClearPattern(cnt) = ctrl1
-                        AddHandler txtClearPattern(cnt).Leave, AddressOf txtBox_TextChanged
+                        AddHandler txtClearPattern(cnt).Leave, AddressOf txtBox_Leave
 
                     ElseIf ctrl1.Name.Contains("QualMask") Then
                         cnt = Val(Mid$(ctrl1.Name, Len(ctrl1.Name), 1))
                         txtQualMask(cnt) = ctrl1
-                        AddHandler txtQualMask(cnt).Leave, AddressOf txtBox_TextChanged
+                        AddHandler txtQualMask(cnt).Leave, AddressOf txtBox_Leave
 
                     ElseIf ctrl1.Name.Contains("QualPattern") Then
                         cnt = Val(Mid$(ctrl1.Name, Len(ctrl1.Name), 1))
                         txtQualPattern(cnt) = ctrl1
-                        AddHandler txtQualPattern(cnt).Leave, AddressOf txtBox_TextChanged
+                        AddHandler txtQualPattern(cnt).Leave, AddressOf txtBox_Leave
 
                     ElseIf ctrl1.Name.Contains("Delay") Then
                         cnt = Val(Mid$(ctrl1.Name, Len(ctrl1.Name), 1))
                         txtDelay(cnt) = ctrl1
-                        AddHandler txtDelay(cnt).Leave, AddressOf txtBox_TextChanged
+                        AddHandler txtDelay(cnt).Leave, AddressOf txtBox_Leave
 
                     ElseIf ctrl1.Name.Contains("Output") Then
                         cnt = Val(Mid$(ctrl1.Name, Len(ctrl1.Name) - 1, 1))
                         cnt2 = Val(Mid$(ctrl1.Name, Len(ctrl1.Name), 1))
                         txtOutput(cnt, cnt2) = ctrl1
-                        AddHandler txtOutput(cnt, cnt2).Leave, AddressOf txtBox_TextChanged
+                        AddHandler txtOutput(cnt, cnt2).Leave, AddressOf txtBox_Leave
 
                     ElseIf ctrl1.Name.Contains("OutData") Then
                         cnt = Val(Mid$(ctrl1.Name, Len(ctrl1.Name), 1))
                         txtOutputData(cnt) = ctrl1
-                        AddHandler txtOutputData(cnt).Leave, AddressOf txtBox_TextChanged
+                        AddHandler txtOutputData(cnt).Leave, AddressOf txtBox_Leave
 
                     ElseIf ctrl1.Name.Contains("Flags") Then
                         cnt = Val(Mid$(ctrl1.Name, Len(ctrl1.Name), 1))
                         txtFlags(cnt) = ctrl1
-                        AddHandler txtFlags(cnt).Leave, AddressOf txtBox_TextChanged
+                        AddHandler txtFlags(cnt).Leave, AddressOf txtBox_Leave
 
                     ElseIf ctrl1.Name.Contains("Timer") Then
                         cnt = Val(Mid$(ctrl1.Name, Len(ctrl1.Name), 1))
@@ -361,7 +361,7 @@ Partial Public Class EnhancedBlocks
     ''' <summary>
     ''' This is wired to Leave, not TextChanged, so it runs once each time a text box loses focus.
     ''' </summary>
-    Private Sub txtBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtBox_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
         UpdateCheckBoxes()
     End Sub
 

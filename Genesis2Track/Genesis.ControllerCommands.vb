@@ -81,64 +81,56 @@ Partial Public Class Genesis
         If (Not EditMode) Then Return
         ' Cleared first so that only this one wizard script is loaded.
         WizardNew.Clear()
-        Dim WizardPath = My.Application.Info.DirectoryPath & "/logic/SleepTimer.elb"
-        WizardNew.Add = WizardPath
+        WizardNew.Add = My.Application.Info.DirectoryPath & "/logic/SleepTimer.elb"
         WizardNew.ShowDialog()
     End Sub
 
     Private Sub lbl_SingulateSlug_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_SingulateSlug.DoubleClick
         If (Not EditMode) Then Return
         WizardNew.Clear()
-        Dim WizardPath = My.Application.Info.DirectoryPath & "/logic/SlugChange.elb"
-        WizardNew.Add = WizardPath
+        WizardNew.Add = My.Application.Info.DirectoryPath & "/logic/SlugChange.elb"
         WizardNew.ShowDialog()
     End Sub
 
     Private Sub lbl_ZoneOutMode_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_ZoneOutMode.DoubleClick
         If (Not EditMode) Then Return
         WizardNew.Clear()
-        Dim WizardPath = My.Application.Info.DirectoryPath & "/logic/SolenoidChange.elb"
-        WizardNew.Add = WizardPath
+        WizardNew.Add = My.Application.Info.DirectoryPath & "/logic/SolenoidChange.elb"
         WizardNew.ShowDialog()
     End Sub
 
     Private Sub lbl_JamProtection_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_JamProtection.DoubleClick
         If (Not EditMode) Then Return
         WizardNew.Clear()
-        Dim WizardPath = My.Application.Info.DirectoryPath & "/logic/JamChange.elb"
-        WizardNew.Add = WizardPath
+        WizardNew.Add = My.Application.Info.DirectoryPath & "/logic/JamChange.elb"
         WizardNew.ShowDialog()
     End Sub
 
     Private Sub lbl_ZoneOperatingMode_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_ZoneOperatingMode.DoubleClick
         If (Not EditMode) Then Return
         WizardNew.Clear()
-        Dim WizardPath = My.Application.Info.DirectoryPath & "/logic/ZoneModeChange.elb"
-        WizardNew.Add = WizardPath
+        WizardNew.Add = My.Application.Info.DirectoryPath & "/logic/ZoneModeChange.elb"
         WizardNew.ShowDialog()
     End Sub
 
     Private Sub lbl_SensorConfig_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_SensorConfig.DoubleClick
         If (Not EditMode) Then Return
         WizardNew.Clear()
-        Dim WizardPath = My.Application.Info.DirectoryPath & "/logic/TranModeChange.elb"
-        WizardNew.Add = WizardPath
+        WizardNew.Add = My.Application.Info.DirectoryPath & "/logic/TranModeChange.elb"
         WizardNew.ShowDialog()
     End Sub
 
     Private Sub lbl_ZoneStopMode_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_ZoneStopMode.DoubleClick
         If (Not EditMode) Then Return
         WizardNew.Clear()
-        Dim WizardPath = My.Application.Info.DirectoryPath & "/logic/StopMode.elb"
-        WizardNew.Add = WizardPath
+        WizardNew.Add = My.Application.Info.DirectoryPath & "/logic/StopMode.elb"
         WizardNew.ShowDialog()
     End Sub
 
     Private Sub lbl_AccumDelay_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_AccumDelay.DoubleClick
         If (Not EditMode) Then Return
         WizardNew.Clear()
-        Dim WizardPath = My.Application.Info.DirectoryPath & "/logic/OffDelayChange.elb"
-        WizardNew.Add = WizardPath
+        WizardNew.Add = My.Application.Info.DirectoryPath & "/logic/OffDelayChange.elb"
         WizardNew.ShowDialog()
     End Sub
 
@@ -276,8 +268,7 @@ Partial Public Class Genesis
     Private Sub lbl_UnloadZone_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_UnloadZone.DoubleClick
         If (Not EditMode) Then Return
         WizardNew.Clear()
-        Dim WizardPath = My.Application.Info.DirectoryPath & "/logic/OnDelayChange.elb"
-        WizardNew.Add = WizardPath
+        WizardNew.Add = My.Application.Info.DirectoryPath & "/logic/OnDelayChange.elb"
         WizardNew.ShowDialog()
     End Sub
 
@@ -294,16 +285,14 @@ Partial Public Class Genesis
     Private Sub lbl_AuxInMode_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_AuxInMode.DoubleClick
         If (Not EditMode) Then Return
         WizardNew.Clear()
-        Dim WizardPath = My.Application.Info.DirectoryPath & "/logic/AuxInChange.elb"
-        WizardNew.Add = WizardPath
+        WizardNew.Add = My.Application.Info.DirectoryPath & "/logic/AuxInChange.elb"
         WizardNew.ShowDialog()
     End Sub
 
     Private Sub lbl_AuxOutMode_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_AuxOutMode.DoubleClick
         If (Not EditMode) Then Return
         WizardNew.Clear()
-        Dim WizardPath = My.Application.Info.DirectoryPath & "/logic/AuxOutChange.elb"
-        WizardNew.Add = WizardPath
+        WizardNew.Add = My.Application.Info.DirectoryPath & "/logic/AuxOutChange.elb"
         WizardNew.ShowDialog()
     End Sub
 

@@ -307,7 +307,7 @@ Partial Public Class Genesis
         ' The first downstream pass uses a fixed start address. It only needs to give the local
         ' controller a number that GetConfigInfo can read back.
         mArray = ZoneController.Addressing.InitializeAddressingDownstream
-        ZoneController.SendReceive.ReturnBytesNew = CType(ZoneController.SendReceive.QueryDevice(mArray), Byte())
+        ZoneController.SendReceive.ReturnBytesNew = ZoneController.SendReceive.QueryDevice(mArray)
         ' A failed send is reported, but addressing carries on with the later steps.
         If ZoneController.SendReceive.ReadTimeOut = False Then
 
@@ -382,7 +382,7 @@ Partial Public Class Genesis
         Me.Refresh()
         System.Threading.Thread.Sleep(2000)
         mArray = ZoneController.Addressing.InitializeAddressingDownstream
-        ZoneController.SendReceive.ReturnBytesNew = CType(ZoneController.SendReceive.QueryDevice(mArray), Byte())
+        ZoneController.SendReceive.ReturnBytesNew = ZoneController.SendReceive.QueryDevice(mArray)
         If ZoneController.SendReceive.ReadTimeOut = False Then
 
         Else
@@ -397,7 +397,7 @@ Partial Public Class Genesis
         System.Threading.Thread.Sleep(2000)
         ' Upstream addressing is sent last, after the downstream pass has set the local number.
         mArray = ZoneController.Addressing.InitializeAddressingUpstream
-        ZoneController.SendReceive.ReturnBytesNew = CType(ZoneController.SendReceive.QueryDevice(mArray), Byte())
+        ZoneController.SendReceive.ReturnBytesNew = ZoneController.SendReceive.QueryDevice(mArray)
         If ZoneController.SendReceive.ReadTimeOut = False Then
 
         Else
@@ -439,9 +439,9 @@ Partial Public Class Genesis
 
         GetDeviceStatus()
 
-        ' A second reply byte of &H83 is treated as no answer, and the tool falls back to the
-        ' local controller.
-        If ZoneController.SendReceive.ReturnBytesNew(1) = &H83 Then
+        ' A second reply byte of REMOTETIMEERROR is treated as no answer, and the tool falls
+        ' back to the local controller.
+        If ZoneController.SendReceive.ReturnBytesNew(1) = REMOTETIMEERROR Then
             MessageBox.Show("Couldn't reach zone controller.")
             ResetToLocal()
         Else
@@ -501,7 +501,7 @@ Partial Public Class Genesis
     Private Sub MapControllerChain()
         Dim ZoneHasInfeed As Integer = 0
         Dim ZoneIsInfeed As Integer
-        Dim LocalZoneNumber As Integer
+        Dim LocalIsDischarge As Integer
         Dim sDeviceState As String
 
         'Connect to a list of addresses. To change the maximum number of devices on the chain change the for to reflect more addresses
@@ -531,7 +531,7 @@ Partial Public Class Genesis
         tsl_RemoteStatus.Text = "Beginning mapping..."
         Me.Refresh()
         GetDeviceStatus()
-        LocalZoneNumber = MyZoneController.DeviceStatus.ZoneIsDischarge
+        LocalIsDischarge = MyZoneController.DeviceStatus.ZoneIsDischarge
         ZoneIsInfeed = MyZoneController.DeviceStatus.ZoneIsInfeed
         ZoneHasInfeed = MyZoneController.DeviceStatus.DirectionState
 
@@ -539,8 +539,8 @@ Partial Public Class Genesis
 
         ZoneController.RemoteMode = True
         ' Walk downstream unless the local zone is already the discharge end for its direction.
-        ' LocalZoneNumber holds the ZoneIsDischarge flag, not a zone number.
-        If ((ZoneHasInfeed = 0) And (LocalZoneNumber = 0)) Or ((ZoneHasInfeed <> 0) And (ZoneIsInfeed = 0)) Then
+        ' LocalIsDischarge holds the ZoneIsDischarge flag.
+        If ((ZoneHasInfeed = 0) And (LocalIsDischarge = 0)) Or ((ZoneHasInfeed <> 0) And (ZoneIsInfeed = 0)) Then
 
             While 1
                 sDeviceState = ""
@@ -590,7 +590,7 @@ Partial Public Class Genesis
         RemoteAddress = LocalAddress
         ' Walk upstream unless the local zone is already the infeed end. The downstream walk above
         ' leaves RemoteAddress at the far end, so it is reset to local first.
-        If ((ZoneHasInfeed = 0) And (ZoneIsInfeed = 0)) Or ((ZoneHasInfeed <> 0) And (LocalZoneNumber = 0)) Then
+        If ((ZoneHasInfeed = 0) And (ZoneIsInfeed = 0)) Or ((ZoneHasInfeed <> 0) And (LocalIsDischarge = 0)) Then
 
             While 1
                 sDeviceState = ""

@@ -95,13 +95,13 @@ Partial Public Class Genesis
         Dim rev As String
         Dim hwrev As String
         Dim myDom As String = "00/00/0000"
-        Dim IsEnhanced As Boolean
+        Dim ControllerIsEnhanced As Boolean
         With MyZoneController.Whois
             modelnum = .ModelNumber
             rev = .FirmwareRevision
             hwrev = .HardwareRevision
             myDom = .DOM
-            IsEnhanced = .IsEnhanced
+            ControllerIsEnhanced = .IsEnhanced
             IsTracking = .IsTracking
         End With
         CheckForIllegalCrossThreadCalls = False
@@ -110,7 +110,7 @@ Partial Public Class Genesis
         lbl_firmwareRevision.Text = rev
         lbl_HardwareRevision.Text = hwrev
         lbl_DOM.Text = myDom
-        If IsEnhanced Then
+        If ControllerIsEnhanced Then
             If IsTracking Then
                 lbl_ControllerType.Text = "Tracking"
                 EnhancedToolStripMenuItem.Enabled = True
@@ -152,7 +152,7 @@ Partial Public Class Genesis
         Dim LoadZone As String
         Dim OutputMode As String
         Dim SensorConfig As String
-        Dim SleepZone As String
+        Dim SleepTimerText As String
         Dim MenuText As String
         Dim UnloadZone As String
         Dim SingulateSlugText As String
@@ -242,12 +242,12 @@ Partial Public Class Genesis
         DiffuseSen = Str(DiffuseSensitivity + 1)
         lbl_Diffuse.Text = DiffuseSen
         If SleepTimer = 0 Then
-            SleepZone = "Disabled"
+            SleepTimerText = "Disabled"
         Else
             ' Str adds a leading space, so 30 shows as " 30 Seconds".
-            SleepZone = Str(SleepTimer) & " Seconds"
+            SleepTimerText = Str(SleepTimer) & " Seconds"
         End If
-        lbl_SleepTimer.Text = SleepZone
+        lbl_SleepTimer.Text = SleepTimerText
         If UnloadingTimer = 0 Then
             UnloadZone = "Disabled"
         Else
@@ -385,7 +385,7 @@ Partial Public Class Genesis
         Dim IOP As Integer()
         Dim AppCodeByte As Byte()
         Dim DivertIDDec As Double
-        Dim VerboseDecDivertID As Double
+        Dim ControllerDivertID As Double
         Dim DeviceAddress As Long
         Dim DeviceAddressText As String
         Dim AuxOutModeText As String
@@ -439,7 +439,7 @@ Partial Public Class Genesis
         With MyZoneController.Configuration
             ' This is always read from the controller copy, whatever EditMode is, so the divert ID
             ' label turns red only when the edited value differs from the controller.
-            VerboseDecDivertID = .DivertID(0) + (.DivertID(1) * 256) + (.DivertID(2) * 65536) + (.DivertID(3) * 16777216)
+            ControllerDivertID = .DivertID(0) + (.DivertID(1) * 256) + (.DivertID(2) * 65536) + (.DivertID(3) * 16777216)
         End With
         If TransOutPolarity = 0 Then
             TransOutPolarityText = " (NO)"
@@ -535,7 +535,7 @@ Partial Public Class Genesis
         DivertIDLabel = DivertIDDec.ToString
         lbl_DivertID.Text = DivertIDLabel
 
-        If DivertIDDec <> VerboseDecDivertID Then
+        If DivertIDDec <> ControllerDivertID Then
             lbl_DivertID.ForeColor = Color.Red
         Else
             lbl_DivertID.ForeColor = Color.Black
@@ -685,7 +685,7 @@ Partial Public Class Genesis
         Dim MainDivertID As String
         Dim ZoneLengthText As String
         Dim SpeedText As String
-        Dim SpecialLogicDetailandText As String = ""
+        Dim TrackLogicDetailText As String = ""
         If EditMode Then
             With EditController.EnhancedLogic
                 ZoneLength = .ZoneLength
@@ -733,11 +733,11 @@ Partial Public Class Genesis
             For x As Integer = 0 To 2
                 If TrackLogicMethods.LoadedLogic(x) <> "Empty" And TrackLogicMethods.LoadedLogic(x) <> "DoNotDisplay" Then
                     MenuText = TrackLogicMethods.LoadedLogic(x)
-                    SpecialLogicDetailandText = SpecialLogicDetailandText & MenuText & vbNewLine
+                    TrackLogicDetailText = TrackLogicDetailText & MenuText & vbNewLine
                 End If
             Next
         End If
-        ToolTip1.SetToolTip(lbl_TrackFunction, SpecialLogicDetailandText)
+        ToolTip1.SetToolTip(lbl_TrackFunction, TrackLogicDetailText)
 
 
         If ZoneLength <> MyZoneController.EnhancedLogic.ZoneLength Then

@@ -280,27 +280,27 @@ Partial Public Class Genesis
                 LogicOutPolarityPreviewText = " (NC)"
         End Select
 
-        Dim ClickedRemoteGenesisString As String
+        Dim ZoneStopPolarityPreviewText As String
 
         ' The zone stop polarity suffix is shown when there is no controller, or when the firmware
         ' revision is above 1.97 or below 1. Revisions from 1 to 1.97 get no suffix.
         If ZoneController.ControllerConnected = False Then
             Select Case ZoneStopPolarityPreview
                 Case Is = 0
-                    ClickedRemoteGenesisString = " (Active to Stop)"
+                    ZoneStopPolarityPreviewText = " (Active to Stop)"
                 Case Else
-                    ClickedRemoteGenesisString = " (Active to Run)"
+                    ZoneStopPolarityPreviewText = " (Active to Run)"
             End Select
         Else
             If (CSng(MyZoneController.Whois.FirmwareRevision) > 1.97) Or (CSng(MyZoneController.Whois.FirmwareRevision) < 1) Then
                 Select Case ZoneStopPolarityPreview
                     Case Is = 0
-                        ClickedRemoteGenesisString = " (Active to Stop)"
+                        ZoneStopPolarityPreviewText = " (Active to Stop)"
                     Case Else
-                        ClickedRemoteGenesisString = " (Active to Run)"
+                        ZoneStopPolarityPreviewText = " (Active to Run)"
                 End Select
             Else
-                ClickedRemoteGenesisString = ""
+                ZoneStopPolarityPreviewText = ""
             End If
         End If
 
@@ -320,7 +320,7 @@ Partial Public Class Genesis
         Select Case AuxInModePreview
             Case Is = 0
                 ' Zone stop is the only aux in mode that carries the polarity suffix.
-                AuxInModePreviewText = "Zone Stop" + ClickedRemoteGenesisString
+                AuxInModePreviewText = "Zone Stop" + ZoneStopPolarityPreviewText
             Case Is = 1
                 AuxInModePreviewText = "Slug Input"
             Case Is = 2
@@ -397,14 +397,14 @@ Partial Public Class Genesis
 
         Dim TrackFunctionCounter As Integer
         Dim TrackFunctionTooltipString As String = ""
-        Dim MultisList As String
+        Dim TrackFunctionName As String
 
         'update the track function tooltip box
         If (TrackLogicMethods.IdentifyCurrentLogic() = "Multiple...") Then
             For TrackFunctionCounter = 0 To 2
                 If ((Not (TrackLogicMethods.LoadedLogic(TrackFunctionCounter) = "Empty")) And (Not (TrackLogicMethods.LoadedLogic(TrackFunctionCounter) = "DoNotDisplay"))) Then
-                    MultisList = TrackLogicMethods.LoadedLogic(TrackFunctionCounter)
-                    TrackFunctionTooltipString = TrackFunctionTooltipString + MultisList + Chr(13) + Chr(10)
+                    TrackFunctionName = TrackLogicMethods.LoadedLogic(TrackFunctionCounter)
+                    TrackFunctionTooltipString = TrackFunctionTooltipString + TrackFunctionName + Chr(13) + Chr(10)
                 End If
             Next
         End If

@@ -173,12 +173,12 @@ Public Class LogicMethods
         'enumerate the logic files in the logic directory and save names in a database
 
         Dim reply As String
-        Dim loc As Long
+        Dim fileNumber As Long
 
         ' Output mode truncates logic.db, so the index is rebuilt from scratch on each call.
-        loc = FreeFile()
+        fileNumber = FreeFile()
         reply = My.Application.Info.DirectoryPath & "\logic.db"
-        FileOpen(loc, reply, OpenMode.Output)
+        FileOpen(fileNumber, reply, OpenMode.Output)
         reply = Dir(My.Application.Info.DirectoryPath & "\logic\auto\", vbNormal)
         Do While Len(reply) > 0
             If reply = "." Or reply = ".." Then
@@ -186,13 +186,13 @@ Public Class LogicMethods
             ElseIf reply = "_logic_0" Or reply = "_logic_1" Or reply = "_logic_2" Or reply = "_logic_3" Then
                 'ignore
             Else
-                WriteLine(loc, reply)
+                WriteLine(fileNumber, reply)
             End If
             ' Dir with no arguments continues the listing started above, so no other Dir call may
             ' run inside this loop.
             reply = Dir()
         Loop
-        FileClose(loc)
+        FileClose(fileNumber)
 
     End Sub
 
@@ -207,12 +207,12 @@ Public Class LogicMethods
 
         ' The index is expected to be built by GetLogicNames before this runs, and reading fails
         ' when logic.db does not exist.
-        Using texteile As New TextFieldParser(My.Application.Info.DirectoryPath & "\logic.db")
-        While Not texteile.EndOfData
+        Using parser As New TextFieldParser(My.Application.Info.DirectoryPath & "\logic.db")
+        While Not parser.EndOfData
             ' LineNumber is read before ReadLine and starts at 1, so the first indexed file lands
             ' at index 1 and index 0 stays free for the Empty entry.
-            loc = texteile.LineNumber
-            reply = texteile.ReadLine
+            loc = parser.LineNumber
+            reply = parser.ReadLine
             ' WriteLine stored each name wrapped in double quotes, so this drops the first and
             ' last character; a line shorter than two characters makes the length negative and Mid
             ' throws.

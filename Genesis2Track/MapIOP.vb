@@ -613,17 +613,17 @@ Public Class MapIOP
     'Builds the map data as comma separated text and writes it to the file chosen in the save dialog.
     Private Sub btnSaveFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveFile.Click
 
-        Dim Percent As String
+        Dim MapData As String
 
         ' The text is built before the dialog opens, so it reflects the arrays at the moment of
         ' the click and not any later change.
-        Percent = SaveMapData()
+        MapData = SaveMapData()
         If SaveDataDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         If (SaveDataDialog.FileName <> "") Then
             ' This StreamWriter constructor replaces an existing file rather than appending to it.
             Dim sw As New System.IO.StreamWriter(SaveDataDialog.FileName)
-            sw.WriteLine(Percent)
+            sw.WriteLine(MapData)
             sw.Close()
         End If
 
@@ -981,35 +981,35 @@ Public Class MapIOP
 
 
     Private Function SaveMapData() As String
-        Dim tmpPercent As String
+        Dim MapData As String
         Dim CurrentRow, CurrentIOP As Integer
 
         ' The header has 28 fields, matching the StoredStrings layout used by the loader. Its
         ' first field, "Zone Address", is what marks a valid file.
-        tmpPercent = "Zone Address,Divert ID,IOP 1,Track In,Track Out,IOP 2,Track In,Track Out,IOP 3,Track In,Track Out,IOP 4,Track In,Track Out,IOP 5,Track In,Track Out,IOP 6,Track In,Track Out,IOP 7,Track In,Track Out,IOP 8,Track In,Track Out,IOP Mode,Tracking Function (view only)," & vbCrLf
+        MapData = "Zone Address,Divert ID,IOP 1,Track In,Track Out,IOP 2,Track In,Track Out,IOP 3,Track In,Track Out,IOP 4,Track In,Track Out,IOP 5,Track In,Track Out,IOP 6,Track In,Track Out,IOP 7,Track In,Track Out,IOP 8,Track In,Track Out,IOP Mode,Tracking Function (view only)," & vbCrLf
 
         For CurrentRow = 1 To MaxAddress
-            tmpPercent = tmpPercent & CurrentRow.ToString & "," & DivertIDValue(CurrentRow) & ","
+            MapData = MapData & CurrentRow.ToString & "," & DivertIDValue(CurrentRow) & ","
             ' Standard rows carry only address and "Standard". NA rows carry port data but no mode
             ' or tracking function. The Booleans concatenate as "True" or "False", which CBool
             ' reads back on load.
             If Not (DivertIDValue(CurrentRow) = "Standard") Then
                 For CurrentIOP = 0 To 7
-                    tmpPercent = tmpPercent & IOPText(IOP(CurrentRow, CurrentIOP)) & "," & TrackIOPIn(CurrentRow, CurrentIOP) & "," & TrackIOPOut(CurrentRow, CurrentIOP) & ","
+                    MapData = MapData & IOPText(IOP(CurrentRow, CurrentIOP)) & "," & TrackIOPIn(CurrentRow, CurrentIOP) & "," & TrackIOPOut(CurrentRow, CurrentIOP) & ","
                 Next
 
                 If Not (DivertIDValue(CurrentRow) = "NA") Then
-                    tmpPercent = tmpPercent & ModeText(IOPOperationMode(CurrentRow)) & ","
-                    tmpPercent = tmpPercent & TrackFunction(CurrentRow) & ","
+                    MapData = MapData & ModeText(IOPOperationMode(CurrentRow)) & ","
+                    MapData = MapData & TrackFunction(CurrentRow) & ","
                 End If
             End If
 
             ' The trailing comma leaves an empty last field, which the loader treats as the end of
             ' the row.
-            tmpPercent = tmpPercent & vbCrLf
+            MapData = MapData & vbCrLf
         Next
 
-        Return tmpPercent
+        Return MapData
 
     End Function
 

@@ -373,7 +373,7 @@ Public Class SendReceiveUSB
         Dim RXBuffer(0) As Byte
 
         Dim ExpectedLength As Integer
-        Dim TX As Integer = 1
+        Dim ReadOffset As Integer = 1
         ByteCounter = 0
         ExpectedLength = 1
         GoodHeader = False
@@ -384,10 +384,10 @@ Public Class SendReceiveUSB
             ByteCounter = ComPort.BytesToRead
             ExpectedLength = ExpectedLength + ByteCounter
             ReDim Preserve RXBuffer(ExpectedLength - 1)
-            ' New bytes are appended after the ones already read. TX starts at 1 to leave the same
+            ' New bytes are appended after the ones already read. ReadOffset starts at 1 to leave the same
             ' placeholder at index 0 as in ReceiveUSBData.
-            ComPort.Read(RXBuffer, TX, ByteCounter)
-            TX = ExpectedLength
+            ComPort.Read(RXBuffer, ReadOffset, ByteCounter)
+            ReadOffset = ExpectedLength
             If ExpectedLength > 1 Then
                 Do While Index < ExpectedLength
                     If RXBuffer(Index) = &H5 Then
@@ -418,7 +418,7 @@ Public Class SendReceiveUSB
     Private Sub FormatData(ByVal buffer() As Byte)
         Dim DataSum As Long
         Dim ReceivedCheckSum, CheckSumByte, Index As Integer
-        Dim Term As Integer = 0
+        Dim UnescapedCount As Integer = 0
         Dim DisplayString(40) As String
         Dim DataString As String = ""
 
@@ -446,22 +446,22 @@ Public Class SendReceiveUSB
                 If buffer(Index) = &H5 Then
                     Index += 1
                 End If
-                ReturnBytes(Term) = buffer(Index)
+                ReturnBytes(UnescapedCount) = buffer(Index)
                 Index += 1
-                Term += 1
+                UnescapedCount += 1
             Loop
 
 
-            ReDim Preserve ReturnBytes(Term - 1)
+            ReDim Preserve ReturnBytes(UnescapedCount - 1)
 
             ' The last byte must be &H4, and the checksum sits just before it. The bytes from 0 to
-            ' Term - 3 are the payload, so a payload of 01 02 passes only with a checksum of FD.
-            If ReturnBytes(Term - 1) <> &H4 Then
+            ' UnescapedCount - 3 are the payload, so a payload of 01 02 passes only with a checksum of FD.
+            If ReturnBytes(UnescapedCount - 1) <> &H4 Then
                 ReDim ReturnBytes(1)
                 ReturnBytes(0) = 255
                 ReturnBytes(1) = 255
             Else
-                For Index = 0 To Term - 3
+                For Index = 0 To UnescapedCount - 3
                     DataSum += ReturnBytes(Index)
                 Next
                 If DataSum = 0 Then
@@ -470,7 +470,7 @@ Public Class SendReceiveUSB
                     CheckSumByte = CInt(DataSum And &HFF)
                     ReceivedCheckSum = ((Not CheckSumByte) + 1) And &HFF
                 End If
-                If ReceivedCheckSum <> ReturnBytes(Term - 2) Then
+                If ReceivedCheckSum <> ReturnBytes(UnescapedCount - 2) Then
                     ReDim ReturnBytes(1)
                     ReturnBytes(0) = 255
                     ReturnBytes(1) = 255

@@ -140,11 +140,11 @@ Public Class SpecialWizardEnhanced
             WizardNew.ShowDialog()
 
         Else                   'No Logic Selected, so pre-load controller parameters with defaults
-            Dim loz As Integer
+            Dim FirstFreeBlock As Integer
             ' With a loading zone loaded, slots 0 and 1 are kept and only slots 2 and 3 are reset.
-            If LoadingZoneLoaded = True Then loz = 2 Else loz = 0 'Remove all functions except the loading zone function
+            If LoadingZoneLoaded = True Then FirstFreeBlock = 2 Else FirstFreeBlock = 0 'Remove all functions except the loading zone function
             Dim i As Integer = 0
-            For i = loz To 3
+            For i = FirstFreeBlock To 3
                 With Genesis.EditController.G3Parameters
                     .SetMask(i) = 0
                     .SetPattern(i) = 0

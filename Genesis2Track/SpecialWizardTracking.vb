@@ -73,15 +73,15 @@ Public Class SpecialWizardTracking
     Private Sub btnAddFunction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddFunction.Click
         'A congregate variable
         Dim Locations As Integer
-        Dim Tract As String
+        Dim strSelectedItem As String
         If lstAvailableFunctions.SelectedItem <> Nothing Then
             'Verifies that a correct item is selected from the available functions list
-            Tract = lstAvailableFunctions.SelectedItem.ToString
+            strSelectedItem = lstAvailableFunctions.SelectedItem.ToString
             ' The block count is read as the second-to-last character, the digit inside the
             ' trailing "(n)" that the load step appends. For "Title (2)" this gives 2. It works
             ' only while every count is a single digit, and the character is converted to Integer
             ' implicitly.
-            Locations = Mid(Tract, Len(Tract) - 1, 1)
+            Locations = Mid(strSelectedItem, Len(strSelectedItem) - 1, 1)
             ' With 2 locations already used, a 2-block function gives 4, which is more than 3 and
             ' is rejected.
             If UsedLocations + Locations > 3 Then
@@ -90,7 +90,7 @@ Public Class SpecialWizardTracking
             Else
                 'Adds the available function(s) from Available Tracking Functions, to Current Tracking Functions, verifying the space left on the controller
                 UsedLocations += Locations
-                lstUsedFunctions.Items.Add(Tract)
+                lstUsedFunctions.Items.Add(strSelectedItem)
                 lblLocationsUsed.Text = UsedLocations.ToString & " of 3 locations currently used."
                 btnRemoveFunction.Enabled = True
                 'Addition is disabled in this button if no more space is left on the controller
@@ -104,15 +104,15 @@ Public Class SpecialWizardTracking
     Private Sub btnRemoveFunction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveFunction.Click
         'A congregate variable
         Dim Locations As Integer
-        Dim Tract As String
+        Dim strSelectedItem As String
         'A congregate string carries the numbers associated with the functions
         'The string is searched for the paranthesis and numbers returned are congregated and returned as a number.
         If lstUsedFunctions.SelectedItem <> Nothing Then
             'Verifies that a correct item is selected from the current functions list
-            Tract = lstUsedFunctions.SelectedItem.ToString
+            strSelectedItem = lstUsedFunctions.SelectedItem.ToString
             ' This uses the same single-digit parse as the add step, so it relies on entries in
             ' this list having the "Title (n)" format.
-            Locations = Mid(Tract, Len(Tract) - 1, 1)
+            Locations = Mid(strSelectedItem, Len(strSelectedItem) - 1, 1)
             UsedLocations = (UsedLocations - Locations)
             lstUsedFunctions.Items.Remove(lstUsedFunctions.SelectedItem)
             lblLocationsUsed.Text = UsedLocations.ToString & " of 3 locations currently used."
@@ -185,10 +185,10 @@ Public Class SpecialWizardTracking
                         WizardTrack.Add = My.Application.Info.DirectoryPath + "\logic\Tracking\" + Genesis.TrackLogicMethods.LogicFilename(i)
                         ' The search stops at the first matching title, so each selected function
                         ' adds only one file to the tracking wizard.
-                        GoTo Leap
+                        GoTo NextFunction
                     End If
                 Next
-Leap:
+NextFunction:
             Next
             WizardTrack.ShowDialog()
         Else

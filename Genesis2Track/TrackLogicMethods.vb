@@ -218,13 +218,13 @@ Public Class TrackLogicMethods
 
         Dim LogicFile As String
         Dim LogicData() As Byte
-        Dim Posted As Integer
+        Dim index As Integer
         Using MyReader As New FileIO.TextFieldParser(My.Application.Info.DirectoryPath & "\tracking.db")
             Do While MyReader.EndOfData = False
                 ' LineNumber is read before ReadLine, so the first file name lands at index 1 and
-                ' index 0 stays free for the Empty entry. After the loop Posted is the index of
+                ' index 0 stays free for the Empty entry. After the loop, index is the index of
                 ' the last template, which becomes NumberOfFiles.
-                Posted = MyReader.LineNumber
+                index = MyReader.LineNumber
                 LogicFile = MyReader.ReadLine
                 ' WriteLine in GetLogicNames wraps each name in double quotes, so the first and
                 ' last characters are stripped here. A line shorter than two characters gives Mid
@@ -235,37 +235,37 @@ Public Class TrackLogicMethods
                 ' ReDim Preserve grows the per-template arrays one entry at a time. The register
                 ' tables are fixed at (20, 3), so more than 20 files, or more than four blocks in
                 ' one template, runs past their bounds.
-                ReDim Preserve m_LogicFilename(Posted)
-                ReDim Preserve m_LogicTitle(Posted)
-                ReDim Preserve m_LogicDescription(Posted)
-                ReDim Preserve m_IsHidden(Posted)
-                ReDim Preserve m_IsClonable(Posted)
-                ReDim Preserve m_NumberOfBlocks(Posted)
-                ReDim Preserve m_HasWizardSteps(Posted)
+                ReDim Preserve m_LogicFilename(index)
+                ReDim Preserve m_LogicTitle(index)
+                ReDim Preserve m_LogicDescription(index)
+                ReDim Preserve m_IsHidden(index)
+                ReDim Preserve m_IsClonable(index)
+                ReDim Preserve m_NumberOfBlocks(index)
+                ReDim Preserve m_HasWizardSteps(index)
 
-                m_LogicFilename(Posted) = LogicFile
-                m_LogicTitle(Posted) = IDLogicWizard.Title
-                m_LogicDescription(Posted) = IDLogicWizard.Description
-                If IDLogicWizard.InvisibleLogic Then m_IsHidden(Posted) = True Else m_IsHidden(Posted) = False
-                If IDLogicWizard.Clonable Then m_IsClonable(Posted) = True Else m_IsClonable(Posted) = False
-                If IDLogicWizard.WizardSteps > 0 Then m_HasWizardSteps(Posted) = True Else m_HasWizardSteps(Posted) = False
-                m_NumberOfBlocks(Posted) = IDLogicWizard.ContainsLogic
+                m_LogicFilename(index) = LogicFile
+                m_LogicTitle(index) = IDLogicWizard.Title
+                m_LogicDescription(index) = IDLogicWizard.Description
+                If IDLogicWizard.InvisibleLogic Then m_IsHidden(index) = True Else m_IsHidden(index) = False
+                If IDLogicWizard.Clonable Then m_IsClonable(index) = True Else m_IsClonable(index) = False
+                If IDLogicWizard.WizardSteps > 0 Then m_HasWizardSteps(index) = True Else m_HasWizardSteps(index) = False
+                m_NumberOfBlocks(index) = IDLogicWizard.ContainsLogic
 
-                For k As Integer = 1 To m_NumberOfBlocks(Posted)
-                    m_InputSelectRegister1(Posted, k - 1) = IDLogicWizard.InputSelectRegister1(k - 1)
-                    m_InputSelectRegister2(Posted, k - 1) = IDLogicWizard.InputSelectRegister2(k - 1)
-                    m_OutputSelectRegister1(Posted, k - 1) = IDLogicWizard.OutputSelectRegister1(k - 1)
-                    m_OutputSelectRegister2(Posted, k - 1) = IDLogicWizard.OutputSelectRegister2(k - 1)
-                    m_SetMask(Posted, k - 1) = IDLogicWizard.SetMask(k - 1)
-                    m_SetPattern(Posted, k - 1) = IDLogicWizard.SetPattern(k - 1)
-                    m_ClearMask(Posted, k - 1) = IDLogicWizard.ClearMask(k - 1)
-                    m_ClearPattern(Posted, k - 1) = IDLogicWizard.ClearPattern(k - 1)
-                    m_StateMask(Posted, k - 1) = IDLogicWizard.StateMask(k - 1)
-                    m_StatePattern(Posted, k - 1) = IDLogicWizard.StatePattern(k - 1)
-                    m_OutDelay(Posted, k - 1) = IDLogicWizard.OutDelay(k - 1)
-                    m_OutState(Posted, k - 1) = IDLogicWizard.OutState(k - 1)
-                    m_Flags(Posted, k - 1) = IDLogicWizard.Flags(k - 1)
-                    m_Timer(Posted, k - 1) = IDLogicWizard.Timer(k - 1)
+                For k As Integer = 1 To m_NumberOfBlocks(index)
+                    m_InputSelectRegister1(index, k - 1) = IDLogicWizard.InputSelectRegister1(k - 1)
+                    m_InputSelectRegister2(index, k - 1) = IDLogicWizard.InputSelectRegister2(k - 1)
+                    m_OutputSelectRegister1(index, k - 1) = IDLogicWizard.OutputSelectRegister1(k - 1)
+                    m_OutputSelectRegister2(index, k - 1) = IDLogicWizard.OutputSelectRegister2(k - 1)
+                    m_SetMask(index, k - 1) = IDLogicWizard.SetMask(k - 1)
+                    m_SetPattern(index, k - 1) = IDLogicWizard.SetPattern(k - 1)
+                    m_ClearMask(index, k - 1) = IDLogicWizard.ClearMask(k - 1)
+                    m_ClearPattern(index, k - 1) = IDLogicWizard.ClearPattern(k - 1)
+                    m_StateMask(index, k - 1) = IDLogicWizard.StateMask(k - 1)
+                    m_StatePattern(index, k - 1) = IDLogicWizard.StatePattern(k - 1)
+                    m_OutDelay(index, k - 1) = IDLogicWizard.OutDelay(k - 1)
+                    m_OutState(index, k - 1) = IDLogicWizard.OutState(k - 1)
+                    m_Flags(index, k - 1) = IDLogicWizard.Flags(k - 1)
+                    m_Timer(index, k - 1) = IDLogicWizard.Timer(k - 1)
                 Next
 
                 ' Index 0 is rewritten on every pass because the one-dimensional arrays exist only
@@ -289,7 +289,7 @@ Public Class TrackLogicMethods
                 m_Timer(0, 0) = 0
             Loop
         End Using
-        m_NumberOfFiles = Posted
+        m_NumberOfFiles = index
     End Sub
 
     ''' <summary>
@@ -298,20 +298,20 @@ Public Class TrackLogicMethods
     ''' </summary>
     Public Function IdentifyCurrentLogic() As String
 
-        Dim loadingzone() As Boolean = {False, False, False}
-        Dim loadingzonerow As Integer = 0
-        Dim alreadydone(2) As String
+        Dim multipleLocation() As Boolean = {False, False, False}
+        Dim matches As Integer = 0
+        Dim LoadedFunctions(2) As String
         Dim numberloaded(2) As Integer
         For d As Integer = 0 To 2
-            alreadydone(d) = ""
+            LoadedFunctions(d) = ""
             numberloaded(d) = 0
-            loadingzone(d) = False
+            multipleLocation(d) = False
         Next
         m_TotalLocationsUsed = 0
         m_LoadingZoneLoaded = False
-        ' mct is the highest slot index checked, so slots 0 to 2 are compared.
-        Dim mct As Integer = 2
-        Dim endloop As Integer = 99
+        ' lastSlot is the highest slot index checked, so slots 0 to 2 are compared.
+        Dim lastSlot As Integer = 2
+        Dim location As Integer = 99
         Dim loopmatch As Boolean
         Dim matchtotal As Integer
         Dim matchuntil As Integer
@@ -326,7 +326,7 @@ Public Class TrackLogicMethods
         Dim CurrentClearPattern() As Byte
         Dim CurrentStateMask() As Byte
         Dim CurrentStatePattern() As Byte
-        Dim CurrentlyOutDelay() As Byte
+        Dim CurrentOutDelay() As Byte
         Dim CurrentOutState() As Byte
         Dim CurrentFlags() As Byte
         Dim CurrentTimer() As Integer
@@ -345,7 +345,7 @@ Public Class TrackLogicMethods
                 CurrentClearPattern = .TClearPattern
                 CurrentStateMask = .TStateMask
                 CurrentStatePattern = .TStatePattern
-                CurrentlyOutDelay = .TOutDelay
+                CurrentOutDelay = .TOutDelay
                 CurrentOutState = .TOutState
                 CurrentFlags = .TFlags
                 CurrentTimer = .TTimer
@@ -362,7 +362,7 @@ Public Class TrackLogicMethods
                 CurrentClearPattern = .ClearPattern
                 CurrentStateMask = .QualifierMask
                 CurrentStatePattern = .QualifierPattern
-                CurrentlyOutDelay = .OutDelay
+                CurrentOutDelay = .OutDelay
                 CurrentOutState = .OutState
                 CurrentFlags = .Flags
                 CurrentTimer = .Timer
@@ -379,7 +379,7 @@ Public Class TrackLogicMethods
                 CurrentClearPattern = .ClearPattern
                 CurrentStateMask = .QualifierMask
                 CurrentStatePattern = .QualifierPattern
-                CurrentlyOutDelay = .OutDelay
+                CurrentOutDelay = .OutDelay
                 CurrentOutState = .OutState
                 CurrentFlags = .Flags
                 CurrentTimer = .Timer
@@ -391,7 +391,7 @@ Public Class TrackLogicMethods
             loopmatch = True
             matchtotal = 0
             For m As Integer = 0 To NumberOfBlocks(position) - 1
-                For x As Integer = 0 To mct
+                For x As Integer = 0 To lastSlot
                     loopmatch = True
                     ' Select registers are compared one nibble at a time. Bits &H8 and &H80 must
                     ' agree, and the three bits below each flag (&H7, &H70) are compared only when
@@ -423,7 +423,7 @@ Public Class TrackLogicMethods
                     If Not CurrentSetPattern(x) = m_SetPattern(position, m) Then loopmatch = False
                     If Not CurrentClearMask(x) = m_ClearMask(position, m) Then loopmatch = False
                     If Not CurrentClearPattern(x) = m_ClearPattern(position, m) Then loopmatch = False
-                    If Not CurrentlyOutDelay(x) = m_OutDelay(position, m) Then loopmatch = False
+                    If Not CurrentOutDelay(x) = m_OutDelay(position, m) Then loopmatch = False
                     If Not CurrentOutState(x) = m_OutState(position, m) Then loopmatch = False
                     If Not CurrentFlags(x) = m_Flags(position, m) Then loopmatch = False
                     ' A block adds to matchtotal once for every slot it matches, so matchtotal
@@ -432,11 +432,11 @@ Public Class TrackLogicMethods
                     ' template as a whole is not fully matched.
                     If loopmatch Then
                         matchtotal += 1
-                        loadingzone(x) = True
-                        If m_LogicTitle(position) = "Empty" Then alreadydone(x) = m_LogicTitle(position)
-                        ' endloop is the last slot matched, so a multi-block template's title and
+                        multipleLocation(x) = True
+                        If m_LogicTitle(position) = "Empty" Then LoadedFunctions(x) = m_LogicTitle(position)
+                        ' location is the last slot matched, so a multi-block template's title and
                         ' block count are recorded on its highest matched slot only.
-                        endloop = x
+                        location = x
                     End If
                 Next
             Next
@@ -445,45 +445,45 @@ Public Class TrackLogicMethods
             ' empty. Empty slots are named by the check above either way.
             If matchtotal = m_NumberOfBlocks(position) Then
                 If Not m_LogicTitle(position) = "Empty" Then
-                    loadingzonerow += 1
-                    alreadydone(endloop) = m_LogicTitle(position)
+                    matches += 1
+                    LoadedFunctions(location) = m_LogicTitle(position)
                     ' m_MatchingFunction holds the last fully matched template and keeps its
                     ' previous value when nothing matches on this call.
                     m_MatchingFunction = position
                 End If
-                numberloaded(endloop) = m_NumberOfBlocks(position)
+                numberloaded(location) = m_NumberOfBlocks(position)
             End If
         Next
         ' A slot that matched nothing is custom logic and takes one location. A slot matched only
         ' by a template that was not fully matched is marked DoNotDisplay.
         For d As Integer = 0 To 2
-            If alreadydone(d) = "" Then
-                If Not loadingzone(d) Then
-                    alreadydone(d) = "Custom Logic"
+            If LoadedFunctions(d) = "" Then
+                If Not multipleLocation(d) Then
+                    LoadedFunctions(d) = "Custom Logic"
                     numberloaded(d) = 1
-                    loadingzonerow += 1
+                    matches += 1
                 Else
-                    alreadydone(d) = "DoNotDisplay"
+                    LoadedFunctions(d) = "DoNotDisplay"
                 End If
             End If
         Next
-        ' loadingzonerow counts the fully matched templates other than Empty plus the custom
+        ' matches counts the fully matched templates other than Empty plus the custom
         ' slots. Two or more gives "Multiple...", one gives that name, and none gives "Empty".
-        matchuntil = loadingzonerow
+        matchuntil = matches
         Dim loadedas As String
         If matchuntil > 1 Then
             loadedas = "Multiple..."
         ElseIf matchuntil = 1 Then
             For d As Integer = 0 To 2
-                If Not (alreadydone(d) = "Empty" Or alreadydone(d) = "DoNotDisplay") Then
-                    loadedas = alreadydone(d)
+                If Not (LoadedFunctions(d) = "Empty" Or LoadedFunctions(d) = "DoNotDisplay") Then
+                    loadedas = LoadedFunctions(d)
                 End If
             Next
         Else
             loadedas = "Empty"
         End If
-        If loadedas = vbNullString And mct = 0 Then loadedas = "Empty"
-        m_LoadedLogic = alreadydone
+        If loadedas = vbNullString And lastSlot = 0 Then loadedas = "Empty"
+        m_LoadedLogic = LoadedFunctions
         m_UsedLocations = numberloaded
         ' Only slots holding a named template or custom logic add their block count. For example,
         ' one two-block template plus one custom slot gives 3.

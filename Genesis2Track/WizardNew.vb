@@ -965,7 +965,7 @@ Public Class WizardNew
 
 
         Dim Number_of_blocks As Integer
-        Dim LogicLen As Integer
+        Dim RegisterValue As Integer
         Dim i As Integer
 
         Dim GenesisEditParameters = Genesis.EditController.G3Parameters
@@ -977,71 +977,71 @@ Public Class WizardNew
                 ' A result that is not numeric is stored as 0, so a short list never stops the
                 ' copy.
                 If IsNumeric(eval("(nth " & i & " *SetMaskChg)")) Then
-                    LogicLen = Int(eval("(nth " & i & " *SetMaskChg)"))
+                    RegisterValue = Int(eval("(nth " & i & " *SetMaskChg)"))
                 Else
-                    LogicLen = 0
+                    RegisterValue = 0
                 End If
-                GenesisEditParameters.SetMask(i + StartBlock) = LogicLen
+                GenesisEditParameters.SetMask(i + StartBlock) = RegisterValue
                 If IsNumeric(eval("(nth " & i & " *SetPatternChg)")) Then
-                    LogicLen = Int(eval("(nth " & i & " *SetPatternChg)"))
+                    RegisterValue = Int(eval("(nth " & i & " *SetPatternChg)"))
                 Else
-                    LogicLen = 0
+                    RegisterValue = 0
                 End If
-                GenesisEditParameters.SetPattern(i + StartBlock) = LogicLen
+                GenesisEditParameters.SetPattern(i + StartBlock) = RegisterValue
                 If IsNumeric(eval("(nth " & i & " *ClearMaskChg)")) Then
-                    LogicLen = Int(eval("(nth " & i & " *ClearMaskChg)"))
+                    RegisterValue = Int(eval("(nth " & i & " *ClearMaskChg)"))
                 Else
-                    LogicLen = 0
+                    RegisterValue = 0
                 End If
-                GenesisEditParameters.ClearMask(i + StartBlock) = LogicLen
+                GenesisEditParameters.ClearMask(i + StartBlock) = RegisterValue
                 If IsNumeric(eval("(nth " & i & " *ClearPatternChg)")) Then
-                    LogicLen = Int(eval("(nth " & i & " *ClearPatternChg)"))
+                    RegisterValue = Int(eval("(nth " & i & " *ClearPatternChg)"))
                 Else
-                    LogicLen = 0
+                    RegisterValue = 0
                 End If
-                GenesisEditParameters.ClearPattern(i + StartBlock) = LogicLen
+                GenesisEditParameters.ClearPattern(i + StartBlock) = RegisterValue
                 If IsNumeric(eval("(nth " & i & " *StateMaskChg)")) Then
-                    LogicLen = Int(eval("(nth " & i & " *StateMaskChg)"))
+                    RegisterValue = Int(eval("(nth " & i & " *StateMaskChg)"))
                 Else
-                    LogicLen = 0
+                    RegisterValue = 0
                 End If
                 ' Worked example: the state mask is scaled by 2^(StartBlock*2), so with StartBlock
                 ' = 2 it is multiplied by 16 and a value of 3 is stored as 48. StatePattern gets
                 ' the same scaling. Masks, patterns and timings for set and clear, outputs, flags
                 ' and timers are stored unscaled.
-                GenesisEditParameters.StateMask(i + StartBlock) = (LogicLen) * Math.Pow(2, StartBlock * 2)
+                GenesisEditParameters.StateMask(i + StartBlock) = (RegisterValue) * Math.Pow(2, StartBlock * 2)
                 If IsNumeric(eval("(nth " & i & " *StatePatternChg)")) Then
-                    LogicLen = Int(eval("(nth " & i & " *StatePatternChg)"))
+                    RegisterValue = Int(eval("(nth " & i & " *StatePatternChg)"))
                 Else
-                    LogicLen = 0
+                    RegisterValue = 0
                 End If
-                GenesisEditParameters.StatePattern(i + StartBlock) = (LogicLen) * Math.Pow(2, StartBlock * 2)
+                GenesisEditParameters.StatePattern(i + StartBlock) = (RegisterValue) * Math.Pow(2, StartBlock * 2)
                 If IsNumeric(eval("(nth " & i & " *OutDelayPatternChg)")) Then
-                    LogicLen = Int(eval("(nth " & i & " *OutDelayPatternChg)"))
+                    RegisterValue = Int(eval("(nth " & i & " *OutDelayPatternChg)"))
                 Else
-                    LogicLen = 0
+                    RegisterValue = 0
                 End If
-                GenesisEditParameters.OutDelay(i + StartBlock) = LogicLen
+                GenesisEditParameters.OutDelay(i + StartBlock) = RegisterValue
                 If IsNumeric(eval("(nth " & i & " *OutStatePatternChg)")) Then
-                    LogicLen = Int(eval("(nth " & i & " *OutStatePatternChg)"))
+                    RegisterValue = Int(eval("(nth " & i & " *OutStatePatternChg)"))
                 Else
                     ' The fallback here is 240, not 0. This matches the value wizard_close uses
                     ' for blocks it clears.
-                    LogicLen = 240
+                    RegisterValue = 240
                 End If
-                GenesisEditParameters.OutState(i + StartBlock) = LogicLen
+                GenesisEditParameters.OutState(i + StartBlock) = RegisterValue
                 If IsNumeric(eval("(nth " & i & " *FlagsChg)")) Then
-                    LogicLen = Int(eval("(nth " & i & " *FlagsChg)"))
+                    RegisterValue = Int(eval("(nth " & i & " *FlagsChg)"))
                 Else
-                    LogicLen = 0
+                    RegisterValue = 0
                 End If
-                GenesisEditParameters.Flags(i + StartBlock) = LogicLen
+                GenesisEditParameters.Flags(i + StartBlock) = RegisterValue
                 If IsNumeric(eval("(nth " & i & " *TimerChg)")) Then
-                    LogicLen = Int(eval("(nth " & i & " *TimerChg)"))
+                    RegisterValue = Int(eval("(nth " & i & " *TimerChg)"))
                 Else
-                    LogicLen = 0
+                    RegisterValue = 0
                 End If
-                GenesisEditParameters.Timer(i + StartBlock) = LogicLen
+                GenesisEditParameters.Timer(i + StartBlock) = RegisterValue
             End If
         Next i
 

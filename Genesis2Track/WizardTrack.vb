@@ -343,7 +343,7 @@ Public Class WizardTrack
     ''' it reads ContainsLogic and the file's logic blocks.
     ''' </summary>
     Private Sub SetRegisters()
-        Dim Touchscreen(2) As Boolean
+        Dim LogicChanged(2) As Boolean
         With Genesis.EditController
             With .EnhancedLogic
                 eval("(setq *ZoneLengthChg " & .ZoneLength & ")")
@@ -389,9 +389,9 @@ Public Class WizardTrack
             ' keep the controller's values. For example, ContainsLogic 2 marks blocks 0 and 1.
             For z = 0 To 2
                 If LogicWizard.ContainsLogic > z Then
-                    Touchscreen(z) = True
+                    LogicChanged(z) = True
                 Else
-                    Touchscreen(z) = False
+                    LogicChanged(z) = False
                 End If
             Next
 
@@ -438,7 +438,7 @@ Public Class WizardTrack
             eval("(setq *LoadTimer (quote ()))")
 
             For z = 0 To 2
-                If Touchscreen(z) Then
+                If LogicChanged(z) Then
                     eval("(setq *LoadInputSelectRegister1 (append *LoadInputSelectRegister1 (quote (" & LogicWizard.InputSelectRegister1(z) & "))))")
                     eval("(setq *LoadInputSelectRegister2 (append *LoadInputSelectRegister2 (quote (" & LogicWizard.InputSelectRegister2(z) & "))))")
                     eval("(setq *LoadOutputSelectRegister1 (append *LoadOutputSelectRegister1 (quote (" & LogicWizard.OutputSelectRegister1(z) & "))))")
@@ -665,99 +665,99 @@ Public Class WizardTrack
         If DoneLoading = False Then
             Exit Sub
         End If
-        Dim numObjects As Integer
-        For numObjects = 0 To LogicWizard.NumberOfObjects(current_step) - 1
+        Dim ObjectIndex As Integer
+        For ObjectIndex = 0 To LogicWizard.NumberOfObjects(current_step) - 1
             Dim x As Integer
-            x = LogicWizard.ObjectType(current_step, numObjects)
+            x = LogicWizard.ObjectType(current_step, ObjectIndex)
             ' Modify the elements in the current step. 
             Select Case x
                 Case BUTTON_TYPE
-                    If CDbl(Button(current_step, numObjects).Tag) = Int(CDbl(Mid(name, 3))) Then
+                    If CDbl(Button(current_step, ObjectIndex).Tag) = Int(CDbl(Mid(name, 3))) Then
                         If eval("(first (quote " & value & "))") = "T" Then
-                            Button(current_step, numObjects).Visible = False
+                            Button(current_step, ObjectIndex).Visible = False
                         Else
-                            Button(current_step, numObjects).Visible = True
+                            Button(current_step, ObjectIndex).Visible = True
                         End If
                         If eval("(first (rest (quote " & value & ")))") = "T" Then
-                            Button(current_step, numObjects).Enabled = False
+                            Button(current_step, ObjectIndex).Enabled = False
                         Else
-                            Button(current_step, numObjects).Enabled = True
+                            Button(current_step, ObjectIndex).Enabled = True
                         End If
                         ' Stops at the first object with that ID, so IDs must be unique within a
                         ' step.
                         Exit Sub
                     End If
                 Case LABEL_TYPE
-                    If CDbl(Label(current_step, numObjects).Tag) = Int(CDbl(Mid(name, 3))) Then
+                    If CDbl(Label(current_step, ObjectIndex).Tag) = Int(CDbl(Mid(name, 3))) Then
                         If eval("(first (quote " & value & "))") = "T" Then
-                            Label(current_step, numObjects).Visible = False
+                            Label(current_step, ObjectIndex).Visible = False
                         Else
-                            Label(current_step, numObjects).Visible = True
+                            Label(current_step, ObjectIndex).Visible = True
                         End If
                         If eval("(first (rest (quote " & value & ")))") = "T" Then
-                            Label(current_step, numObjects).Enabled = False
+                            Label(current_step, ObjectIndex).Enabled = False
                         Else
-                            Label(current_step, numObjects).Enabled = True
+                            Label(current_step, ObjectIndex).Enabled = True
                         End If
                         Exit Sub
                     End If
                 Case TEXTBOX_TYPE
-                    If CDbl(TextBox(current_step, numObjects).Tag) = Int(CDbl(Mid(name, 3))) Then
+                    If CDbl(TextBox(current_step, ObjectIndex).Tag) = Int(CDbl(Mid(name, 3))) Then
                         If eval("(first (quote " & value & "))") = "T" Then
-                            TextBox(current_step, numObjects).Visible = False
+                            TextBox(current_step, ObjectIndex).Visible = False
                         Else
-                            TextBox(current_step, numObjects).Visible = True
+                            TextBox(current_step, ObjectIndex).Visible = True
                         End If
                         If eval("(first (rest (quote " & value & ")))") = "T" Then
-                            TextBox(current_step, numObjects).Enabled = False
+                            TextBox(current_step, ObjectIndex).Enabled = False
                         Else
-                            TextBox(current_step, numObjects).Enabled = True
+                            TextBox(current_step, ObjectIndex).Enabled = True
                         End If
                         Dim z As String
                         z = eval("(first (rest (rest (quote " & value & "))))")
                         ' A third item of NIL, as for a list with only two items, leaves the text
                         ' unchanged.
                         If Not z = "NIL" Then
-                            TextBox(current_step, numObjects).Text = z
+                            TextBox(current_step, ObjectIndex).Text = z
                         End If
                         Exit Sub
                     End If
                 Case CHECKBOX_TYPE
-                    If CDbl(CheckBox(current_step, numObjects).Tag) = Int(CDbl(Mid(name, 3))) Then
+                    If CDbl(CheckBox(current_step, ObjectIndex).Tag) = Int(CDbl(Mid(name, 3))) Then
                         If eval("(first (quote " & value & "))") = "T" Then
-                            CheckBox(current_step, numObjects).Visible = False
+                            CheckBox(current_step, ObjectIndex).Visible = False
                         Else
-                            CheckBox(current_step, numObjects).Visible = True
+                            CheckBox(current_step, ObjectIndex).Visible = True
                         End If
                         If eval("(first (rest (quote " & value & ")))") = "T" Then
-                            CheckBox(current_step, numObjects).Enabled = False
+                            CheckBox(current_step, ObjectIndex).Enabled = False
                         Else
-                            CheckBox(current_step, numObjects).Enabled = True
+                            CheckBox(current_step, ObjectIndex).Enabled = True
                         End If
                         If eval("(first (rest (rest (quote " & value & "))))") = "T" Then
-                            CheckBox(current_step, numObjects).CheckState = CheckState.Checked
+                            CheckBox(current_step, ObjectIndex).CheckState = CheckState.Checked
                         Else
-                            CheckBox(current_step, numObjects).CheckState = CheckState.Unchecked
+                            CheckBox(current_step, ObjectIndex).CheckState = CheckState.Unchecked
                         End If
                         Exit Sub
                     End If
                 Case RADIOBUTTON_TYPE
-                    If CDbl(Radio(current_step, numObjects).Tag) = Int(CDbl(Mid(name, 3))) Then
+                    If CDbl(Radio(current_step, ObjectIndex).Tag) = Int(CDbl(Mid(name, 3))) Then
                         If eval("(first (quote " & value & "))") = "T" Then
-                            Radio(current_step, numObjects).Visible = False
+                            Radio(current_step, ObjectIndex).Visible = False
                         Else
-                            Radio(current_step, numObjects).Visible = True
+                            Radio(current_step, ObjectIndex).Visible = True
                         End If
                         If eval("(first (rest (quote " & value & ")))") = "T" Then
-                            Radio(current_step, numObjects).Enabled = False
+                            Radio(current_step, ObjectIndex).Enabled = False
                         Else
-                            Radio(current_step, numObjects).Enabled = True
+                            Radio(current_step, ObjectIndex).Enabled = True
                         End If
                         ' Setting Checked here also clears the other radios in the form's group.
                         If eval("(first (rest (rest (quote " & value & "))))") = "T" Then
-                            Radio(current_step, numObjects).Checked = True
+                            Radio(current_step, ObjectIndex).Checked = True
                         Else
-                            Radio(current_step, numObjects).Checked = False
+                            Radio(current_step, ObjectIndex).Checked = False
                         End If
                         Exit Sub
                     End If
@@ -850,17 +850,17 @@ Public Class WizardTrack
             .DivertIDMask(3) = (x And -16777216) / (256 * 256 * 256)
         End With
 
-        Dim touchScreen As Boolean
+        Dim HasLogic As Boolean
 
         ' BlocksUsed counts the logic blocks written by earlier files, so each file's blocks
         ' follow the previous ones. A first file with one block writes block 0; a second with two
         ' writes blocks 1 and 2.
         If LogicWizard.ContainsLogic > 0 Then
-            touchScreen = True
+            HasLogic = True
         Else
-            touchScreen = False
+            HasLogic = False
         End If
-        If touchScreen = True Then
+        If HasLogic = True Then
             WriteNewLogic(BlocksUsed)
             BlocksUsed = BlocksUsed + LogicWizard.ContainsLogic
         End If
@@ -921,10 +921,10 @@ Public Class WizardTrack
     ''' </summary>
     Public Sub WriteNewLogic(ByVal StartBlock As Integer)
         Dim value As Integer
-        Dim Turns As Integer = LogicWizard.ContainsLogic
+        Dim NumberOfBlocks As Integer = LogicWizard.ContainsLogic
         With Genesis.EditController.EnhancedLogic
             For i = 0 To 2
-                If (Turns - 1) >= i Then
+                If (NumberOfBlocks - 1) >= i Then
                     ' nth past the end of a list yields NIL, which IsNumeric rejects, so missing
                     ' items are written as 0.
                     If IsNumeric(eval("(nth " & i & " *InputSelectRegister1Chg)")) = True Then

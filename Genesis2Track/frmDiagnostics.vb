@@ -49,33 +49,31 @@ Public Class frmDiagnostics
         Dim strNumberOfShorts As String
         Dim strNumberOfPowerUps As String
         Dim strNumberOfBrownOuts As String
+        Dim MinutesPoweredUp As Integer
+        Dim HoursPoweredUp As Integer
+        Dim DaysPoweredUp As Integer
+        Dim strSinceReset As String
         Dim MinutesSinceReset As Integer
         Dim HoursSinceReset As Integer
         Dim DaysSinceReset As Integer
-        Dim strSinceReset As String
-        Dim MinutesSincePowerUp As Integer
-        Dim HoursSincePowerUp As Integer
-        Dim DaysSincePowerUp As Integer
-        Dim strSincePowerUp As String
+        Dim strPoweredUp As String
 
         With Genesis.MyZoneController.ReadDiagnostics
 
             'Calculate the time powered up (lifetime)
-            DaysSinceReset = .LifetimePowerOn \ 1440
+            DaysPoweredUp = .LifetimePowerOn \ 1440
             ' Each time counter is in minutes, with 1440 per day and 60 per hour. For example 1565
-            ' gives 1 day, then 125 left gives 2 hrs, then 5 mins. Despite their names, the
-            ' *SinceReset variables hold the lifetime power-on figure here.
-            HoursSinceReset = (.LifetimePowerOn - (DaysSinceReset * 1440)) \ 60
-            MinutesSinceReset = Int(.LifetimePowerOn - (DaysSinceReset * 1440) - (HoursSinceReset * 60))
-            strSincePowerUp = DaysSinceReset.ToString & " days " & HoursSinceReset.ToString & " hrs " & MinutesSinceReset.ToString & " mins"
+            ' gives 1 day, then 125 left gives 2 hrs, then 5 mins.
+            HoursPoweredUp = (.LifetimePowerOn - (DaysPoweredUp * 1440)) \ 60
+            MinutesPoweredUp = Int(.LifetimePowerOn - (DaysPoweredUp * 1440) - (HoursPoweredUp * 60))
+            strPoweredUp = DaysPoweredUp.ToString & " days " & HoursPoweredUp.ToString & " hrs " & MinutesPoweredUp.ToString & " mins"
 
             'Calculate the time since last reset occurred
-            DaysSincePowerUp = .TimeSinceLastReset \ 1440
-            ' Despite their names, the *SincePowerUp variables hold the time since last reset
-            ' here. The split into days, hours and minutes is the same as above.
-            HoursSincePowerUp = (.TimeSinceLastReset - (DaysSincePowerUp * 1440)) \ 60
-            MinutesSincePowerUp = Int(.TimeSinceLastReset - (DaysSincePowerUp * 1440) - (HoursSincePowerUp * 60))
-            strSinceReset = DaysSincePowerUp.ToString & " days " & HoursSincePowerUp.ToString & " hrs " & MinutesSincePowerUp.ToString & " mins"
+            DaysSinceReset = .TimeSinceLastReset \ 1440
+            ' The split into days, hours and minutes is the same as above.
+            HoursSinceReset = (.TimeSinceLastReset - (DaysSinceReset * 1440)) \ 60
+            MinutesSinceReset = Int(.TimeSinceLastReset - (DaysSinceReset * 1440) - (HoursSinceReset * 60))
+            strSinceReset = DaysSinceReset.ToString & " days " & HoursSinceReset.ToString & " hrs " & MinutesSinceReset.ToString & " mins"
 
             'Calculate the difference in time between upstream communication errors 
             DaysBetweenUpErrors = .TimeSinceLastUpstreamError \ 1440
@@ -111,7 +109,7 @@ Public Class frmDiagnostics
         End With
 
         'pass info to form objects
-        lblLifetimePowerUp.Text = strSincePowerUp
+        lblLifetimePowerUp.Text = strPoweredUp
         lblLastReset.Text = strSinceReset
         lblLastUpError.Text = strTimeBetweenUpErrors
         lblLastDownError.Text = strTimeBetweenDownErrors

@@ -9,8 +9,8 @@ Module modLisp
     ''' These three arrays are parallel, so one index refers to the same symbol's name, value and
     ''' callback flag.
     ''' </summary>
-    Private SymbolTablea(4000) As String 'Symbol Table field 1 (name)
-    Private SymbolTableb(4000) As String 'Symbol Table field 2 (value)
+    Private SymbolTableName(4000) As String 'Symbol Table field 1 (name)
+    Private SymbolTableValue(4000) As String 'Symbol Table field 2 (value)
     Private SymbolTableCallbacks(4000) As Int32 'Symbol Table field 3 (callbacks)
     Private SymbolTableLen As Int32 'Symbol Table pointer
     ''' <summary>
@@ -44,8 +44,8 @@ Module modLisp
 
         ' The loop runs up to and including SymbolTableLen, so that slot is cleared too.
         For i = 0 To SymbolTableLen 'Reset symbol table
-            SymbolTablea(i) = ""
-            SymbolTableb(i) = ""
+            SymbolTableName(i) = ""
+            SymbolTableValue(i) = ""
             SymbolTableCallbacks(i) = 0
         Next
 
@@ -107,7 +107,7 @@ Module modLisp
         ' Only a symbol that is already in the table can get a callback, so it must be set with
         ' setq first. Otherwise this returns False. A zero FunPtr turns the callback off.
         While sym_found = False And ptr < SymbolTableLen
-            If SymbolTablea(ptr) = symbol Then
+            If SymbolTableName(ptr) = symbol Then
                 sym_found = True
                 SymbolTableCallbacks(ptr) = FunPtr
             End If
@@ -846,9 +846,9 @@ Module modLisp
         ptr = 0
 
         While getSymbol = False And ptr < SymbolTableLen
-            If SymbolTablea(ptr) = symbol Then
+            If SymbolTableName(ptr) = symbol Then
                 getSymbol = True
-                val_Renamed = SymbolTableb(ptr)
+                val_Renamed = SymbolTableValue(ptr)
             End If
             ptr += 1
         End While
@@ -862,7 +862,7 @@ Module modLisp
         ptr = 0
 
         While sym_found = False And ptr < SymbolTableLen
-            If SymbolTablea(ptr) = symbol Then
+            If SymbolTableName(ptr) = symbol Then
                 sym_found = True
                 ' Step back so that the increment below leaves ptr on the matching slot.
                 ptr -= 1
@@ -871,13 +871,13 @@ Module modLisp
         End While
 
         If sym_found Then
-            SymbolTableb(ptr) = val_Renamed 'Replace old value with new value
+            SymbolTableValue(ptr) = val_Renamed 'Replace old value with new value
             ' The callback fires on every assignment, even when the value is unchanged. This
             ' includes binding and restoring function parameters.
-            If SymbolTableCallbacks(ptr) <> 0 Then CallBack(SymbolTableCallbacks(ptr), SymbolTablea(ptr), val_Renamed)
+            If SymbolTableCallbacks(ptr) <> 0 Then CallBack(SymbolTableCallbacks(ptr), SymbolTableName(ptr), val_Renamed)
         Else
-            SymbolTableb(SymbolTableLen) = val_Renamed
-            SymbolTablea(SymbolTableLen) = symbol
+            SymbolTableValue(SymbolTableLen) = val_Renamed
+            SymbolTableName(SymbolTableLen) = symbol
             SymbolTableLen += 1
             SymbolTableCallbacks(SymbolTableLen) = 0
         End If
