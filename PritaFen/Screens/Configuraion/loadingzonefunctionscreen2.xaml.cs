@@ -186,6 +186,7 @@ namespace PritaFen.Screens.Configuraion
                         if ((ZoneController.ControllerConnected && !MainWindow.controllerIsDZC && !MainWindow.controllerIsBLDC) || (!ZoneController.ControllerConnected && MainWindow.offlineControllerSelected != 3 && MainWindow.offlineControllerSelected != 4)) //if controller is G3
                         {
                             bool loadingZonelistAlreadyAdded = false;
+                            bool loadingZoneWasLoaded = MainWindow.loadingZoneLoaded;
                             // In enhanced mode the loaded flag is cleared only when a Loading Zone
                             // item is already in the selected list. Outside enhanced mode it is
                             // always cleared. It is set back to true only after a successful
@@ -225,17 +226,18 @@ namespace PritaFen.Screens.Configuraion
                                     MainWindow.EditController.G3Parameters.Timer[0] = Convert.ToInt32(loadingZoneTimerValues[0]);
                                 }
 
-                                // Index 1 is read from the LoadingTimer value held before the next
-                                // line replaces it.
-                                loadingZoneTimerValues[1] = MainWindow.EditController.G3Parameters.LoadingTimer * 200;
+                                // LoadingTimer is replaced first and index 1 is read from the new
+                                // value.
                                 MainWindow.EditController.G3Parameters.LoadingTimer = LoadingZoneFunctionScreen.loadingTimerVal;
+                                loadingZoneTimerValues[1] = MainWindow.EditController.G3Parameters.LoadingTimer * 200;
                                 if (MainWindow.writeToController.WriteLoadingZoneFunction(MainWindow.loadedSplLogics.Count, MainWindow.EditController.G3Parameters.LoadingTimer, loadingZoneTimerValues))
                                 {
                                     MainWindow.TOAST_NOTIFICATION.ShowSuccess("Configuration saved successfully");
                                     MainWindow.loadingZoneLoaded = true;
                                     // Two locations are counted only when the write succeeds. A
                                     // failed or repeated save does not add them again.
-                                    SpecialLogicFunctionEnhancedScreen.usedLocations += 2;
+                                    if (!loadingZonelistAlreadyAdded && !loadingZoneWasLoaded)
+                                        SpecialLogicFunctionEnhancedScreen.usedLocations += 2;
                                 }
                                 else
                                 {
@@ -265,7 +267,8 @@ namespace PritaFen.Screens.Configuraion
                                 {
                                     MainWindow.TOAST_NOTIFICATION.ShowSuccess("OFFLINE: Configuration saved successfully");
                                     MainWindow.loadingZoneLoaded = true;
-                                    SpecialLogicFunctionEnhancedScreen.usedLocations += 2;
+                                    if (!loadingZonelistAlreadyAdded && !loadingZoneWasLoaded)
+                                        SpecialLogicFunctionEnhancedScreen.usedLocations += 2;
                                 }
                             }
 
