@@ -168,6 +168,8 @@ Public Class AdvancedTracking
         ' Setting Checked raises no Click, so loading writes nothing back to the controller.
         chkChanAPolarity.Checked = (valChanAPolarity <> 0)
         chkChanBPolarity.Checked = (valChanBPolarity <> 0)
+        UpdateChanAPolarityButton()
+        UpdateChanBPolarityButton()
 
         ' Values outside 0 to 4 leave every radio unchecked. Radios 1 and 2 are disabled but can
         ' still be checked here.

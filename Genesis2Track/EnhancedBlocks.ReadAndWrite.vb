@@ -259,6 +259,8 @@ Partial Public Class EnhancedBlocks
 
         chkChanAPolarity.Checked = valChanAPolarity <> 0
         chkChanBPolarity.Checked = valChanBPolarity <> 0
+        UpdateChanAPolarityButton()
+        UpdateChanBPolarityButton()
 
         Select Case valIOPOperationMode
             Case 0
