@@ -897,14 +897,14 @@ Public Class ConfigFiles
         'Returns Int64.
 
         'Check for out-of-bounds errors.
-        If ByteNumber > m_TotalBytes Then
-            ' Past the last index the cursor is not advanced, so every later field reads as 0.
+        If ByteNumber + 3 > m_TotalBytes Then
+            ' With fewer than four bytes left the cursor is not advanced, so every later field reads as 0.
             Return (0)
         End If
 
         'Convert bytes to Int64.
         Dim result As Int64 = (m_FileBytes(ByteNumber)) + (m_FileBytes(ByteNumber + 1) * 256) + _
-                        (m_FileBytes(ByteNumber + 2) * 65536) + (m_FileBytes(ByteNumber + 3) * 16777216)
+                        (m_FileBytes(ByteNumber + 2) * 65536) + (CLng(m_FileBytes(ByteNumber + 3)) * 16777216)
 
         'Increment global byte counter by 4.  ByteNumber begins a zero.
         ByteNumber += 4
