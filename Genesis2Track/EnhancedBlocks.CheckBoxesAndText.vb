@@ -131,17 +131,16 @@ Partial Public Class EnhancedBlocks
                                 cboInput(cnt, cnt2) = ctrl2
                                 cboInput(cnt, cnt2).SelectedIndex = 0
                                 ' This reuses the click handler, since the signatures match. It
-                                ' fires only when the list closes, so a selection changed with the
-                                ' keyboard without opening the list is not recalculated until
-                                ' another control triggers it.
-                                AddHandler cboInput(cnt, cnt2).DropDownClosed, AddressOf chk_Click
+                                ' fires whenever the user commits a new selection, by mouse or
+                                ' keyboard.
+                                AddHandler cboInput(cnt, cnt2).SelectionChangeCommitted, AddressOf chk_Click
 
                             ElseIf ctrl2.Name.Contains("Output") Then
                                 cnt = Val(Mid$(ctrl2.Name, Len(ctrl2.Name) - 1, 1)) ' assign second last number as block index
                                 cnt2 = Val(Mid$(ctrl2.Name, Len(ctrl2.Name), 1)) ' assign last number as count index
                                 cboOutput(cnt, cnt2) = ctrl2
                                 cboOutput(cnt, cnt2).SelectedIndex = 0
-                                AddHandler cboOutput(cnt, cnt2).DropDownClosed, AddressOf chk_Click
+                                AddHandler cboOutput(cnt, cnt2).SelectionChangeCommitted, AddressOf chk_Click
 
                             End If
                         End If
