@@ -88,8 +88,8 @@ Partial Public Class EnhancedBlocks
         ' The speed box is read as feet per minute and turned into a code: divide by 60 and
         ' multiply by 12 for inches per second, take the reciprocal, divide by 0.00125 and
         ' subtract 15. For example, 60 gives 1 / 12 / 0.00125 - 15 = 51.67, which is stored as 52.
-        ' A speed of 0 divides by zero, and the result cannot be held in an Integer.
-        valSpeedCode = 1 / (feet / 60 * 12) / 0.00125 - 15
+        ' A speed of 0 divides by zero, so the code is kept within 0 to 255.
+        valSpeedCode = Math.Max(0, Math.Min(255, 1 / (feet / 60 * 12) / 0.00125 - 15))
         txtSpeedCode.Text = valSpeedCode.ToString()
     End Sub
 
@@ -282,8 +282,8 @@ Partial Public Class EnhancedBlocks
         Dim i As Integer
         With Genesis.EditController.EnhancedLogic
             ' CByte throws OverflowException for values outside 0 to 255, so every byte field must
-            ' be in range before a write. This includes a speed code produced from a very low or
-            ' very high speed.
+            ' be in range before a write. A speed code produced from an entered speed is kept
+            ' within that range.
             .ZoneLength = CByte(valZoneLength)
             .SpeedCode = CByte(valSpeedCode)
             ' This is the reverse of LoadValues, splitting the value into bytes with the least
