@@ -769,7 +769,7 @@ Partial Public Class Genesis
 
         ' This turns the clicked menu number back into a stored address, for example "5" becomes
         ' 2053.
-        RemoteAddress = CInt(sender.text) + 2048
+        RemoteAddress = CInt(CStr(sender.text).Trim().Split(" "c)(0)) + 2048
 
         ConnectToAddress()
     End Sub
