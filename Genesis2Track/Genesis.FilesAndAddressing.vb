@@ -746,12 +746,14 @@ Partial Public Class Genesis
     Private Sub ToggleTrackingView()
         ' lblPreview takes the description box's old top before that box is moved. Changing this
         ' order moves the label.
+        Static TrackingConfigHeight As Integer = gbx_Configuration.Height
         lblPreview.Top = gbx_ControllerDescription.Top
         gbx_Configuration.Top = 110
         gbx_ControllerDescription.Top = 56
         gbx_ControllerDescription.Height = 44
         If IsTracking = True Then
             Me.Height = 660
+            gbx_Configuration.Height = TrackingConfigHeight
             TrackCloneUpToolStripButton.Visible = True
             TrackCloneDownToolStripButton.Visible = True
             TrackCloneBothToolStripButton.Visible = True
@@ -762,8 +764,8 @@ Partial Public Class Genesis
             TrackingLogicToolStripMenuItem.Enabled = True
         Else
             Me.Height = 550
-            ' Only the non-tracking layout sets the configuration box height. The tracking layout
-            ' keeps whatever height the box already has.
+            ' The non-tracking layout shortens the configuration box. The tracking layout
+            ' restores the height the box had when the view was first toggled.
             gbx_Configuration.Height = 315
             TrackCloneUpToolStripButton.Visible = False
             TrackCloneDownToolStripButton.Visible = False
