@@ -412,6 +412,7 @@ Public Class ConnectedTests
         Assert.False(ZoneController.RemoteMode)
         Assert.Equal("032.508", g.lbl_ModelNumber.Text)
         Assert.Equal(2060, g.MyZoneController.Configuration.DeviceAddress)
+        Assert.Equal("", g.tsl_RemoteStatus.Text)
         ZoneController.Addressing.StartingAddress = 2050
         ZoneController.SendReceive.QueryDevice(ZoneController.Addressing.InitializeAddressingUpstream)
         g.Close()

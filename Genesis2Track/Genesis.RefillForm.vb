@@ -481,7 +481,7 @@ Partial Public Class Genesis
         If ZoneController.ControllerConnected Then
             ' The stop polarity suffix is shown only for firmware revisions above 1.97 or below 1.
             ' With no controller connected it is always shown, so offline edits can still be read.
-            If CSng(MyZoneController.Whois.FirmwareRevision) > 1.97 Or CSng(MyZoneController.Whois.FirmwareRevision) < 1 Then
+            If CSng(MyZoneController.Whois.FirmwareRevision) > 1.97F Or CSng(MyZoneController.Whois.FirmwareRevision) < 1 Then
                 If ZoneStopPolarity = 0 Then
                     AuxInModeText = " (Active to Stop)"
                 Else

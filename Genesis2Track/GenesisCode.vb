@@ -292,7 +292,7 @@ Partial Public Class Genesis
                     ZoneStopPolarityPreviewText = " (Active to Run)"
             End Select
         Else
-            If (CSng(MyZoneController.Whois.FirmwareRevision) > 1.97) Or (CSng(MyZoneController.Whois.FirmwareRevision) < 1) Then
+            If (CSng(MyZoneController.Whois.FirmwareRevision) > 1.97F) Or (CSng(MyZoneController.Whois.FirmwareRevision) < 1) Then
                 Select Case ZoneStopPolarityPreview
                     Case Is = 0
                         ZoneStopPolarityPreviewText = " (Active to Stop)"
@@ -608,10 +608,11 @@ Partial Public Class Genesis
 
         Return GotWhoIs
 
-' Any runtime error above lands here. The message is shown, CheckComPorts.Close is skipped, and
+' Any runtime error above lands here. The message is shown, CheckComPorts is closed, and
 ' the function returns its default of False.
 ErrHandler:
         MessageBox.Show("Error occurred during controller search.")
+        CheckComPorts.Close()
     End Function
 
     ''' <summary>
@@ -662,6 +663,7 @@ ErrHandler:
             'reset to look at the last controller you actually got information back from
             If ZoneController.SendReceive.RemoteTimeOut Then
                 ResetToLocal()
+                UpdateStatus()
                 Return GotIt
             Else
                 ZoneController.ControllerConnected = False

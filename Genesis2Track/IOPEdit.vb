@@ -70,7 +70,7 @@ Public Class IOPEdit
             ' Panel visibility is decided only when connected. Offline, the designer default
             ' applies and the panel stays visible. CSng throws if FirmwareRevision is not numeric
             ' text.
-            If CSng(Genesis.MyZoneController.Whois.FirmwareRevision) > 1.97 Or CSng(Genesis.MyZoneController.Whois.FirmwareRevision) < 1.0F Then
+            If CSng(Genesis.MyZoneController.Whois.FirmwareRevision) > 1.97F Or CSng(Genesis.MyZoneController.Whois.FirmwareRevision) < 1.0F Then
                 Me.Height = 364
                 Me.gbx_ZoneStopPolarity.Visible = True
             Else

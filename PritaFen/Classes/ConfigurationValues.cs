@@ -208,7 +208,7 @@ namespace PritaFen.Classes
             if (ZoneController.ControllerConnected)
             {
                 //If the controller does not support zone stop polarity, return blank
-                if (System.Convert.ToSingle(MainWindow.MyZoneController.Whois.FirmwareRevision) > 1.97 || System.Convert.ToSingle(MainWindow.MyZoneController.Whois.FirmwareRevision) < 1f)
+                if (System.Convert.ToSingle(MainWindow.MyZoneController.Whois.FirmwareRevision) > 1.97f || System.Convert.ToSingle(MainWindow.MyZoneController.Whois.FirmwareRevision) < 1f)
                 {
                     // Polarity 0 is Active to Stop; any other value is Active to Run.
                     if (zoneStopPolarity == 0)
