@@ -1,8 +1,10 @@
 Public Class IOPEdit
 
+    Private WriteFailed As Boolean
+
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        ' DialogResult is set before the copies and writes, so the caller sees OK even if a write
-        ' below fails.
+        ' DialogResult is set before the copies and writes. It is cleared again below if a write
+        ' fails, so the dialog stays open.
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         ' Put read data into EditController and update checkbox statuses
         CopyIOPToEditController()
@@ -13,6 +15,7 @@ Public Class IOPEdit
         ' Zone stop polarity is written even when its panel is hidden. It then carries the value
         ' loaded at open, unchanged.
         If ZoneController.ControllerConnected Then
+            WriteFailed = False
             WriteIOPInfo()
             WriteAuxOutPolarityInfo()
             WriteTransOutPolarityInfo()
@@ -21,6 +24,11 @@ Public Class IOPEdit
             WriteZoneStopPolarityInfo()
             ' Update Parameters from EditController after write
             Genesis.GetConfigInfo()
+            If WriteFailed Then
+                MessageBox.Show("The settings could not be written to the controller.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Me.DialogResult = System.Windows.Forms.DialogResult.None
+                Exit Sub
+            End If
         Else
             ' Offline, nothing is sent to a controller. The edited values are kept only in the
             ' offline copy.
@@ -384,6 +392,7 @@ Public Class IOPEdit
         Dim Result As Boolean
 
         Result = GENESIS.EditController.Configuration.WriteIOPInfo(Genesis.LocalAddress, Genesis.RemoteAddress)
+        If Not Result Then WriteFailed = True
 
     End Sub
 
@@ -391,6 +400,7 @@ Public Class IOPEdit
         Dim Result As Boolean
 
         Result = GENESIS.EditController.Configuration.WriteAuxOutPolarityInfo(Genesis.LocalAddress, Genesis.RemoteAddress)
+        If Not Result Then WriteFailed = True
 
     End Sub
 
@@ -398,6 +408,7 @@ Public Class IOPEdit
         Dim Result As Boolean
 
         Result = GENESIS.EditController.Configuration.WriteTransOutPolarityInfo(Genesis.LocalAddress, Genesis.RemoteAddress)
+        If Not Result Then WriteFailed = True
 
     End Sub
 
@@ -405,6 +416,7 @@ Public Class IOPEdit
         Dim Result As Boolean
 
         Result = GENESIS.EditController.Configuration.WriteBlockedStoppedPolarityInfo(Genesis.LocalAddress, Genesis.RemoteAddress)
+        If Not Result Then WriteFailed = True
 
     End Sub
 
@@ -412,12 +424,14 @@ Public Class IOPEdit
         Dim Result As Boolean
 
         Result = GENESIS.EditController.Configuration.WriteLogicOutPolarityInfo(Genesis.LocalAddress, Genesis.RemoteAddress)
+        If Not Result Then WriteFailed = True
 
     End Sub
     Private Sub WriteZoneStopPolarityInfo()
         Dim Result As Boolean
 
         Result = GENESIS.EditController.Configuration.WriteZoneStopPolarityInfo(Genesis.LocalAddress, Genesis.RemoteAddress)
+        If Not Result Then WriteFailed = True
 
     End Sub
     ''' <summary>
