@@ -1019,7 +1019,7 @@ Public Class LogicWizard
     Array.Clear(m_OutState, 0, 4)
     Array.Clear(m_Flags, 0, 4)
     Array.Clear(m_Timer, 0, 4)
-    Array.Clear(m_NumberOfObjects, 0, 20)
+    Array.Clear(m_NumberOfObjects, 0, 21)
     ' The object arrays have 21 by 21 slots (0 to 20), so both loops run to 20 inclusive to clear
     ' all of them.
     For intStepIndex As Integer = 0 To 20
@@ -1168,9 +1168,9 @@ Public Class LogicWizard
       Throw New System.IO.InvalidDataException("The logic file ended unexpectedly.")
     End If
     ' The lowest-addressed byte is the least significant.
-    Dim ULng As Long = m_LogicBytes(ByteNumber) + (m_LogicBytes(ByteNumber + 1) * 256) + _
-        (m_LogicBytes(ByteNumber + 2) * 256 * 256) + _
-        (m_LogicBytes(ByteNumber + 3) * 256 * 256 * 256)
+    Dim ULng As Long = CInt(m_LogicBytes(ByteNumber)) Or (CInt(m_LogicBytes(ByteNumber + 1)) << 8) Or _
+        (CInt(m_LogicBytes(ByteNumber + 2)) << 16) Or _
+        (CInt(m_LogicBytes(ByteNumber + 3)) << 24)
     ByteNumber = ByteNumber + 4
     Return ULng
   End Function
