@@ -68,7 +68,7 @@ Public Class MapIOP
                 ' DivertID holds the ID low byte first. Bytes 1, 2, 0, 0 give 1 + 2 * 256 = 513.
                 ' ToString gives the decimal text that the grid edit check and
                 ' WriteControllerChain parse back.
-                If LocalDivertIDValue = &HFFFFFFFF Then
+                If LocalDivertIDValue = &HFFFFFFFFL Then
                     DivertIDValue(Address) = "NA"
                 Else
                     DivertIDValue(Address) = LocalDivertIDValue.ToString
@@ -134,7 +134,7 @@ Public Class MapIOP
                                 'Writes Divert ID information from class properties back into class variables
                                 'Writes value of .DivertID into LocalDivertIDValue
                                 LocalDivertIDValue = (.DivertID(0) + (.DivertID(1) * 256) + (.DivertID(2) * (256 ^ 2)) + (.DivertID(3) * (256 ^ 3)))
-                                If LocalDivertIDValue = &HFFFFFFFF Then
+                                If LocalDivertIDValue = &HFFFFFFFFL Then
                                     DivertIDValue(Address) = "NA"
                                 Else
                                     DivertIDValue(Address) = LocalDivertIDValue.ToString
@@ -186,10 +186,11 @@ Public Class MapIOP
                     RemoteAddress += 1
                     Address = RemoteAddress - 2048
                     GetDeviceStatus()
-                    ' After a timeout here, Address still holds the zone that did not answer, and
-                    ' MaxAddress is taken from it below.
+                    ' After a timeout here, Address is moved back to the last zone that was read,
+                    ' and MaxAddress is taken from it below.
                     If (ZoneController.SendReceive.RemoteTimeOut) Then
                         MessageBox.Show("Remote timed out")
+                        Address -= 1
                         Exit While
                     End If
 
@@ -204,6 +205,7 @@ Public Class MapIOP
                             GetConfigInfo()
                             If (ZoneController.SendReceive.RemoteTimeOut) Then
                                 MessageBox.Show("Remote timed out")
+                                Address -= 1
                                 Exit While
                             End If
 
@@ -215,7 +217,7 @@ Public Class MapIOP
 
                                 LocalDivertIDValue = (.DivertID(0) + (.DivertID(1) * 256) + (.DivertID(2) * (256 ^ 2)) + (.DivertID(3) * (256 ^ 3)))
 
-                                If LocalDivertIDValue = &HFFFFFFFF Then
+                                If LocalDivertIDValue = &HFFFFFFFFL Then
                                     DivertIDValue(Address) = "NA"
                                 Else
                                     DivertIDValue(Address) = LocalDivertIDValue.ToString
@@ -291,12 +293,15 @@ Public Class MapIOP
     Public Sub CheckLogicForIOP()
 
         ' Results go to the row given by the Address field, so the caller must set Address to the
-        ' zone just read. GetTrackingParameterInfo must run first to fill EnhancedLogic. Flags are
-        ' only ever set to True here and never cleared, so a flag set by an earlier call for the
-        ' same Address stays set.
+        ' zone just read. GetTrackingParameterInfo must run first to fill EnhancedLogic. Flags for
+        ' Address are cleared first, so only ports named by the current registers stay set.
         Dim IOPValue As Integer
         Dim i As Integer
         Dim j As Integer
+        For j = 0 To 7
+            TrackIOPIn(Address, j) = False
+            TrackIOPOut(Address, j) = False
+        Next
         With MapController.EnhancedLogic
 
             For i = 0 To 2
@@ -478,6 +483,10 @@ Public Class MapIOP
 
             For CurrentCell As Integer = 0 To 10
                 Dim GridCell As Object = IOPGrid.Rows(CurrentRow - 1).Cells(CurrentCell)
+                ' A reused row keeps the state of the zone shown in it before, so it starts clear.
+                If CurrentCell > 0 Then GridCell.ReadOnly = False
+                GridCell.Style.ForeColor = Color.Empty
+                GridCell.Style.BackColor = Color.Empty
 
                 If TypeOf (GridCell) Is DataGridViewTextBoxCell Then
                     If CurrentCell = 0 Then
@@ -646,7 +655,7 @@ Public Class MapIOP
                 ' Only the Divert ID column reaches this check as editable text, because Zone
                 ' Address and Tracking are read-only. Signs and decimal points are refused even
                 ' where IsNumeric accepts them, as in "+7" or "1.5".
-                If Not (IsNumeric(NewValue)) Or (NewValue.Contains("-")) Or (NewValue.Contains(".")) Or (NewValue.Contains("+")) Then
+                If Not (IsNumeric(NewValue)) OrElse (NewValue.Contains("-")) OrElse (NewValue.Contains(".")) OrElse (NewValue.Contains("+")) Then
                     MessageBox.Show("This value must be a numeric, positive integer.", "Invalid Entry", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     ' Restoring the old value raises this event again. The value then equals
                     ' DivertIDValue and leaves at the next test.
@@ -673,7 +682,13 @@ Public Class MapIOP
 
         WriteControllerChain()
 
+        ' Rows still flagged were not written, so they keep their red markers.
+        Dim AllSettingsWritten As Boolean = True
         For CurrentRow As Integer = 0 To IOPGrid.RowCount - 1
+            If SettingsAtAddressAreModified(CurrentRow + 1) Then
+                AllSettingsWritten = False
+                Continue For
+            End If
             For CurrentCell As Integer = 0 To 10
                 IOPGrid.Rows(CurrentRow).Cells(CurrentCell).Style.ForeColor = System.Drawing.Color.Black
 
@@ -691,8 +706,10 @@ Public Class MapIOP
 
         Next
 
-        tsl_Update.Text = "Settings are current"
-        tsl_Update.ForeColor = System.Drawing.SystemColors.ControlText
+        If AllSettingsWritten Then
+            tsl_Update.Text = "Settings are current"
+            tsl_Update.ForeColor = System.Drawing.SystemColors.ControlText
+        End If
 
     End Sub
 
@@ -768,6 +785,7 @@ Public Class MapIOP
                     WriteIOPOperationMode()
                 End If
                 WriteIOPInfo()
+                SettingsAtAddressAreModified(Address) = False
             End If
 
             RemoteAddress = LocalAddress
@@ -952,14 +970,16 @@ Public Class MapIOP
                     btnMapIOP.Enabled = True
 
                     ' The local address is read again because a different zone may now be
-                    ' connected. The loop below expects the grid to still have MaxAddress rows.
+                    ' connected. The loop below covers the rows the grid holds now.
                     GetConfigInfo()
-                    For CurrentAddress As Integer = 0 To (MaxAddress - 1)
+                    For CurrentAddress As Integer = 0 To (IOPGrid.RowCount - 1)
                         IOPGrid.Rows(CurrentAddress).Cells(0).Style.BackColor = System.Drawing.Color.White
                     Next
 
                     LocalAddress = CInt(MapController.Configuration.DeviceAddress)
-                    IOPGrid.Rows((LocalAddress - 2048) - 1).Cells(0).Style.BackColor = System.Drawing.Color.Red
+                    If (LocalAddress - 2048) >= 1 AndAlso (LocalAddress - 2048) <= IOPGrid.RowCount Then
+                        IOPGrid.Rows((LocalAddress - 2048) - 1).Cells(0).Style.BackColor = System.Drawing.Color.Red
+                    End If
 
 
                 Else
