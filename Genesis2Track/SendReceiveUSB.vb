@@ -57,7 +57,8 @@ Public Class SendReceiveUSB
             SendData(CommandToSend)
             Dim TimeTimer As Double = DateAndTime.Timer
             ' For USB the reply is read inside SendData, so DataReturned is already True here
-            ' after a good write. For a serial cable this loop waits for the DataReceived handler.
+            ' after a good write and a complete reply. For a serial cable this loop waits for the
+            ' DataReceived handler.
             Do
                 If DataReturned Then Exit Do
                 If (DateAndTime.Timer - TimeTimer > readTimeLimit) Then
@@ -344,7 +345,7 @@ Public Class SendReceiveUSB
                 Exit Do
             End If
         Loop While GoodHeader = False And TimeOut = False
-        FormatData(RXBuffer)
+        If GoodHeader Then FormatData(RXBuffer)
     End Sub
 
     ''' <summary>
@@ -380,29 +381,34 @@ Public Class SendReceiveUSB
         Index = 0
         RXBuffer(0) = 0
 
-        Do
-            ByteCounter = ComPort.BytesToRead
-            ExpectedLength = ExpectedLength + ByteCounter
-            ReDim Preserve RXBuffer(ExpectedLength - 1)
-            ' New bytes are appended after the ones already read. ReadOffset starts at 1 to leave the same
-            ' placeholder at index 0 as in ReceiveUSBData.
-            ComPort.Read(RXBuffer, ReadOffset, ByteCounter)
-            ReadOffset = ExpectedLength
-            If ExpectedLength > 1 Then
-                Do While Index < ExpectedLength
-                    If RXBuffer(Index) = &H5 Then
+        Try
+            Do
+                ByteCounter = ComPort.BytesToRead
+                ExpectedLength = ExpectedLength + ByteCounter
+                ReDim Preserve RXBuffer(ExpectedLength - 1)
+                ' New bytes are appended after the ones already read. ReadOffset starts at 1 to leave the same
+                ' placeholder at index 0 as in ReceiveUSBData.
+                ComPort.Read(RXBuffer, ReadOffset, ByteCounter)
+                ReadOffset = ExpectedLength
+                If ExpectedLength > 1 Then
+                    Do While Index < ExpectedLength
+                        If RXBuffer(Index) = &H5 Then
+                            Index += 1
+                        ElseIf RXBuffer(Index) = &H4 Then
+                            GoodHeader = True
+                        End If
                         Index += 1
-                    ElseIf RXBuffer(Index) = &H4 Then
-                        GoodHeader = True
-                    End If
-                    Index += 1
-                Loop
-            End If
-        Loop While GoodHeader = False And ReadTimeOut = False
+                    Loop
+                End If
+            Loop While GoodHeader = False And ReadTimeOut = False
 
 
-        ComPort.DiscardInBuffer()
-        ComPort.Close()
+            ComPort.DiscardInBuffer()
+            ComPort.Close()
+        Catch ex As Exception
+            ' QueryDevice closed the port after it stopped waiting for this reply.
+            Return
+        End Try
 
         FormatData(RXBuffer)
 
