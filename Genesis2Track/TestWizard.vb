@@ -19,11 +19,11 @@ Public Class TestWizard
     Public LogicWizard As New LogicWizard
 
     Private Sub BtnSelectFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSelectFile.Click
-        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         LogicFile = OpenFileDialog1.FileName
         TxtELBFile.Text = LogicFile
         LogicBytes = LogicWizard(LogicFile)
-        TxtTotalBytes.Text = (LogicBytes.GetUpperBound(0)).ToString
+        TxtTotalBytes.Text = (LogicBytes.Length).ToString
         ' GetUpperBound gives the last valid index, not the count. Capping the spinner there keeps
         ' every choice inside LogicBytes; for example, a 100-byte file gives a range of 0 to 99.
         NumericUpDown1.Maximum = LogicBytes.GetUpperBound(0)
@@ -233,6 +233,7 @@ Public Class TestWizard
     End Sub
 
     Private Sub UpDownWizardStep_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpDownWizardStep.ValueChanged
+        If UpDownWizardStep.Value < 1 Then Exit Sub
         ' Maximum is set before Minimum. If Maximum drops below Minimum, NumericUpDown lowers
         ' Minimum to match, so a step with 0 objects still gets a valid 0..0 range.
         UpDownObjectNumber.Maximum = LogicWizard.NumberOfObjects(UpDownWizardStep.Value - 1)
@@ -251,6 +252,7 @@ Public Class TestWizard
 
     Private Sub UpDownObjectNumber_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpDownObjectNumber.ValueChanged
         ' This also fires when a Minimum change pulls Value up to 1.
+        If UpDownObjectNumber.Value < 1 Then Exit Sub
         FillObjectInfo(UpDownWizardStep.Value - 1, UpDownObjectNumber.Value - 1)
     End Sub
 
