@@ -594,7 +594,7 @@ Public Class TrackLogicWizard
         Array.Clear(m_OutState, 0, 3)
         Array.Clear(m_Flags, 0, 3)
         Array.Clear(m_Timer, 0, 3)
-        Array.Clear(m_NumberOfObjects, 0, 20)
+        Array.Clear(m_NumberOfObjects, 0, m_NumberOfObjects.Length)
 
 
         Dim i As Integer
@@ -615,6 +615,9 @@ Public Class TrackLogicWizard
                 m_Invisible(i, j) = 0
                 m_Disabled(i, j) = 0
                 m_EncriptionType(i, j) = 0
+                m_ReservedWord_7(i, j) = 0
+                m_ReservedWord_8(i, j) = 0
+                m_JUMPWord2(i, j) = 0
                 m_CaptionLength(i, j) = 0
                 m_ObjectCaption(i, j) = vbNullString
                 m_ObjectCodeLength(i, j) = 0
