@@ -33,8 +33,8 @@ Public Class WizardNew
     Const UseLisp As Boolean = True
 
     Private Tag2Type(0 To 400) As Integer
-    Private Tag2StepIndex(0 To 50) As Integer
-    Private Tag2ObjectIndex(0 To 50) As Integer
+    Private Tag2StepIndex(0 To 400) As Integer
+    Private Tag2ObjectIndex(0 To 400) As Integer
     Private code(0 To 400) As String
     Private StepCode(0 To 20) As String
 
@@ -699,6 +699,7 @@ Public Class WizardNew
         Else
             myString = myString + "(NIL)"
         End If
+        myString = myString & ")))"
         eval(myString)
         eval(code(sender.Tag))
 
