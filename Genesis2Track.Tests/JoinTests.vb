@@ -256,6 +256,20 @@ Public Class JoinTests
     End Sub
 
     <Fact>
+    Public Sub CheckForUpdatesStopsWhenAFileCannotBeDownloaded()
+        ' This list names a wizard, and the patcher, that the server does not hold.
+        Dim server = Serve("missing")
+        Try
+            Dim g = StartOffline()
+            CheckForUpdates(g, Note(Reply(DialogResult.Yes)), Note(Reply(DialogResult.OK)), Reply(DialogResult.Cancel))
+            Assert.Equal({"Update now?", "Download failed"}, Seen)
+            Assert.True(g.Visible)
+        Finally
+            server.Kill()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CheckForUpdatesWithoutTheServerSaysItIsUnavailable()
         Dim server = Serve("current")
         server.Kill()

@@ -57,9 +57,9 @@ Public Class frmWebUpdate
         u = getXMLTag(data, "Update", x)
 
         While u <> ""
-            If getXMLTag(u, "SourceVersion", 1) = rev And getXMLTag(u, "TargetVersion", 1) > v Then
+            If getXMLTag(u, "SourceVersion", 1) = rev And HexValue(getXMLTag(u, "TargetVersion", 1)) > HexValue(v) Then
+                v = getXMLTag(u, "TargetVersion", 1)
                 rev = v
-                v = getXMLTag(u, "TargetVersion", x)
 
                 t2 = getXMLTag(u, "Add", y)
 
@@ -101,10 +101,9 @@ Public Class frmWebUpdate
                     DownloadList(DownloadListLen) = st
                     DownloadDir(DownloadListLen) = "logic2/" & t & "/"
                     DownloadSize(DownloadListLen) = 42
+                    DownloadVer(DownloadListLen) = t
 
                     DownloadListLen += 1
-
-                    RegisterLogic(st, t)
                 End If
             End If
 
@@ -129,10 +128,9 @@ Public Class frmWebUpdate
                     DownloadList(DownloadListLen) = st
                     DownloadDir(DownloadListLen) = "defaults2/" & t & "/"
                     DownloadSize(DownloadListLen) = 42
+                    DownloadVer(DownloadListLen) = t
 
                     DownloadListLen += 1
-
-                    RegisterLogic(st, t)
                 End If
             End If
 
@@ -157,10 +155,9 @@ Public Class frmWebUpdate
                     DownloadList(DownloadListLen) = st
                     DownloadDir(DownloadListLen) = "wizards2/" & t & "/"
                     DownloadSize(DownloadListLen) = 42
+                    DownloadVer(DownloadListLen) = t
 
                     DownloadListLen += 1
-
-                    RegisterLogic(st, t)
                 End If
             End If
 
@@ -185,10 +182,9 @@ Public Class frmWebUpdate
                     DownloadList(DownloadListLen) = st
                     DownloadDir(DownloadListLen) = "tracking/" & t & "/"
                     DownloadSize(DownloadListLen) = 42
+                    DownloadVer(DownloadListLen) = t
 
                     DownloadListLen += 1
-
-                    RegisterLogic(st, t)
                 End If
             End If
 
@@ -196,7 +192,7 @@ Public Class frmWebUpdate
             s = getXMLTag(u, "File", x)
         End While
 
-        If v = rev Then k = False
+        If v = Hex(My.Application.Info.Version.Revision) Then k = False
         If DownloadListLen = 0 Then k = False
 
         If find_upgradePlan = True Then Return True
@@ -204,7 +200,14 @@ Public Class frmWebUpdate
 
         Exit Function
 error1:
+        comm_error = True
         Return False
+    End Function
+
+    Private Function HexValue(ByVal s As String) As Long
+        Dim n As Long
+        If Long.TryParse(s, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, n) Then Return n
+        Return -1
     End Function
 
     Private Sub RegisterLogic(ByVal filename As String, ByVal ver As Long)
@@ -259,6 +262,7 @@ done:
     Dim working As Boolean
     Dim StepCheck As Long
     Dim DownloadPath(400) As String, DownloadList(400) As String, DownloadSize(400) As Long, DownloadDir(400) As String, DownloadListLen As Long, CurrentDownload As Long
+    Dim DownloadVer(400) As String
     Dim mode As Boolean, exit_sig As Boolean, comm_error As Boolean, knownMode As Boolean
 
     Function GetUpdateList(ByVal sURL As String) As String
@@ -283,6 +287,7 @@ Err_Handler:
 
         updateClient.DownloadFile(sURL, DownDir)
         lblBusy.Text = "Download complete."
+        Return True
 
         Exit Function
 Err_Handler:
@@ -297,7 +302,11 @@ Err_Handler:
             MsgBox("Web updates are temporarily unavailable. Please try again later.", MsgBoxStyle.Information, "Error communicating with update server")
         Else
             If find_upgradePlan() = False Then
-                MsgBox("Your software is up to date. Please check again later for future updates.", MsgBoxStyle.Information, "No updates available")
+                If comm_error = True Then
+                    MsgBox("The update list could not be processed. Please try again later.", MsgBoxStyle.Information, "Error reading update list")
+                Else
+                    MsgBox("Your software is up to date. Please check again later for future updates.", MsgBoxStyle.Information, "No updates available")
+                End If
             Else
                 If exit_sig Then GoTo done
                 If MsgBox("Updates are currently available. Would you like to update your software now?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Update now?") = MsgBoxResult.Yes Then
@@ -309,7 +318,12 @@ Err_Handler:
 
                         If Not IsInsideFolder(My.Application.Info.DirectoryPath & DownloadPath(k), DownloadList(k)) Then Continue For
 
-                        GetRemoteFiles(base_url & DownloadDir(k) & DownloadList(k), My.Application.Info.DirectoryPath & DownloadPath(k) & DownloadList(k))
+                        If GetRemoteFiles(base_url & DownloadDir(k) & DownloadList(k), My.Application.Info.DirectoryPath & DownloadPath(k) & DownloadList(k)) Then
+                            If DownloadVer(k) <> "" Then RegisterLogic(DownloadList(k), DownloadVer(k))
+                        Else
+                            MsgBox("Downloading updates failed. Please try again later.", MsgBoxStyle.Information, "Download failed")
+                            GoTo done
+                        End If
                     Next k
 
                     MsgBox("Downloading complete, the update process can now begin. Note: you will have to restart Genesis.", MsgBoxStyle.Information, "Download complete")
