@@ -249,9 +249,9 @@ Module modLisp
             var_name = first(arg_list)
             val_Renamed = eval(first(l))
             ptr = 1
-            ' Binding stops at the first missing parameter name or at the first argument that
-            ' evaluates to NIL. Any later parameters keep whatever value they already had.
-            While var_name <> "NIL" And val_Renamed <> "NIL"
+            ' Binding stops at the first missing parameter name. A parameter with no matching
+            ' argument is bound to NIL.
+            While var_name <> "NIL"
                 'Save variable name into stack
                 arg_val = eval(var_name)
                 ' Save the parameter's current value before binding it, so variables are
@@ -381,10 +381,15 @@ Module modLisp
                 End If
             ElseIf Fun = "wizard_dialog" Then
                 funcall = eval(first(l))
-                ' The first and last characters are removed, so a list argument is shown without
-                ' its parentheses. For example, (wizard_dialog (quote (Enter a name))) shows Enter
-                ' a name.
-                If halt = False Then MsgBox(Mid(funcall, 2, Len(funcall) - 2), MsgBoxStyle.OkOnly, "Wizard")
+                ' A list argument is shown without its parentheses, and an atom is shown as it is.
+                ' For example, (wizard_dialog (quote (Enter a name))) shows Enter a name.
+                If halt = False Then
+                    If atom(funcall) = "NIL" Then
+                        MsgBox(Mid(funcall, 2, Len(funcall) - 2), MsgBoxStyle.OkOnly, "Wizard")
+                    Else
+                        MsgBox(funcall, MsgBoxStyle.OkOnly, "Wizard")
+                    End If
+                End If
                 funcall = "T"
             Else
                 funcall = "NIL"
@@ -531,7 +536,7 @@ Module modLisp
             If rest(rest(l)) <> "()" Then
                 ' Any remaining arguments are added recursively. (+ 1 2 3) gives 3 + 3 = 6. If the
                 ' second argument is not numeric, the first is returned and the rest are ignored.
-                plus = CStr(CDbl(plus) + CDbl(plus(rest(rest(l)))))
+                plus = plus("(" + plus + " " + Mid(rest(rest(l)), 2))
             End If
         ElseIf val1 <> "NIL" And IsNumeric(val1) Then
             'If first arg is numeric and not second, return first arg
@@ -557,7 +562,12 @@ Module modLisp
             Else
                 ' Everything after the first argument is summed and then subtracted. (- 10 2 3)
                 ' gives 10 - 5 = 5.
-                minus = CStr(CDbl(val1) - CDbl(plus(rest(l))))
+                Dim sum As String = plus(rest(l))
+                If sum = "NIL" Then
+                    minus = CStr(CDbl(val1))
+                Else
+                    minus = CStr(CDbl(val1) - CDbl(sum))
+                End If
             End If
         Else
             minus = "NIL"
@@ -581,7 +591,7 @@ Module modLisp
 
             'Check if more params
             If rest(rest(l)) <> "()" Then
-                multiply = CStr(CDbl(multiply) * CDbl(multiply(rest(rest(l)))))
+                multiply = multiply("(" + multiply + " " + Mid(rest(rest(l)), 2))
             End If
         ElseIf val1 <> "NIL" And IsNumeric(val1) Then
             'If first arg is numeric and not second, return first arg
@@ -607,10 +617,10 @@ Module modLisp
 
             'Check if more params
             If rest(rest(l)) <> "()" Then
-                ' Extra arguments are grouped in pairs from the right. (/ 100 5 2) gives 20 / 2 =
-                ' 10, and (/ 100 5 8 2) gives 20 / (8 / 2) = 5. Dividing by zero gives a Double
+                ' Extra arguments divide the quotient in turn, left to right. (/ 100 5 2) gives 20 /
+                ' 2 = 10, and (/ 100 5 8 2) gives 20 / 8 / 2 = 1.25. Dividing by zero gives a Double
                 ' infinity or NaN instead of an error.
-                divide = CStr(CDbl(divide) / CDbl(divide(rest(rest(l)))))
+                divide = divide("(" + divide + " " + Mid(rest(rest(l)), 2))
             End If
         ElseIf val1 <> "NIL" And IsNumeric(val1) Then
             'If first arg is numeric and not second, return first arg
@@ -638,7 +648,7 @@ Module modLisp
 
             'Check if more params
             If rest(rest(l)) <> "()" Then
-                intdivide = CStr(CLng(CDbl(intdivide)) \ CLng(CDbl(intdivide(rest(rest(l))))))
+                intdivide = intdivide("(" + intdivide + " " + Mid(rest(rest(l)), 2))
             End If
         ElseIf val1 <> "NIL" And IsNumeric(val1) Then
             'If first arg is numeric and not second, return first arg
