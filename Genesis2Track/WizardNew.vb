@@ -577,9 +577,10 @@ Public Class WizardNew
             End If
         Next i
 
-        ' Each *…Chg list is rebuilt from the *Load… list without its first entry. This replaces
-        ' the lists set at the top of this routine. Whatever the wizard scripts leave in these
-        ' lists is what WriteNewLogic reads back by position.
+        ' append leaves a space after the opening parenthesis, which first reads as an empty
+        ' element. rest drops only that, so each *…Chg list gets all four entries in block order.
+        ' This replaces the lists set at the top of this routine. Whatever the wizard scripts leave
+        ' in these lists is what WriteNewLogic reads back by position.
         eval("(setq *SetMaskChg (rest *LoadSetMask))")
         eval("(setq *SetPatternChg (rest *LoadSetPattern))")
         eval("(setq *ClearMaskChg (rest *LoadClearMask))")

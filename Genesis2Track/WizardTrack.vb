@@ -473,8 +473,9 @@ Public Class WizardTrack
                 End If
             Next
 
-            ' rest drops the block 0 item, so each *...Chg list now holds blocks 1 and 2 only. It
-            ' replaces the three-item list set at the top of this method.
+            ' append leaves a space after the opening parenthesis, which first reads as an empty
+            ' element. rest drops only that, so each *...Chg list holds blocks 0, 1 and 2 in order.
+            ' It replaces the three-item list set at the top of this method.
             eval("(setq *InputSelectRegister1Chg (rest *LoadInputSelectRegister1))")
             eval("(setq *InputSelectRegister2Chg (rest *LoadInputSelectRegister2))")
             eval("(setq *OutputSelectRegister1Chg (rest *LoadOutputSelectRegister1))")
