@@ -322,6 +322,8 @@ Public Class ConnectedTests
         g.btn_Edit.PerformClick()
         g.EditController.G3Parameters.SleepTimer = 77
         g.EditController.EnhancedLogic.ZoneLength = 40
+        Dim auxOutPolarity = 1 - g.EditController.Configuration.AuxOutPolarity
+        g.EditController.Configuration.AuxOutPolarity = auxOutPolarity
         Answer(OK, OK)
         g.btn_Edit.PerformClick()
         Dim saved = Path.Combine(Path.GetTempPath(), "saved.ezd")
@@ -338,6 +340,7 @@ Public Class ConnectedTests
         Assert.Equal(g.ConfigFiles.SleepTimer, Params(2050).SleepTimer)
         Assert.Equal(g.ConfigFiles.ZoneLength, Tracking().ZoneLength)
         Assert.Equal(Str(g.ConfigFiles.SleepTimer) & " Seconds", g.lbl_SleepTimer.Text)
+        Assert.Equal(g.ConfigFiles.AuxOutPolarity, Config(2050).AuxOutPolarity)
         ' Open Configuration, Accept: the saved values go back.
         g.OpenFileDialog1.FileName = saved
         Answer(PickFile())
@@ -346,6 +349,7 @@ Public Class ConnectedTests
         g.btn_AcceptPreview.PerformClick()
         Assert.Equal(77, Params(2050).SleepTimer)
         Assert.Equal(40, Tracking().ZoneLength)
+        Assert.Equal(auxOutPolarity, Config(2050).AuxOutPolarity)
         g.Close()
     End Sub
 

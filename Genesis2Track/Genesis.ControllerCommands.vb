@@ -527,6 +527,7 @@ Partial Public Class Genesis
                 If (Not MyZoneController.Configuration.AuxInMode = EditController.Configuration.AuxInMode) Then WriteAuxInModeInfo()
                 If (Not MyZoneController.Configuration.ZoneStopPolarity = EditController.Configuration.ZoneStopPolarity) Then WriteZoneStopPolarityInfo()
                 If (Not MyZoneController.Configuration.AuxOutMode = EditController.Configuration.AuxOutMode) Then WriteAuxOutModeInfo()
+                If (Not MyZoneController.Configuration.AuxOutPolarity = EditController.Configuration.AuxOutPolarity) Then WriteAuxOutPolarityInfo()
                 If (Not MyZoneController.Configuration.TransOutPolarity = EditController.Configuration.TransOutPolarity) Then WriteTransOutPolarityInfo()
                 If (Not MyZoneController.Configuration.BlockedStoppedPolarity = EditController.Configuration.BlockedStoppedPolarity) Then WriteBlockedStoppedPolarityInfo()
                 If (Not MyZoneController.Configuration.LogicOutPolarity = EditController.Configuration.LogicOutPolarity) Then WriteLogicOutPolarityInfo()

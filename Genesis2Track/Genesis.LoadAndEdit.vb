@@ -79,6 +79,7 @@ Partial Public Class Genesis
                 If MyZoneController.Configuration.AuxInMode <> EditController.Configuration.AuxInMode Then WriteAuxInModeInfo()
                 If MyZoneController.Configuration.ZoneStopPolarity <> EditController.Configuration.ZoneStopPolarity Then WriteZoneStopPolarityInfo()
                 If MyZoneController.Configuration.AuxOutMode <> EditController.Configuration.AuxOutMode Then WriteAuxOutModeInfo()
+                If MyZoneController.Configuration.AuxOutPolarity <> EditController.Configuration.AuxOutPolarity Then WriteAuxOutPolarityInfo()
                 If MyZoneController.Configuration.TransOutPolarity <> EditController.Configuration.TransOutPolarity Then WriteTransOutPolarityInfo()
                 If MyZoneController.Configuration.BlockedStoppedPolarity <> EditController.Configuration.BlockedStoppedPolarity Then WriteBlockedStoppedPolarityInfo()
                 If MyZoneController.Configuration.LogicOutPolarity <> EditController.Configuration.LogicOutPolarity Then WriteLogicOutPolarityInfo()

@@ -861,6 +861,20 @@ ErrHandler:
         UpdateStatus()
     End Sub
 
+    Private Sub WriteAuxOutPolarityInfo()
+        Dim GotIt As Boolean
+
+        'put up the communicating box
+        UpdateStatus()
+
+        'starts the send and receive process
+
+        GotIt = EditController.Configuration.WriteAuxOutPolarityInfo(LocalAddress, RemoteAddress)
+
+        'take down the communicating box
+        UpdateStatus()
+    End Sub
+
     Private Sub WriteTransOutPolarityInfo()
         Dim GotIt As Boolean
 
