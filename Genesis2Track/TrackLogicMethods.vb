@@ -17,8 +17,8 @@ Public Class TrackLogicMethods
     Protected m_IsClonable() As Boolean
     Protected m_NumberOfBlocks() As Integer
     ''' <summary>
-    ''' The first index is the template position (0 to 20, with 0 being Empty) and the second is the
-    ''' block within it (0 to 3).
+    ''' The first index is the template position (0 to 20 until ReadLogicNames sizes it, with 0 being
+    ''' Empty) and the second is the block within it (0 to 3).
     ''' </summary>
     Protected m_InputSelectRegister1(20, 3) As Integer
     Protected m_InputSelectRegister2(20, 3) As Integer
@@ -219,6 +219,11 @@ Public Class TrackLogicMethods
         Dim LogicFile As String
         Dim LogicData() As Byte
         Dim index As Integer
+        ' The register tables get one row per listed template, plus row 0 for Empty.
+        index = IO.File.ReadAllLines(My.Application.Info.DirectoryPath & "\tracking.db").Length
+        ReDim m_InputSelectRegister1(index, 3), m_InputSelectRegister2(index, 3), m_OutputSelectRegister1(index, 3), m_OutputSelectRegister2(index, 3)
+        ReDim m_SetMask(index, 3), m_SetPattern(index, 3), m_ClearMask(index, 3), m_ClearPattern(index, 3), m_StateMask(index, 3), m_StatePattern(index, 3)
+        ReDim m_OutDelay(index, 3), m_OutState(index, 3), m_Flags(index, 3), m_Timer(index, 3)
         Using MyReader As New FileIO.TextFieldParser(My.Application.Info.DirectoryPath & "\tracking.db")
             Do While MyReader.EndOfData = False
                 ' LineNumber is read before ReadLine, so the first file name lands at index 1 and
@@ -233,8 +238,8 @@ Public Class TrackLogicMethods
                 LogicData = IDLogicWizard(My.Application.Info.DirectoryPath & "\logic\Tracking\" & LogicFile)
 
                 ' ReDim Preserve grows the per-template arrays one entry at a time. The register
-                ' tables are fixed at (20, 3), so more than 20 files, or more than four blocks in
-                ' one template, runs past their bounds.
+                ' tables were sized above and hold four blocks, so more than four blocks in one
+                ' template runs past their bounds.
                 ReDim Preserve m_LogicFilename(index)
                 ReDim Preserve m_LogicTitle(index)
                 ReDim Preserve m_LogicDescription(index)
