@@ -155,6 +155,14 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub WizardLispEvaluatesTheArgumentsBeforeBindingTheParameters()
+        reset_lisp_machine()
+        eval("(defun second (a b) b)")
+        eval("(setq a 5)")
+        Assert.Equal("5", eval("(second 1 a)"))
+    End Sub
+
+    <Fact>
     Public Sub TrackingLogicWizardAddsAFunction()
         Dim g = Editing()
         Answer(Functions({"Divert on ID (1)"}, {}), Wizard(""))

@@ -247,7 +247,18 @@ Module modLisp
 
             'Iterate through list
             var_name = first(arg_list)
-            val_Renamed = eval(first(l))
+            ' Every argument is evaluated before any parameter is bound, so an argument that names
+            ' a parameter gets the caller's value. One argument past the last parameter is also
+            ' evaluated, and its value is not bound.
+            Dim arg_vals As New List(Of String)
+            Dim names As String = arg_list
+            Do
+                arg_vals.Add(eval(first(l)))
+                l = rest(l)
+                If first(names) = "NIL" Then Exit Do
+                names = rest(names)
+            Loop
+            val_Renamed = arg_vals(0)
             ptr = 1
             ' Binding stops at the first missing parameter name. A parameter with no matching
             ' argument is bound to NIL.
@@ -263,13 +274,9 @@ Module modLisp
                 setSymbol(var_name, val_Renamed)
 
                 arg_list = rest(arg_list)
-                l = rest(l)
 
                 var_name = first(arg_list)
-                ' Each argument is evaluated only after the previous parameter has been bound. An
-                ' argument expression can therefore see the new value of an earlier parameter
-                ' rather than the caller's value.
-                val_Renamed = eval(first(l))
+                val_Renamed = arg_vals(ptr)
 
                 ptr += 1
             End While
