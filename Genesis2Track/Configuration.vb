@@ -154,14 +154,14 @@ Public Class Configuration
     Protected m_DivertID(3) As Integer
     ''' <summary>
     ''' Four data bytes, one per divert ID, so the count byte is 4. Each ID must lie in 0 to 255 to
-    ''' fit its byte.
+    ''' fit its byte, except the -1 that a short response leaves in the first, which goes out as 255.
     ''' </summary>
     Private ReadOnly Property WriteDivertID
         Get
             m_WriteDivertID(0) = Asc("!")
             m_WriteDivertID(1) = 15
             m_WriteDivertID(2) = 4
-            m_WriteDivertID(3) = m_DivertID(0)
+            m_WriteDivertID(3) = m_DivertID(0) And &HFF
             m_WriteDivertID(4) = m_DivertID(1)
             m_WriteDivertID(5) = m_DivertID(2)
             m_WriteDivertID(6) = m_DivertID(3)
