@@ -217,20 +217,20 @@ namespace PritaFen.Screens.SWDParameters
                                 if (isWriteSucceeded && MainWindow.dualZoneController.Temp_Module_Configuration_Object.SWD_Parameter_Protect == Enable_Type_e.Enabled)
                                 {
                                     Thread.Sleep(0);
-                                    // The paired zone's protect flag is cleared and written first,
-                                    // then the placement in a second write. If the first write
-                                    // fails, the second is skipped. After success, the paired zone
-                                    // is left with protection disabled.
+                                    // A protected paired zone has its protect flag cleared and
+                                    // written first, then the placement in a second write. If the
+                                    // first write fails, the second is skipped. After success, the
+                                    // paired zone is left with protection disabled.
                                     MainWindow.dualZoneController.Temp_Module_Configuration_Object.SWD_Parameter_Protect = Enable_Type_e.Disabled;
                                     isWriteSucceeded = MainWindow.dualZoneController.WriteConfigurationsToZone(MainWindow.channel, dualZoneControllerAddress, ref MainWindow.dualZoneController.Temp_Module_Configuration_Object, MainWindow.systemMap.ConnectedDZCId);
                                     Thread.Sleep(0);
-                                    if (isWriteSucceeded)
-                                    {
-                                        Thread.Sleep(0);
-                                        MainWindow.dualZoneController.Temp_Module_Configuration_Object.ACE_Swap_Logic = (ACE_Swap_Logic_Type_e)dzcLogicalPlacement;
-                                        isWriteSucceeded = MainWindow.dualZoneController.WriteConfigurationsToZone(MainWindow.channel, dualZoneControllerAddress, ref MainWindow.dualZoneController.Temp_Module_Configuration_Object, MainWindow.systemMap.ConnectedDZCId);
-                                        Thread.Sleep(0);
-                                    }
+                                }
+                                if (isWriteSucceeded)
+                                {
+                                    Thread.Sleep(0);
+                                    MainWindow.dualZoneController.Temp_Module_Configuration_Object.ACE_Swap_Logic = (ACE_Swap_Logic_Type_e)dzcLogicalPlacement;
+                                    isWriteSucceeded = MainWindow.dualZoneController.WriteConfigurationsToZone(MainWindow.channel, dualZoneControllerAddress, ref MainWindow.dualZoneController.Temp_Module_Configuration_Object, MainWindow.systemMap.ConnectedDZCId);
+                                    Thread.Sleep(0);
                                 }
                                 if (isWriteSucceeded)
                                 {
