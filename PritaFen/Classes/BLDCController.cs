@@ -3580,13 +3580,13 @@ namespace PritaFen.Classes
         {
           if (SendOpUnlock(channel) == true)
           {
-            // Routing is decided on zoneAddress, but the remote PARM carries sequentialID.
+            // Routing is decided on zoneAddress, and the remote PARM carries it too.
             if (MainWindow.systemMap.CountOfDZCDevices != 0 &&
                 ((zoneAddress != sequentialID && zoneAddress < 128)
                 || (zoneAddress != sequentialID + 128 && zoneAddress > 128)))
             {
               TxData[0] = MID_REMOTE_QUERY_NODE_PERFORMANCE;
-              TxData[1] = (byte)sequentialID;
+              TxData[1] = (byte)zoneAddress;
             }
             else
             {
@@ -3717,8 +3717,8 @@ namespace PritaFen.Classes
                 || (zoneAddress != sequentialID + 128 && zoneAddress > 128)))
             {
               TxData[0] = MID_REMOTE_QUERY_NODE_DIAGNOSTIC;
-              // As with performance data, the remote PARM is sequentialID.
-              TxData[1] = (byte)sequentialID;
+              // As with performance data, the remote PARM is zoneAddress.
+              TxData[1] = (byte)zoneAddress;
             }
             else
             {
@@ -3843,7 +3843,7 @@ namespace PritaFen.Classes
                 || (zoneAddress != sequentialID + 128 && zoneAddress > 128)))
             {
               TxData[0] = MID_REMOTE_QUERY_NODE_HISTORICAL;
-              TxData[1] = (byte)sequentialID;
+              TxData[1] = (byte)zoneAddress;
             }
             else
             {
@@ -3964,7 +3964,7 @@ namespace PritaFen.Classes
                 || (zoneAddress != sequentialID + 128 && zoneAddress > 128)))
             {
               TxData[0] = MID_REMOTE_QUERY_NODE_DATA;
-              TxData[1] = (byte)sequentialID;
+              TxData[1] = (byte)zoneAddress;
             }
             else
             {
@@ -4285,7 +4285,7 @@ namespace PritaFen.Classes
         Thread.Sleep(0);
         if ((channel.isOpen && !SendReceive.AdapterIsUSB) || SendReceive.AdapterIsUSB)
         {
-          // Remote routing as in the other node queries, with sequentialID in PARM.
+          // Remote routing as in the other node queries, but with sequentialID in PARM.
           if (MainWindow.systemMap.CountOfDZCDevices != 0 &&
                 ((zoneAddress != sequentialID && zoneAddress < 128)
                 || (zoneAddress != sequentialID + 128 && zoneAddress > 128)))
@@ -4436,7 +4436,14 @@ namespace PritaFen.Classes
         TxData[0] = MID_EXECUTE_COMMAND;
         TxData[1] = PARM_EXECUTE_CLEAR_LOCAL_MAP;
         TxData[2] = 0;
-        success = channel.SendGetChRpMessage(ref TxData, 3);
+        if (SendReceive.AdapterIsUSB == false)
+        {
+          success = channel.SendGetChRpMessage(ref TxData, 3);
+        }
+        else
+        {
+          success = channel.WriteChRp(ref TxData, 3);
+        }
       }
       return success;
     }//end ResetZPAMaps()

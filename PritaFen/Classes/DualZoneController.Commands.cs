@@ -1044,7 +1044,14 @@ namespace PritaFen.Classes
                 txBytearray[0] = 0x22;
                 txBytearray[1] = 0x08;
                 txBytearray[2] = 0;
-                rdVal = channel.SendGetChRpMessage(ref txBytearray, 3);
+                if (!ZoneController.SendReceive.AdapterIsUSB)
+                {
+                    rdVal = channel.SendGetChRpMessage(ref txBytearray, 3);
+                }
+                else
+                {
+                    rdVal = channel.WriteChRp(ref txBytearray, 3);
+                }
             }
             return (rdVal);
         }
